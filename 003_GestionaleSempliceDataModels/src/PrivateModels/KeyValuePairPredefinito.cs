@@ -1,0 +1,12 @@
+namespace GestionaleSempliceDataModels.PrivateModels
+{
+    public class KeyValuePairPredefinito
+    {
+
+        public long Key { get; set; }
+        public string Value { get; set; }
+
+        public bool predefinito { get; set; }
+
+    }
+}

@@ -1,0 +1,16 @@
+using GestionaleSempliceDataModels;
+using GestionaleSempliceDataModels.Service;
+using System.ComponentModel.DataAnnotations;
+using System.ComponentModel.DataAnnotations.Schema;
+using System.Data.Entity;
+
+namespace GestionaleSempliceDataModels.Service
+{
+    /// <summary>
+    /// Service for products, with only the inherited behaviour.
+    /// </summary>
+    public class SrvProdotti : BaseServiceGS<Prodotto>
+    {
+
+    }
+}

@@ -1,0 +1,9 @@
+namespace GSModel.Prodotti
+{
+    /// <summary>
+    /// Has no members yet.
+    /// </summary>
+    public class DTOProdotto
+    {
+    }
+}

@@ -1,0 +1,209 @@
+Imports GestionaleSempliceDataModels
+Imports ZalmeLia
+
+Partial Public Class Fattura
+    Inherits DevComponents.DotNetBar.Office2007Form
+
+    Private Sub cmdSave_Click()
+        Try
+            If SalvaModifiche(False) Then
+                Dim LicenzaAbilitata As Boolean = True
+                Using ctx As GSDataModel = New GSDataModel
+                    ' If no account with IdAccount 1 exists, FirstOrDefault returns Nothing and
+                    ' reading FlgAbilitaInvio throws, which the Catch reports.
+                    LicenzaAbilitata = ctx.Bas_AccountEmail.Where(Function(c) c.IdAccount = 1).FirstOrDefault.FlgAbilitaInvio
+                End Using
+
+                Dim tipologiaDocumento As Integer = tipologia
+                ' Only these document types offer the email dialog, and only when sending is
+                ' enabled.
+                If (tipologiaDocumento = 1 OrElse tipologiaDocumento = 2 OrElse tipologiaDocumento = 3 OrElse
+                    tipologiaDocumento = 10) AndAlso LicenzaAbilitata = True Then
+
+                    Dim frmMailLayout As New FrmMailLayout
+                    frmMailLayout.idCliente = Utility.TryParse(cboCliente.SelectedValue, 0)
+                    frmMailLayout.idOrdine = idOrdine
+                    frmMailLayout.tipologia = CType(tipologia, Byte)
+                    frmMailLayout.IdSottoTipoFattura = IdSottoTipoFattura
+                    frmMailLayout.dataOrdine = Utility.TryParse(dtpData.Value, New Date(1900, 1, 1))
+                    frmMailLayout.propNumero = Utility.TryParse(txtNumeroFattura.Text, 0)
+                    ' Number followed by the numbering text, e.g. 15 and "/A" give "15/A".
+                    frmMailLayout.propProtocollo = frmMailLayout.propNumero.ToString & cboNumerazione.Text
+                    frmMailLayout.ShowDialog()
+                End If
+                ' The form closes after a successful save whether or not the dialog was shown; a
+                ' failed save keeps it open.
+                Me.Dispose()
+            End If
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    Private Sub btnNotaCredito_Click(sender As System.Object, e As System.EventArgs)
+        Try
+
+            YearFattura = 0
+            Me.Text = "Nota di Credito"
+            lblTotaleFattura.Text = "Totale Nota Credito"
+
+            loading = True
+            txt_NCRifFattura.Visible = True
+            ' Built from the current number, numbering and date before they are reset below, so it
+            ' must come first.
+            txt_NCRifFattura.Text = "rif. fatt. " & txtNumeroFattura.Text & cboNumerazione.Text & " del " & dtpData.Value.ToString("dd/MM/yyyy")
+            txtNote.Text = ""
+            dtpData.Value = Now
+            ' The original invoice id is kept here before idOrdine is cleared; reversing these two
+            ' lines would lose it.
+            idOrdineRelativo = idOrdine
+            idOrdine = 0
+            tipologia = 2
+            IdSottoTipoFattura = 0
+            LoadNumerazione()
+            loading = False
+            GeneraNumeroFattura()
+
+            PreparaListaProdottiConSoloProdotti(True)
+
+            dgrPagamenti.Rows.Clear()
+            ' Zeroed together with the payment grid so the totals show no paid amount.
+            TotaleSaldato = 0
+            RefreshTotali()
+
+            btnNotaCredito.Visible = False
+
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    Private Sub PreparaListaProdottiConSoloProdotti(ByVal isCredito As Boolean)
+        Dim i As Integer = 0
+        ' Removing a row shifts later rows up, so after a removal the scan restarts at row 0;
+        ' already reset rows are reset again, harmlessly.
+        While i <= dgrProdotti.Rows.Count - 1
+            Dim row As DataGridViewRow = dgrProdotti.Rows.Item(i)
+            ' Every row loses its links to originating order, current order and DDT; only a credit
+            ' note also drops rows of type 4.
+            row.Cells.Item(IndexOrdineOriginarioFAcconto).Value = "0"
+            row.Cells.Item(IndexProdOrdineAttuale).Value = "0"
+            row.Cells.Item(IndexColDDT).Value = "0"
+            If isCredito AndAlso row.Cells.Item(IndexColTipoRow).Value = 4 Then
+                dgrProdotti.Rows.RemoveAt(i)
+                ' Set to -1 so the increment below brings the index back to 0.
+                i = -1
+            End If
+            i += 1
+        End While
+        DisabilitaInsertProdotti(True)
+        DisabilitaInsertDocumenti(False)
+    End Sub
+
+    Private Sub btnChiudi_Click(sender As System.Object, e As System.EventArgs)
+        Me.Dispose()
+    End Sub
+
+    Private Sub btnEmettiOrdine_Click(sender As System.Object, e As System.EventArgs)
+        ' Only a document that already has an id can become a customer order.
+        If idOrdine > 0 Then
+            YearFattura = 0
+            Try
+                tipologia = 7 'ordine cliente
+
+                GeneraNumeroFattura()
+
+                loading = True
+                LoadNumerazione()
+                btnEmettiOrdine.Visible = False
+                Me.Text = "Ordine Cliente"
+                btnNotaCredito.Visible = False
+                lblTotaleFattura.Text = "Totale Ordine Cliente"
+                Pnl_StatoOrdine.Visible = True
+                tabExtras.TabPages.Item(1).Text = "Scadenze"
+                chkSaldato.Visible = False
+                LoadStatoOrdine()
+                pnlDataConsegna.Visible = True
+                loading = False
+            Catch ex As Exception
+                Utility.mostraErrore(ex)
+            End Try
+        End If
+    End Sub
+
+    Private Sub LoadDettagliPagamenti(ByVal Id_Ordine As Integer, Optional ByVal ForzaNuoviInserimento As Boolean = False)
+
+        ' With no columns yet there are no cells to fill.
+        If dgrPagamenti.Columns.Count = 0 Then
+            Exit Sub
+        End If
+
+        ' Always reset, even when appending, so it counts only the rows loaded by this call.
+        TotaleSaldato = 0
+
+        If ForzaNuoviInserimento = False Then
+            dgrPagamenti.Rows.Clear()
+        End If
+
+        ' With no order the grid stays empty (unless appending) and the paid total stays 0.
+        If Id_Ordine = 0 Then Exit Sub
+
+        Try
+
+            Using ctx As New GSDataModel
+
+                Dim items = (From o In ctx.Pagamento
+                             Join p In ctx.TipoPagamento On o.idTipoPagamento Equals p.idTipoPagamento
+                             Where o.idOrdine = CLng(Id_Ordine)
+                             Select New With {.idPagamento = o.idPagamento,
+                                              .importo = o.importo,
+                                              .idTipoPagamento = p.idTipoPagamento,
+                                              .nome = p.nome,
+                                              .data = o.data,
+                                              .saldato = o.saldato,
+                                              .note = o.note}).ToList
+
+                ' Items are Object, so member access here is late-bound.
+                For Each item As Object In items
+                    Dim Row As New DataGridViewRow
+                    Row.CreateCells(dgrPagamenti)
+                    Dim UstartColumn As Integer = 0
+
+                    ' When appending, the id cell stays empty so the rows carry no link to
+                    ' existing payment records.
+                    If ForzaNuoviInserimento = False Then
+                        Row.Cells(UstartColumn).Value = item.idPagamento
+                    End If
+
+                    ' Cells 1 and 2 are left empty; layout is 0 id, 3 date, 4 amount, 5 type name,
+                    ' 6 note, 7 paid flag, 8 type id.
+                    UstartColumn += 3
+                    Row.Cells(UstartColumn).Value = Utility.DateOutput(item.data)
+                    UstartColumn += 1
+                    Row.Cells(UstartColumn).Value = Utility.EuroOut(Utility.tryparseDecimal(item.importo, 0), "2")
+                    If item.saldato Then
+                        ' Sums the raw amount, not the formatted text shown in the cell.
+                        TotaleSaldato += item.importo
+                    End If
+                    UstartColumn += 1
+                    Row.Cells(UstartColumn).Value = item.nome
+                    UstartColumn += 1
+                    Row.Cells(UstartColumn).Value = item.note
+                    UstartColumn += 1
+                    Row.Cells(UstartColumn).Value = Utility.ConvertBitToString(CType(Utility.BoolToInt(item.saldato, 0), Int16))
+                    UstartColumn += 1
+                    Row.Cells(UstartColumn).Value = item.idTipoPagamento
+
+                    dgrPagamenti.Rows.Add(Row)
+                Next
+            End Using
+
+            dgrPagamenti.ClearSelection()
+
+        Catch ex As System.Exception
+            Throw ex
+        End Try
+
+    End Sub
+
+End Class

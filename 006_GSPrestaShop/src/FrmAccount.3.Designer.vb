@@ -1,0 +1,53 @@
+Partial Class FrmAccount
+    Inherits DevComponents.DotNetBar.Office2007Form
+
+    Friend WithEvents ckbSMTPCCEvaDisp As CheckBox
+    Friend WithEvents txtSMTPPwdEvaDisp As TextBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents txtSMTPMailEvaDisp As TextBox
+    Friend WithEvents txtSMTPUserEvaDisp As TextBox
+    Friend WithEvents txtSMTPServerEvaDisp As TextBox
+    Friend WithEvents Label33 As Label
+    Friend WithEvents Label34 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents ckbSMTPSSLEvaDisp As CheckBox
+    Friend WithEvents ckbSMTPAbilitaEvaDisp As CheckBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents txtSMTPMsgEvaDispNeg As TextBox
+    Friend WithEvents txtSMTPSbjEvaDisp As TextBox
+    Friend WithEvents txtSMTPMsgEvaDispMag As TextBox
+    Friend WithEvents Label24 As Label
+    Friend WithEvents Label31 As Label
+    Friend WithEvents tabRecesso As TabPage
+    Friend WithEvents btnTestaMailRecesso As Button
+    Friend WithEvents Label23 As Label
+    Friend WithEvents txtOggettoRecesso As TextBox
+    Friend WithEvents txtmsgRecesso As TextBox
+    Friend WithEvents txtpwdRecesso As TextBox
+    Friend WithEvents txtemailRecesso As TextBox
+    Friend WithEvents txtuserRecesso As TextBox
+    Friend WithEvents txtSmtpRecesso As TextBox
+    Friend WithEvents ckbSSLRecesso As CheckBox
+    Friend WithEvents ckbAbilitaMailRecesso As CheckBox
+    Friend WithEvents Label36 As Label
+    Friend WithEvents ckbCCNRecesso As CheckBox
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents TabPecFe As TabPage
+    Friend WithEvents btnTestaMailPecFE As Button
+    Friend WithEvents ckbAbilitaMailPecFE As CheckBox
+    Friend WithEvents txtpwdPecFE As TextBox
+    Friend WithEvents Label41 As Label
+    Friend WithEvents txtemailPecFE As TextBox
+    Friend WithEvents txtuserPecFE As TextBox
+    Friend WithEvents txtSmtpPecFE As TextBox
+    Friend WithEvents Label42 As Label
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Label44 As Label
+    Friend WithEvents txtPecSdi As TextBox
+    Friend WithEvents Label45 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label1 As Label
+End Class
