@@ -11,9 +11,6 @@ namespace GestionaleSempliceDataModels
     public static class CurrentSession
     {
 
-        private static string _DbConnection = null;
-        private static string _DbCoreConnection = null;
-        private static string _DbMasterConnection = null;
         public static String CurrentDBName { get; set; }
         /// <summary>
         /// AppSettings "slave" equal to "0" selects integrated security; any other value, including
@@ -31,21 +28,17 @@ namespace GestionaleSempliceDataModels
         }
 
         /// <summary>
-        /// Built once on first read and cached. Setting CurrentDBName must happen before the first
-        /// read, because later changes are never reflected.
+        /// Built on each read, so a server saved later in Settings/db.set and the CurrentDBName
+        /// set at that moment are the ones used.
         /// </summary>
         public static String DbConnection
         {
             get
             {
-                if (_DbConnection == null)
-                {
-                    SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
-                    // The string is the authentication part, then the database name, then Server=
-                    // followed by the value returned by the master service.
-                    _DbConnection = Authority + "DataBase=" + CurrentDBName + ";Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
-                }
-                return _DbConnection;
+                SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
+                // The string is the authentication part, then the database name, then Server=
+                // followed by the value returned by the master service.
+                return Authority + "DataBase=" + CurrentDBName + ";Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
             }
            
         }
@@ -53,35 +46,27 @@ namespace GestionaleSempliceDataModels
 
 
         /// <summary>
-        /// Same lazy caching, fixed to the GSPCoreUtenti database.
+        /// Built the same way on each read, fixed to the GSPCoreUtenti database.
         /// </summary>
         public static String DbCoreConnection
         {
             get
             {
-                if (_DbCoreConnection == null)
-                {
-                    SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
-                    _DbCoreConnection = Authority + "DataBase=GSPCoreUtenti;Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
-                }
-                return _DbCoreConnection;
+                SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
+                return Authority + "DataBase=GSPCoreUtenti;Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
             }
 
         }
 
         /// <summary>
-        /// Same lazy caching, fixed to the master database.
+        /// Built the same way on each read, fixed to the master database.
         /// </summary>
         public static String DbMasterConnection
         {
             get
             {
-                if (_DbMasterConnection == null)
-                {
-                    SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
-                    _DbMasterConnection = Authority + "DataBase=master;Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
-                }
-                return _DbMasterConnection;
+                SrvDataBaseMaster srvMaster = new SrvDataBaseMaster();
+                return Authority + "DataBase=master;Server=" + srvMaster.LeggiDatiConnessioneMaster().DbConnection;
             }
 
         }

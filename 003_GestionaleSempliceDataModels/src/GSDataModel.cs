@@ -19,6 +19,16 @@ namespace GestionaleSempliceDataModels
             : base(CurrentSession.DbConnection)
         {
         }
+
+        /// <summary>
+        /// Document types that share one numbering unless credit notes are numbered apart
+        /// (RepoOrdini); the values are those of PrivateModels.Enum.TipologiaDocumenti.
+        /// </summary>
+        public enum Docs : short
+        {
+            FATTURA = 1,
+            FATTURAACCOMPAGNATORIA = 2
+        }
     
         public virtual DbSet<Bas_EmailTemplate> Bas_EmailTemplate { get; set; }
         public virtual DbSet<Bas_EmailTemplateLang> Bas_EmailTemplateLang { get; set; }
@@ -96,7 +106,7 @@ namespace GestionaleSempliceDataModels
         public virtual DbSet<WPS_product_lang> WPS_product_lang { get; set; }
         public virtual DbSet<WPS_shop> WPS_shop { get; set; }
         public virtual DbSet<WPS_stock_available> WPS_stock_available { get; set; }
-        public virtual DbSet<project> project { get; set; }
+        public virtual DbSet<GestionaleSempliceDataModels.DBCoreUtenti.project> project { get; set; }
     
         protected override void OnModelCreating(DbModelBuilder modelBuilder)
         {

@@ -30,6 +30,7 @@ namespace GestionaleSempliceDataModels
         /// </summary>
         public byte FlgAcconto { get; set; }
         public byte id_shop { get; set; }
+        public bool softdeleted { get; set; }
     
         public virtual FatturaAcquisto FatturaAcquisto { get; set; }
         public virtual Ordine Ordine { get; set; }

@@ -2,10 +2,13 @@ using GestionaleSempliceDataModels;
 using GestionaleSempliceDataModels.DBCoreUtenti;
 using GSModel.Azioni;
 using GSModel.Clienti;
+using GSModel.DBCoreUtenti.Database;
 using GSModel.EmailTemplate;
 using GSModel.Geo;
 using GSModel.Indirizzi;
 using GSModel.Ordini;
+using GSModel.Prodotti;
+using GSModel.Tabelle;
 using GSModel.TabelleDiBase;
 using GSModel.Utenti;
 using GSModel.WPS;
@@ -27,13 +30,21 @@ namespace GSBLL
                     return "";
             }
         }
+        private static bool _initialized;
+        /// <summary>
+        /// Configures the static Mapper once, at program start; later calls do nothing.
+        /// </summary>
         public static void Initialize()
         {
-            AutoMapper.Mapper.Initialize(cfg =>
+            lock (typeof(AutoMapperInitialize))
             {
-                BaseConfig(cfg);
-            });
-
+                if (_initialized) return;
+                AutoMapper.Mapper.Initialize(cfg =>
+                {
+                    BaseConfig(cfg);
+                });
+                _initialized = true;
+            }
         }
 
        
@@ -52,6 +63,14 @@ namespace GSBLL
             // Ordini
             cfg.CreateMap<DTOOrdine, Ordine>();
             cfg.CreateMap<Ordine, DTOOrdine>();
+
+            // Listini
+            cfg.CreateMap<DTOListino, Bas_Listini>();
+            cfg.CreateMap<Bas_Listini, DTOListino>();
+
+            // DataBase
+            cfg.CreateMap<DTOBas_DataBase, Bas_DataBase>();
+            cfg.CreateMap<Bas_DataBase, DTOBas_DataBase>();
 
             // Utenti
             cfg.CreateMap<DTOUtente, Dat_Utenti>();
@@ -76,6 +95,10 @@ namespace GSBLL
             cfg.CreateMap<DTOWPSshop, WPS_shop>();
             cfg.CreateMap<WPS_shop, DTOWPSshop>();
 
+            // Lingue
+            cfg.CreateMap<DTOBasLang, Bas_Lang>();
+            cfg.CreateMap<Bas_Lang, DTOBasLang>();
+
             // Tipo Azioni
             cfg.CreateMap<DTOBasTipoAzioni, Bas_TipoAzioni>();
             cfg.CreateMap<Bas_TipoAzioni, DTOBasTipoAzioni>();
@@ -98,6 +121,10 @@ namespace GSBLL
             #endregion
 
             #region Gestione Prodotti
+            // Prodotto
+            cfg.CreateMap<DTOProdotto, Prodotto>();
+            cfg.CreateMap<Prodotto, DTOProdotto>();
+
             // Prodotto ordine
             cfg.CreateMap<DTOProdottoOrdine, ProdottoOrdine>();
             cfg.CreateMap<ProdottoOrdine, DTOProdottoOrdine>()

@@ -6,9 +6,9 @@ Imports OfficeOpenXml
 Imports OfficeOpenXml.Table
 Imports OfficeOpenXml.Style
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
 
 Partial Public Class FatturaAcquisto
     Inherits DevComponents.DotNetBar.Office2007Form

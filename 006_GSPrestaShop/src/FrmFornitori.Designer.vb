@@ -59,7 +59,7 @@ Partial Class FrmFornitori
         Me.lblWebsite = New System.Windows.Forms.Label
         Me.groupIndirizzi = New System.Windows.Forms.GroupBox
         Me.btnAnnulla = New System.Windows.Forms.Button
-        Me.dgrIndirizzi = New ZalmeLia.GridViewStandard
+        Me.dgrIndirizzi = New GSPrestaShop.GridViewStandard
         Me.CboComRes = New System.Windows.Forms.ComboBox
         Me.cmdSaveIndirizzi = New System.Windows.Forms.Button
         Me.Label6 = New System.Windows.Forms.Label
@@ -94,7 +94,7 @@ Partial Class FrmFornitori
         Me.txtCerca = New System.Windows.Forms.TextBox
         Me.lblRicerca = New System.Windows.Forms.Label
         Me.lblFiltro = New System.Windows.Forms.Label
-        Me.dgLista = New ZalmeLia.GridViewStandard
+        Me.dgLista = New GSPrestaShop.GridViewStandard
         Me.pnl_paging.SuspendLayout()
         Me.pnl_pulsanti.SuspendLayout()
         Me.grmpDettagli.SuspendLayout()
@@ -967,7 +967,7 @@ Partial Class FrmFornitori
     Friend WithEvents cmdDelete As System.Windows.Forms.Button
     Friend WithEvents cmdSave As System.Windows.Forms.Button
     Friend WithEvents pnl_paging As System.Windows.Forms.Panel
-    Friend WithEvents dgLista As ZalmeLia.GridViewStandard
+    Friend WithEvents dgLista As GSPrestaShop.GridViewStandard
     Friend WithEvents cmdNuovo As System.Windows.Forms.Button
     Friend WithEvents TabControl As System.Windows.Forms.TabControl
     Friend WithEvents TabAnagrafica As System.Windows.Forms.TabPage
@@ -988,7 +988,7 @@ Partial Class FrmFornitori
     Friend WithEvents lblWebsite As System.Windows.Forms.Label
     Friend WithEvents groupIndirizzi As System.Windows.Forms.GroupBox
     Friend WithEvents btnAnnulla As System.Windows.Forms.Button
-    Friend WithEvents dgrIndirizzi As ZalmeLia.GridViewStandard
+    Friend WithEvents dgrIndirizzi As GSPrestaShop.GridViewStandard
     Friend WithEvents CboComRes As System.Windows.Forms.ComboBox
     Friend WithEvents cmdSaveIndirizzi As System.Windows.Forms.Button
     Friend WithEvents Label6 As System.Windows.Forms.Label

@@ -16,9 +16,9 @@ Partial Public Class FrmProsLiqIVA
         Dim percorso As String
         Dim dlg As SaveFileDialog
         Dim doc As StampaDocumentiDaLayout
-        Dim _pdfDocument As PdfSharp.Pdf.PdfDocument
-        Dim _page As PdfSharp.Pdf.PdfPage
-        Dim _xgr As PdfSharp.Drawing.XGraphics
+        Dim _pdfDocument As PdfSharpCore.Pdf.PdfDocument
+        Dim _page As PdfSharpCore.Pdf.PdfPage
+        Dim _xgr As PdfSharpCore.Drawing.XGraphics
         Dim i As Integer, tot As Integer
 
         Try
@@ -66,7 +66,7 @@ Partial Public Class FrmProsLiqIVA
                 Me.Cursor = Cursors.WaitCursor
 
                 doc = New StampaDocumentiDaLayout
-                _pdfDocument = New PdfSharp.Pdf.PdfDocument
+                _pdfDocument = New PdfSharpCore.Pdf.PdfDocument
                 i = 0
                 tot = ds.Tables(0).Rows.Count()
 
@@ -75,7 +75,7 @@ Partial Public Class FrmProsLiqIVA
 
                     i += 1
                     _page = _pdfDocument.AddPage()
-                    _xgr = PdfSharp.Drawing.XGraphics.FromPdfPage(_page)
+                    _xgr = PdfSharpCore.Drawing.XGraphics.FromPdfPage(_page)
 
                     doc.StampaDocumento(row("idOrdine"), row("idTipologia"), nomefile, _pdfDocument, _page, _xgr, 0, True)
 

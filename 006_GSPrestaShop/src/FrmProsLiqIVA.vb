@@ -38,8 +38,8 @@ Partial Public Class FrmProsLiqIVA
     Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents dgrVendite As ZalmeLia.GridViewStandard
-    Friend WithEvents dgrAcquisti As ZalmeLia.GridViewStandard
+    Friend WithEvents dgrVendite As GSPrestaShop.GridViewStandard
+    Friend WithEvents dgrAcquisti As GSPrestaShop.GridViewStandard
     Friend WithEvents cboPartizione As System.Windows.Forms.ComboBox
     Friend WithEvents cboAnno As System.Windows.Forms.ComboBox
     Friend WithEvents chkgroupbyNumerazione As System.Windows.Forms.CheckBox

@@ -6,9 +6,9 @@ Imports System.Math
 Imports GestionaleSempliceDataModels
 Imports System.Data.OleDb
 Imports System.Security.Cryptography
-Imports PdfSharp.Fonts
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports PdfSharpCore.Fonts
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports System.Data.Entity
 Imports System.Web
 Imports System.Drawing.Printing
@@ -473,10 +473,10 @@ Partial Public Class FrmRecesso
                                 ' created if missing. If a file with that name is already there,
                                 ' the temporary file is left where it is.
                                 For Each f As String In ListaInsAllegati
-                                    If IO.File.Exists(foldertemp & f) Then
+                                    If System.IO.File.Exists(foldertemp & f) Then
                                         Dim dirpathall As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & idOrdine.ToString & "\"
-                                        If Not IO.File.Exists(dirpathall & f) Then
-                                            If Not IO.Directory.Exists(dirpathall) Then
+                                        If Not System.IO.File.Exists(dirpathall & f) Then
+                                            If Not System.IO.Directory.Exists(dirpathall) Then
                                                 Directory.CreateDirectory(dirpathall)
                                             End If
                                             ' File moves are not part of the database transaction,
@@ -736,10 +736,10 @@ Partial Public Class FrmRecesso
                                 gsdb.Dat_AllegatiOrdine.AddRange(listaallegati)
 
                                 For Each f As String In ListaInsAllegati
-                                    If IO.File.Exists(foldertemp & f) Then
+                                    If System.IO.File.Exists(foldertemp & f) Then
                                         Dim dirpathall As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & idOrdine.ToString & "\"
-                                        If Not IO.File.Exists(dirpathall & f) Then
-                                            If Not IO.Directory.Exists(dirpathall) Then
+                                        If Not System.IO.File.Exists(dirpathall & f) Then
+                                            If Not System.IO.Directory.Exists(dirpathall) Then
                                                 Directory.CreateDirectory(dirpathall)
                                             End If
                                             File.Move(foldertemp & f, dirpathall & f)

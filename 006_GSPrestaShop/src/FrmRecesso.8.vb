@@ -3,11 +3,11 @@ Imports GestionaleSempliceDataModels
 Imports GestionaleSempliceDataModels.PrivateModels
 Imports DevComponents.DotNetBar.Controls
 Imports System.ComponentModel
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
 Imports System.IO
 Imports ExceptionHandle
-Imports MigraDoc.Rendering
+Imports MigraDocCore.Rendering
 Imports GSModel.Utility
 Imports GSBLL.Clienti
 Imports GSModel.Clienti

@@ -1,7 +1,7 @@
 Partial Class FrmRecesso
     Inherits DevComponents.DotNetBar.Office2007Form
 
-    Friend WithEvents dgrPagamenti As ZalmeLia.GridViewStandard
+    Friend WithEvents dgrPagamenti As GSPrestaShop.GridViewStandard
     Friend WithEvents txtImportoPagamento As System.Windows.Forms.TextBox
     Friend WithEvents dtScadenzaPagamento As System.Windows.Forms.DateTimePicker
     Friend WithEvents cmdSavePagamento As System.Windows.Forms.Button
@@ -53,12 +53,12 @@ Partial Class FrmRecesso
     Friend WithEvents tabAllegati As System.Windows.Forms.TabPage
     Friend WithEvents txtPercorsoAllegato As System.Windows.Forms.TextBox
     Friend WithEvents cmdInsAllegato As System.Windows.Forms.Button
-    Friend WithEvents dgrAllegati As ZalmeLia.GridViewStandard
+    Friend WithEvents dgrAllegati As GSPrestaShop.GridViewStandard
     Friend WithEvents ofdCaricaAllegato As OpenFileDialog
     Friend WithEvents Conversazioni As TabPage
     Friend WithEvents txtTestoMess As TextBox
     Friend WithEvents btnSalvaConversazione As Button
-    Friend WithEvents dgrConversazioni As ZalmeLia.GridViewStandard
+    Friend WithEvents dgrConversazioni As GSPrestaShop.GridViewStandard
     Friend WithEvents Label17 As Label
     Friend WithEvents txtMail As TextBox
     Friend WithEvents GroupBox4 As GroupBox

@@ -1,13 +1,13 @@
 Imports System.IO
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports [PageOrientation] = MigraDoc.DocumentObjectModel.Orientation
-Imports MigraDoc.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports [PageOrientation] = MigraDocCore.DocumentObjectModel.Orientation
+Imports MigraDocCore.DocumentObjectModel.Styles
 Imports System.Drawing
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 
 Public Class Stampa
 
@@ -66,7 +66,7 @@ Public Class Stampa
 
         ' Insert some text and an image...
         Dim par As Paragraph = sec.AddParagraph()
-        Dim img As MigraDoc.DocumentObjectModel.Shapes.Image = par.AddImage(immagine)
+        Dim img As MigraDocCore.DocumentObjectModel.Shapes.Image = par.AddImage(ImmaginePdf.DaFile(immagine))
 
         'imposta le dimensioni del logo
         Dim X1 As Bitmap = New Bitmap(immagine)
@@ -77,7 +77,7 @@ Public Class Stampa
         img.LockAspectRatio = True
         img.Height = logoH
 
-        img.WrapFormat.Style = MigraDoc.DocumentObjectModel.Shapes.WrapStyle.Through
+        img.WrapFormat.Style = MigraDocCore.DocumentObjectModel.Shapes.WrapStyle.Through
 
 
         ' The renderer must be prepared before RenderObject can lay out a single object.
@@ -125,7 +125,7 @@ Public Class Stampa
         'Paragraph da strutturare
         Dim FCell = T1row.Cells(0)
         Dim FT = FCell.AddParagraph
-        FT.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        FT.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         Dim ftTitolo = FT.AddFormattedText(denominazione.getValore)
         ftTitolo.Size = 18
 
@@ -201,7 +201,7 @@ Public Class Stampa
         FT.Format.Font.Name = "helvetica"
 
 
-        FT.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        FT.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         FT.Format.Font.Size = FontSizeProdCod
         Dim tstIntDest = FT.AddFormattedText("Destinatario")
         tstIntDest.Bold = True
@@ -285,7 +285,7 @@ Public Class Stampa
         FT.Format.Font.Name = "helvetica"
 
 
-        FT.Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        FT.Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         FT.Format.Font.Size = FontSizeProdCod
         Dim tstIntDest = FT.AddFormattedText("Destinazione")
         tstIntDest.Bold = True
@@ -358,15 +358,15 @@ Public Class Stampa
 
 
         table2.AddColumn(Unit.FromPoint(70))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(100))
-        table2.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(70))
-        table2.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(wIntDoc))
-        table2.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(wIntDoc))
-        table2.Columns(4).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(4).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.Rows.HeightRule = RowHeightRule.Exactly
 
         Dim Ccol = table2.AddRow
@@ -651,7 +651,7 @@ Public Class Stampa
         ' unset.
         riga.Borders.Bottom.Visible = True
         table2.Borders.Visible = True
-        table2.Borders.Color = MigraDoc.DocumentObjectModel.Colors.Black
+        table2.Borders.Color = MigraDocCore.DocumentObjectModel.Colors.Black
 
 
         rend.PrepareDocument()
@@ -765,7 +765,7 @@ Public Class Stampa
         Next
         riga.Borders.Bottom.Visible = True
         table2.Borders.Visible = True
-        table2.Borders.Color = MigraDoc.DocumentObjectModel.Colors.Black
+        table2.Borders.Color = MigraDocCore.DocumentObjectModel.Colors.Black
 
 
         rend.PrepareDocument()
@@ -796,15 +796,15 @@ Public Class Stampa
         ' 35 + 55 + 55 + 300 + 90 = 535 points, the width between the 30-point margins on a
         ' 595-point page.
         table2.AddColumn(Unit.FromPoint(35))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(55))
-        table2.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(55))
-        table2.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(300))
-        table2.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(90))
-        table2.Columns(4).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(4).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
 
 
         'Intestazione Tabella
@@ -820,9 +820,9 @@ Public Class Stampa
         Ccol.Cells(1).AddParagraph("Imponibile")
         Ccol.Cells(2).AddParagraph("Imposta")
 
-        Ccol.Cells(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
-        Ccol.Cells(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
-        Ccol.Cells(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
 
         Ccol.Cells(3).MergeRight = 1
         Ccol.Cells(3).Borders.Bottom.Visible = False
@@ -897,9 +897,9 @@ Public Class Stampa
         '________________________________
         Ccol = table2.AddRow
         Ccol.HeadingFormat = True
-        Ccol.Cells(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
-        Ccol.Cells(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
-        Ccol.Cells(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
+        Ccol.Cells(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
 
         Ccol.Borders.Visible = True
         Ccol.Height = 10
@@ -953,7 +953,7 @@ Public Class Stampa
                                     Utility.EuroOutSimbolo(Spese, "2"))
         End If
         Ccol.Cells(4).Format.Font.Bold = True
-        Ccol.Cells(4).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        Ccol.Cells(4).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
 
         ' Grand total is taxable + tax + expenses: 200 + 44 + 10 = 254.
         Ccol.Cells(4).AddParagraph(Utility.EuroOutSimbolo(SubTotal2 + TotImpos + Spese, "2"))
@@ -979,7 +979,7 @@ Public Class Stampa
         table2.Borders.Distance = 4
         ' One column spanning the full width between the margins.
         table2.AddColumn(Unit.FromPoint(gfx.PageSize.Width - XmargineS - XmargineD))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         Ccol = table2.AddRow
         Ccol.Height = 20
         Ccol.VerticalAlignment = VerticalAlignment.Center
@@ -1027,13 +1027,13 @@ Public Class Stampa
         ' 595-point page.
         Wcol = (gfx.PageSize.Width - XmargineS - XmargineD) / 4
         table2.AddColumn(Unit.FromPoint(Wcol))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(Wcol))
-        table2.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(Wcol))
-        table2.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(Wcol))
-        table2.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
 
         Dim RigaT = table2.AddRow
         '______________________
@@ -1108,13 +1108,13 @@ Public Class Stampa
 
         Wcol = (gfx.PageSize.Width - XmargineS - XmargineD) / 4
         table3.AddColumn(Unit.FromPoint(Wcol))
-        table3.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table3.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table3.AddColumn(Unit.FromPoint(Wcol))
-        table3.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table3.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table3.AddColumn(Unit.FromPoint(Wcol))
-        table3.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table3.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table3.AddColumn(Unit.FromPoint(Wcol))
-        table3.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table3.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         RigaT = table3.AddRow
         '______________________
         'Cella [data inizio trasporto]
@@ -1184,13 +1184,13 @@ Public Class Stampa
 
         Wcol = (gfx.PageSize.Width - XmargineS - XmargineD) / 4
         table4.AddColumn(Unit.FromPoint(Wcol))
-        table4.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table4.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table4.AddColumn(Unit.FromPoint(Wcol))
-        table4.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table4.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table4.AddColumn(Unit.FromPoint(Wcol))
-        table4.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table4.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table4.AddColumn(Unit.FromPoint(Wcol))
-        table4.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table4.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         RigaT = table4.AddRow
         '______________________
         'Cella [vettore]
@@ -1256,7 +1256,7 @@ Public Class Stampa
 
     End Sub
 
-    Private Function CreaTabellaProdotti(sec As Section) As MigraDoc.DocumentObjectModel.Tables.Table
+    Private Function CreaTabellaProdotti(sec As Section) As MigraDocCore.DocumentObjectModel.Tables.Table
         Dim FontSizeCes As Integer = 6 'font size cessionario
         Dim FontSizeProd As Integer = 7 'font size prodotto
 
@@ -1276,19 +1276,19 @@ Public Class Stampa
         ' 280 + 25 + 35 + 55 + 50 + 30 + 60 = 535 points, the width between the margins on a
         ' 595-point page.
         table2.AddColumn(Unit.FromPoint(280))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(25))
-        table2.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(35))
-        table2.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(55))
-        table2.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(50))
-        table2.Columns(4).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(4).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(30))
-        table2.Columns(5).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(5).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(60))
-        table2.Columns(6).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(6).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
 
         Riga = table2.AddRow()
         ' Marks the column titles as a heading row.
@@ -1305,7 +1305,7 @@ Public Class Stampa
         Return table2
     End Function
 
-    Private Function CreaTabellaProdottiresoFornotire(sec As Section) As MigraDoc.DocumentObjectModel.Tables.Table
+    Private Function CreaTabellaProdottiresoFornotire(sec As Section) As MigraDocCore.DocumentObjectModel.Tables.Table
         Dim FontSizeCes As Integer = 6 'font size cessionario
         Dim FontSizeProd As Integer = 7 'font size prodotto
 
@@ -1323,17 +1323,17 @@ Public Class Stampa
         ' The name column is 50 points wider than in CreaTabellaProdotti to take the place of the
         ' missing discount column, so the total stays 535.
         table2.AddColumn(Unit.FromPoint(330))
-        table2.Columns(0).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+        table2.Columns(0).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
         table2.AddColumn(Unit.FromPoint(25))
-        table2.Columns(1).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(1).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(35))
-        table2.Columns(2).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(2).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(55))
-        table2.Columns(3).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(3).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(30))
-        table2.Columns(4).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(4).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
         table2.AddColumn(Unit.FromPoint(60))
-        table2.Columns(5).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+        table2.Columns(5).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
 
         Riga = table2.AddRow()
         Riga.HeadingFormat = True
@@ -1455,7 +1455,7 @@ Public Class Stampa
         Next
         riga.Borders.Bottom.Visible = True
         table2.Borders.Visible = True
-        table2.Borders.Color = MigraDoc.DocumentObjectModel.Colors.Black
+        table2.Borders.Color = MigraDocCore.DocumentObjectModel.Colors.Black
 
 
         rend.PrepareDocument()
@@ -1611,7 +1611,7 @@ Public Class Stampa
         Next
         riga.Borders.Bottom.Visible = True
         table2.Borders.Visible = True
-        table2.Borders.Color = MigraDoc.DocumentObjectModel.Colors.Black
+        table2.Borders.Color = MigraDocCore.DocumentObjectModel.Colors.Black
 
 
         rend.PrepareDocument()

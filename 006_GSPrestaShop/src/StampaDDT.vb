@@ -1,9 +1,9 @@
 Imports System.Data.SqlClient
 Imports System.Web
 Imports System.IO
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports System.Data.SqlTypes
 Imports GestionaleSempliceDataModels
 ''' <summary>
@@ -27,12 +27,11 @@ Public Class StampaDDT
     Dim XNFatt As Double = 30 'posizione verticale fattura
     Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
     Const unicode As Boolean = False
-    Const embedding As PdfSharp.Pdf.PdfFontEmbedding = PdfFontEmbedding.Default
 
     'Definizione 
-    Dim mydoc As PdfSharp.Pdf.PdfDocument
-    Dim mypag As PdfSharp.Pdf.PdfPage
-    Dim mygfx As PdfSharp.Drawing.XGraphics
+    Dim mydoc As PdfSharpCore.Pdf.PdfDocument
+    Dim mypag As PdfSharpCore.Pdf.PdfPage
+    Dim mygfx As PdfSharpCore.Drawing.XGraphics
     'Valori per paginazione
     Dim XIndirizzo As Double = 320
     Dim XmargineS As Double = 30
@@ -46,11 +45,11 @@ Public Class StampaDDT
     ''' When pdfdoc and pdfpage are both Nothing, a new PDF is built, saved to fileSalv and opened.
     ''' Otherwise the caller's document, page and gfx are drawn on, and the caller does the saving.
     ''' </summary>
-    Public Sub StampaDocumento(ByVal IdOrdine As Integer, ByVal IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharp.Pdf.PdfDocument, ByRef pdfpage As PdfSharp.Pdf.PdfPage, ByRef gfx As PdfSharp.Drawing.XGraphics)
+    Public Sub StampaDocumento(ByVal IdOrdine As Integer, ByVal IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharpCore.Pdf.PdfDocument, ByRef pdfpage As PdfSharpCore.Pdf.PdfPage, ByRef gfx As PdfSharpCore.Drawing.XGraphics)
         Dim myConnection As New SqlConnection
         Try
             If pdfdoc Is Nothing And pdfpage Is Nothing Then
-                mydoc = New PdfSharp.Pdf.PdfDocument
+                mydoc = New PdfSharpCore.Pdf.PdfDocument
                 mypag = mydoc.AddPage()
                 mygfx = XGraphics.FromPdfPage(mypag)
             Else

@@ -3,22 +3,22 @@ Imports GSBLL.BLReport
 Imports GSBLL.BLSetting
 Imports GSModel.Report
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp.Drawing
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Fields
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore.Drawing
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Fields
 Imports GSModel
 Imports GSModel.Login
 Imports GSBLL.DALBase
 Imports System.Drawing
-Imports MigraDoc.DocumentObjectModel.Shapes
-Imports PdfSharp.Fonts
+Imports MigraDocCore.DocumentObjectModel.Shapes
+Imports PdfSharpCore.Fonts
 Imports System.Windows.Forms
 Imports GSBLL
 Imports System.Xml.Serialization
-Imports PdfSharp
-Imports PdfSharp.Pdf
+Imports PdfSharpCore
+Imports PdfSharpCore.Pdf
 Partial Public Class StampaDaLayout
 
     ''' <summary>

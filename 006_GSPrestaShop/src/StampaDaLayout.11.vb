@@ -4,10 +4,10 @@ Imports Ionic.Zip
 Imports GSModel.FattureContext
 Imports System.Data.SqlClient
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports Sistema.alias
 Imports eCommerceModel
 Imports System.Transactions
@@ -16,7 +16,7 @@ Imports SDMX
 Imports EntityState = System.Data.Entity.EntityState
 Imports System.Web
 Imports GestionaleSemplice.Data.Models
-Imports PdfSharp.Drawing
+Imports PdfSharpCore.Drawing
 Imports SputNikLibrary
 
 
@@ -159,7 +159,7 @@ Partial Public Class StampaDaLayout
                 Dim i As Integer = 0
                 ' All payments go into one paragraph, so they wrap as running text instead of
                 ' each taking its own row.
-                Dim pp As MigraDoc.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
+                Dim pp As MigraDocCore.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
 
                 For Each drp As DataRow In dsPagamenti.Tables(0).Rows
                     i = i + 1
@@ -280,7 +280,7 @@ Partial Public Class StampaDaLayout
         Dim row As Row
 
         row = tableintestazione.AddRow()
-        Dim pp As MigraDoc.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
+        Dim pp As MigraDocCore.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
         ' The label takes the heading style through its formatted text. The rest of the
         ' paragraph uses the style set on the paragraph below.
         Dim ft As FormattedText = pp.AddFormattedText(Utility.TryParseDefault(drL("Etichetta"), "Causale Trasporto"))
@@ -387,7 +387,7 @@ Partial Public Class StampaDaLayout
         Dim row As Row
 
         row = tableintestazione.AddRow()
-        Dim pp As MigraDoc.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
+        Dim pp As MigraDocCore.DocumentObjectModel.Paragraph = row.Cells(0).AddParagraph()
         ' The label takes the heading style through its formatted text. The text after the
         ' line break follows the paragraph style.
         Dim ft As FormattedText = pp.AddFormattedText(Utility.TryParseDefault(drL("Etichetta"), "Aspetto dei beni"))

@@ -1,8 +1,8 @@
 Imports GestionaleSempliceDM
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp.Drawing
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore.Drawing
 Imports Utility
 
 

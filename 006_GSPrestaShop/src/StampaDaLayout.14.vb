@@ -1,8 +1,8 @@
 Imports GSBLL
 Imports GSPInterface
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 Imports Ionic.Zip
 
 Partial Public Class StampaDaLayout
@@ -11,8 +11,8 @@ Partial Public Class StampaDaLayout
     ''' carrier name from dr("Vettore") below it. Every call builds its own throwaway document, so
     ''' the two style names are added only once per document.
     ''' </summary>
-    Public Sub StampaVettore(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharp.Drawing.XGraphics)
-        Dim document As New MigraDoc.DocumentObjectModel.Document
+    Public Sub StampaVettore(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharpCore.Drawing.XGraphics)
+        Dim document As New MigraDocCore.DocumentObjectModel.Document
         Dim sezione As Section = document.AddSection()
         Dim rendererDDT As New DocumentRenderer(document)
         ' Position and size are read as strings with their units and handed straight to MigraDoc
@@ -112,8 +112,8 @@ Partial Public Class StampaDaLayout
     ''' the fixed-height row stays blank for the signature. The styling and placement rules match
     ''' StampaVettore.
     ''' </summary>
-    Public Sub StampaFirmaVettore(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharp.Drawing.XGraphics)
-        Dim document As New MigraDoc.DocumentObjectModel.Document
+    Public Sub StampaFirmaVettore(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharpCore.Drawing.XGraphics)
+        Dim document As New MigraDocCore.DocumentObjectModel.Document
         Dim sezione As Section = document.AddSection()
         Dim rendererDDT As New DocumentRenderer(document)
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
@@ -194,8 +194,8 @@ Partial Public Class StampaDaLayout
     ''' Draws the driver signature box. Like StampaFirmaVettore, it holds only the label, and the
     ''' fixed row height leaves space to sign.
     ''' </summary>
-    Public Sub StampaFirmaConducente(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharp.Drawing.XGraphics)
-        Dim document As New MigraDoc.DocumentObjectModel.Document
+    Public Sub StampaFirmaConducente(ByVal idtipologia As Integer, ByVal dr As DataRow, ByVal drL As DataRow, ByVal gfx As PdfSharpCore.Drawing.XGraphics)
+        Dim document As New MigraDocCore.DocumentObjectModel.Document
         Dim sezione As Section = document.AddSection()
         Dim rendererDDT As New DocumentRenderer(document)
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")

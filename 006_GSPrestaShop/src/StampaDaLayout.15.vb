@@ -1,7 +1,7 @@
-Imports PdfSharp.Drawing
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports PdfSharpCore.Drawing
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 
 Partial Public Class StampaDaLayout
 

@@ -1,9 +1,9 @@
-Imports MigraDoc
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports GSBLL
 Imports DevComponents.DotNetBar
 
@@ -231,7 +231,7 @@ Partial Public Class StampaDaLayout
 
 
   '-----Crea tabelle Moduli
-  Private Function CreaTabellaProdotti(ByVal sec As MigraDoc.DocumentObjectModel.Section, ByVal dsLayout As DataSet, ByVal doc As MigraDoc.DocumentObjectModel.Document) As Table
+  Private Function CreaTabellaProdotti(ByVal sec As MigraDocCore.DocumentObjectModel.Section, ByVal dsLayout As DataSet, ByVal doc As MigraDocCore.DocumentObjectModel.Document) As Table
     ' Select(...)(0) needs a layout row for each of IdModulo 15, 12, 13 and 14. Row 15 supplies
     ' the fallback column font, 12 the table borders, 13 the columns and 14 the header row.
     Dim drTPH As DataRow = dsLayout.Tables(0).Select("IdModulo = " & 15)(0)
@@ -246,7 +246,7 @@ Partial Public Class StampaDaLayout
     tb.LeftPadding = 4
     tb.RightPadding = 4
     Dim numColonneTot As Integer = 0
-    Dim c As MigraDoc.DocumentObjectModel.Tables.Column
+    Dim c As MigraDocCore.DocumentObjectModel.Tables.Column
     ' Columns are added in ColumnItem order. The header loop below uses the same sort so each
     ' label falls in its own column.
     For Each drCOL As DataRow In dsLayout.Tables(0).Select("IdModulo = " & 13, "ColumnItem ASC")
@@ -318,7 +318,7 @@ Partial Public Class StampaDaLayout
     Dim maxWidth As Double
     maxWidth = 0
     For i As Integer = 0 To tb.Columns.Count - 1
-      If tb.Columns(i).Width.Mm >= maxWidth Then maxWidth = tb.Columns(i).Width.Mm
+      If tb.Columns(i).Width.Millimeter >= maxWidth Then maxWidth = tb.Columns(i).Width.Millimeter
     Next
     Return maxWidth
   End Function

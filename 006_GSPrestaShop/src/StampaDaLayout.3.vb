@@ -1,18 +1,18 @@
 Imports System
 Imports System.Data
 Imports System.Data.SqlClient
-Imports MigraDoc.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Styles
 Imports System.Security.Cryptography.RSACryptoServiceProvider
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Shapes
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc
-Imports MigraDoc.RtfRendering
-Imports MigraDoc.Rendering
-Imports PdfSharp.Fonts
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Shapes
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore
+Imports MigraDocCore.RtfRendering
+Imports MigraDocCore.Rendering
+Imports PdfSharpCore.Fonts
 
 Partial Public Class StampaDaLayout
 

@@ -1,12 +1,12 @@
-Imports MigraDoc.Rendering
+Imports MigraDocCore.Rendering
 Imports System.Data.SqlClient
 Imports System.Drawing.Drawing2D
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp
-Imports PdfSharp.Fonts
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore
+Imports PdfSharpCore.Fonts
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 
 Partial Public Class StampaDaLayout
 
@@ -90,7 +90,7 @@ Partial Public Class StampaDaLayout
         table.Rows.VerticalAlignment = VerticalAlignment.Top
         ' With an exact row height, text taller than "height" is clipped rather than growing the
         ' box.
-        table.Rows.HeightRule = RowHeightRule.Exact
+        table.Rows.HeightRule = RowHeightRule.Exactly
         table.Rows.Height = h
         table.AddColumn(w)
 
@@ -184,7 +184,7 @@ Partial Public Class StampaDaLayout
         table.LeftPadding = 4
         table.RightPadding = 4
         table.Rows.VerticalAlignment = VerticalAlignment.Top
-        table.Rows.HeightRule = RowHeightRule.Exact
+        table.Rows.HeightRule = RowHeightRule.Exactly
         table.Rows.Height = h
         table.AddColumn(w)
 
@@ -268,21 +268,21 @@ Partial Public Class StampaDaLayout
 
                 Dim strProdotto As String = clearString(TryParse(drProdotto("nome"), ""))
 
-                Dim mT1 As MigraDoc.DocumentObjectModel.TextMeasurement
+                Dim mT1 As MigraDocCore.DocumentObjectModel.TextMeasurement
                 ' Text is measured with the cell layout's element font, so it must match the font
                 ' the product rows are printed with.
-                mT1 = New MigraDoc.DocumentObjectModel.TextMeasurement(styleDesc.Font)
+                mT1 = New MigraDocCore.DocumentObjectModel.TextMeasurement(PdfSharpCore.Drawing.XGraphics.CreateMeasureContext(New PdfSharpCore.Drawing.XSize(2000, 2000), PdfSharpCore.Drawing.XGraphicsUnit.Point, PdfSharpCore.Drawing.XPageDirection.Downwards), styleDesc.Font)
                 ' Split receives vbCrLf as one Char, so it splits at each carriage return only and
                 ' any line feed stays at the start of the next piece.
                 Dim arStrDescrProd() As String = strProdotto.Split(vbCrLf)
-                Dim newSize As SizeF
+                Dim newSize As PdfSharpCore.Drawing.XSize
                 Dim size As Double
                 Dim newWidth As Double = 0
                 Dim estremoInferioreSopraSoglia As Integer = 0
                 Dim estremoInferiore As Integer = 0
 
                 For Each lineaDescrizione As String In arStrDescrProd
-                    newSize = mT1.MeasureString(lineaDescrizione, MigraDoc.DocumentObjectModel.UnitType.Millimeter)
+                    newSize = mT1.MeasureString(lineaDescrizione, MigraDocCore.DocumentObjectModel.UnitType.Millimeter)
                     size = Utility.tryparseDouble(newSize.Width, 0)
                     If size > 0 Then
                         newWidth = DeterminaMaxWidth(table)

@@ -6,9 +6,9 @@ Imports GestionaleSempliceDataModels.DataModels
 Imports GSBLL
 Imports GSBLL.DataModels
 Imports GSModel
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 
 Partial Public Class StampaDaLayout
 
@@ -19,11 +19,11 @@ Partial Public Class StampaDaLayout
     ''' because every page break replaces it with the graphics of a new page, so afterwards the
     ''' caller holds the graphics of the last page.
     ''' </summary>
-    Public Sub StampaDettaglioProdotti(idtipologia As Integer, idtipofattura As Integer, pdfdoc As PdfSharp.Pdf.PdfDocument, dr As DataRow, dsLayout As DataSet, dsProdotti As DataSet, ByRef gfx As PdfSharp.Drawing.XGraphics)
+    Public Sub StampaDettaglioProdotti(idtipologia As Integer, idtipofattura As Integer, pdfdoc As PdfSharpCore.Pdf.PdfDocument, dr As DataRow, dsLayout As DataSet, dsProdotti As DataSet, ByRef gfx As PdfSharpCore.Drawing.XGraphics)
         Dim mydoc As Document = New Document()
         Dim mysezione As Section = mydoc.AddSection()
 
-        Dim xr As MigraDoc.Rendering.DocumentRenderer = New MigraDoc.Rendering.DocumentRenderer(myDoc)
+        Dim xr As MigraDocCore.Rendering.DocumentRenderer = New MigraDocCore.Rendering.DocumentRenderer(myDoc)
 
         ' Layout rows 12 (table area) and 15 (single row) must exist: indexing an empty Select
         ' result throws.
@@ -52,7 +52,7 @@ Partial Public Class StampaDaLayout
         ' Rows per page are the area height divided by the row height, rounded down, minus one.
         ' For example 150mm / 5mm = 30, so 29 rows.
         Dim maxRowxPage As Short = Math.Floor(multiply_ / multiply_ele) - 1
-        Dim myrow As MigraDoc.DocumentObjectModel.Tables.Row = Nothing
+        Dim myrow As MigraDocCore.DocumentObjectModel.Tables.Row = Nothing
         If Not dsProdotti Is Nothing AndAlso dsProdotti.Tables.Count > 0 Then
             totalRowProdotti = dsProdotti.Tables(0).Rows.Count
             ' The page count is rounded up (65 products at 29 per page gives 2 remainder 7, so 3
@@ -74,7 +74,7 @@ Partial Public Class StampaDaLayout
                     xr.RenderObject(gfx, X, Y, p_width, mytab)
                     numeroPagina += 1
                     mypag = pdfdoc.AddPage()
-                    gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+                    gfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
                     ' The logo is drawn only when the image file exists, and then layout row 1
                     ' must exist.
                     If System.IO.File.Exists(Immagine) Then
@@ -151,7 +151,7 @@ Partial Public Class StampaDaLayout
                 Dim imponibile As Double = CDbl(Utility.tryparseDecimal(p("Imponibile"), 0)) 'imponibile
 
                 ' Wrapping is measured with the font of the "nome" column.
-                Dim myStyleFontDaColonnaDb As MigraDoc.DocumentObjectModel.Style = GetFontDaColonnaDB(mydoc, dsLayout, "nome")
+                Dim myStyleFontDaColonnaDb As MigraDocCore.DocumentObjectModel.Style = GetFontDaColonnaDB(mydoc, dsLayout, "nome")
 
                 myrow = mytab.AddRow
 
@@ -179,11 +179,11 @@ Partial Public Class StampaDaLayout
                 'cerco di capire quante linee occupera' questa colonna in funzione dell'ampiezza della stessa nel testo
                 'creo un oggetto MigraDoc.DocumentObjectModel.TextMeasurement che eseguira' le misurazioni del testo utilizzando
                 'il font passatogli come parametro
-                Dim tm As MigraDoc.DocumentObjectModel.TextMeasurement = New MigraDoc.DocumentObjectModel.TextMeasurement(myStyleFontDaColonnaDb.Font)
+                Dim tm As MigraDocCore.DocumentObjectModel.TextMeasurement = New MigraDocCore.DocumentObjectModel.TextMeasurement(gfx, myStyleFontDaColonnaDb.Font)
 
                 'splitto la stringa sui ritorni a capo (e' inutile che misuri le righe senza testo)
                 Dim testoToArray() As String = testoquery.Split(vbNewLine)
-                Dim sz As SizeF
+                Dim sz As PdfSharpCore.Drawing.XSize
 
                 Dim linee_testo As Double
                 Dim mywidthcolonna As Double = 0
@@ -192,7 +192,7 @@ Partial Public Class StampaDaLayout
                 'cosi calcolo le misure anche delle pagine seguenti
                 For Each s In testoToArray
                     'misuro la linea
-                    sz = tm.MeasureString(s, MigraDoc.DocumentObjectModel.UnitType.Millimeter)
+                    sz = tm.MeasureString(s, MigraDocCore.DocumentObjectModel.UnitType.Millimeter)
                     'divido la width delel singola colonna per diviso la larghezza del testo sulla pagina
 
                     linee_testo = Utility.tryparseDouble(sz.Width, 0)
@@ -222,7 +222,7 @@ Partial Public Class StampaDaLayout
                     xr.RenderObject(gfx, X, Y, p_width, mytab)
                     numeroPagina += 1
                     mypag = pdfdoc.AddPage()
-                    gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+                    gfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
                     If System.IO.File.Exists(Immagine) Then
                         Dim myRowLayoutLogo As DataRow = dsLayout.Tables(0).Select("idModulo = " & 1)(0)
                         Dim x_L As String = Utility.TryParse(myRowLayoutLogo("PosX"), "")
@@ -420,11 +420,11 @@ Partial Public Class StampaDaLayout
             'ora posso procedere alla costruzione degli elementi impostando l'allineamento
             'prelevo il testo di allineamento
             If InStr(Utility.TryParseDefault(myRowRiferimenti("TextAlign"), ""), "Left") <> 0 Then
-                mytab.Columns(myRowAlignment).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Left
+                mytab.Columns(myRowAlignment).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Left
             ElseIf InStr(Utility.TryParseDefault(myRowRiferimenti("TextAlign"), ""), "Right") <> 0 Then
-                mytab.Columns(myRowAlignment).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Right
+                mytab.Columns(myRowAlignment).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Right
             Else
-                mytab.Columns(myRowAlignment).Format.Alignment = MigraDoc.DocumentObjectModel.ParagraphAlignment.Center
+                mytab.Columns(myRowAlignment).Format.Alignment = MigraDocCore.DocumentObjectModel.ParagraphAlignment.Center
             End If
             myRowAlignment += 1
         Next

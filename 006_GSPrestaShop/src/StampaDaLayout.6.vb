@@ -1,10 +1,10 @@
 Imports System.Data.Entity
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp
-Imports PdfSharp.Drawing
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
 Imports System.Drawing.Imaging
 Imports GestionaleSempliceDataModels
 Imports GSModel
@@ -17,7 +17,7 @@ Partial Public Class StampaDaLayout
     ''' An empty font name or size falls back to the row with IdModulo 15, which must exist because
     ''' element (0) of the Select result is read.
     ''' </summary>
-    Private Function GetFontDaColonnaDB(doc As MigraDoc.DocumentObjectModel.Document, dslayout As DataSet, colonnaDB As String) As Style
+    Private Function GetFontDaColonnaDB(doc As MigraDocCore.DocumentObjectModel.Document, dslayout As DataSet, colonnaDB As String) As Style
 
         Dim dailayoutdett As DataRow = dslayout.Tables(0).Select("IdModulo = " & 15)(0)
 
@@ -69,9 +69,9 @@ Partial Public Class StampaDaLayout
     Public Sub StampaSubIva(idtipologia As Integer, dr As DataRow, drL As DataRow, dsProdotti As DataSet,
                           gfx As XGraphics)
 
-        Dim doc = New MigraDoc.DocumentObjectModel.Document()
+        Dim doc = New MigraDocCore.DocumentObjectModel.Document()
         Dim sec = doc.AddSection()
-        Dim rend As New MigraDoc.Rendering.DocumentRenderer(doc)
+        Dim rend As New MigraDocCore.Rendering.DocumentRenderer(doc)
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
         Dim ypos As String = Utility.TryParse(drL("PosY"), "")
 
@@ -205,9 +205,9 @@ Partial Public Class StampaDaLayout
     ''' </summary>
     Public Function StampaSubImponibile(idtipologia As Integer, dr As DataRow, drL As DataRow, dsProdotti As DataSet,
                           gfx As XGraphics) As Decimal
-        Dim doc = New MigraDoc.DocumentObjectModel.Document()
+        Dim doc = New MigraDocCore.DocumentObjectModel.Document()
         Dim sec = doc.AddSection()
-        Dim rend As New MigraDoc.Rendering.DocumentRenderer(doc)
+        Dim rend As New MigraDocCore.Rendering.DocumentRenderer(doc)
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
         Dim ypos As String = Utility.TryParse(drL("PosY"), "")
 

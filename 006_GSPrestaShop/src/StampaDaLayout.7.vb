@@ -1,10 +1,10 @@
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports GSModel.Entities
 
 Partial Public Class StampaDaLayout
@@ -27,7 +27,7 @@ Partial Public Class StampaDaLayout
 
         ' Each call builds a new Document, so adding these style names never collides; the rows
         ' pick them up by name.
-        Dim intestazione As MigraDoc.DocumentObjectModel.Style = document.AddStyle("Intestazione", "Heading1")
+        Dim intestazione As MigraDocCore.DocumentObjectModel.Style = document.AddStyle("Intestazione", "Heading1")
         intestazione.Font.Name = Utility.TryParseDefault(drL.Item("LabelFontName"), "Verdana")
         intestazione.Font.Size = Utility.TryParseDefault(drL.Item("LabelFontSize"), "6mm")
         ' InStr returns a position, and any non-zero one counts as True, so "Bold" matches
@@ -51,7 +51,7 @@ Partial Public Class StampaDaLayout
             intestazione.ParagraphFormat.Alignment = ParagraphAlignment.Center
         End If
 
-        Dim descrizione As MigraDoc.DocumentObjectModel.Style = document.AddStyle("Descrizione", "Normal")
+        Dim descrizione As MigraDocCore.DocumentObjectModel.Style = document.AddStyle("Descrizione", "Normal")
         descrizione.Font.Name = Utility.TryParseDefault(drL.Item("ElementFontName"), "Verdana")
         descrizione.Font.Size = Utility.TryParseDefault(drL.Item("ElementFontSize"), "3mm")
         If InStr(Utility.TryParse(drL.Item("ElementFontStyle"), ""), "Bold") Then
@@ -204,7 +204,7 @@ Partial Public Class StampaDaLayout
         Dim stHeight As String = Utility.TryParse(drL.Item("height"), "")
         Dim stBorde As String = Utility.TryParse(drL.Item("Borders"), "")
 
-        Dim intestazione As MigraDoc.DocumentObjectModel.Style = document.AddStyle("Intestazione", "Heading1")
+        Dim intestazione As MigraDocCore.DocumentObjectModel.Style = document.AddStyle("Intestazione", "Heading1")
         intestazione.Font.Name = Utility.TryParseDefault(drL.Item("LabelFontName"), "Verdana")
         intestazione.Font.Size = Utility.TryParseDefault(drL.Item("LabelFontSize"), "6mm")
         If InStr(Utility.TryParse(drL.Item("LabelFontStyle"), ""), "Bold") Then
@@ -225,7 +225,7 @@ Partial Public Class StampaDaLayout
             intestazione.ParagraphFormat.Alignment = ParagraphAlignment.Center
         End If
 
-        Dim descrizione As MigraDoc.DocumentObjectModel.Style = document.AddStyle("Descrizione", "Normal")
+        Dim descrizione As MigraDocCore.DocumentObjectModel.Style = document.AddStyle("Descrizione", "Normal")
         descrizione.Font.Name = Utility.TryParseDefault(drL.Item("ElementFontName"), "Verdana")
         descrizione.Font.Size = Utility.TryParseDefault(drL.Item("ElementFontSize"), "3mm")
         If InStr(Utility.TryParse(drL.Item("ElementFontStyle"), ""), "Bold") Then

@@ -1,6 +1,6 @@
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 Imports GSPrestaShop.Utility
 
 Partial Public Class StampaDaLayout
@@ -9,7 +9,7 @@ Partial Public Class StampaDaLayout
     ''' Prints the taxable total from dr("TotaleImponibile") as a label row over a value row. All
     ''' placement and styling comes from the layout row drL.
     ''' </summary>
-    Sub StampaTotaleImponibile(idtipologia As Integer, dr As DataRow, drL As DataRow, TotImponibile As Decimal, gfx As PdfSharp.Drawing.XGraphics)
+    Sub StampaTotaleImponibile(idtipologia As Integer, dr As DataRow, drL As DataRow, TotImponibile As Decimal, gfx As PdfSharpCore.Drawing.XGraphics)
 
         ' Each call builds its own document, so the two style names and their settings never carry
         ' over between printed elements.
@@ -132,7 +132,7 @@ Partial Public Class StampaDaLayout
     ''' <summary>
     ''' Same layout rules as StampaTotaleImponibile, but the printed amount is dr("TotaleIva").
     ''' </summary>
-    Sub StampaTotaleImposta(idtipologia As Integer, dr As DataRow, drL As DataRow, TotImposta As Decimal, gfx As PdfSharp.Drawing.XGraphics)
+    Sub StampaTotaleImposta(idtipologia As Integer, dr As DataRow, drL As DataRow, TotImposta As Decimal, gfx As PdfSharpCore.Drawing.XGraphics)
 
         Dim document As New Document
         Dim section As Section = document.AddSection

@@ -1,12 +1,12 @@
 Imports System.Drawing.Printing
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
-Imports PdfSharp.Fonts
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
+Imports PdfSharpCore.Fonts
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 
 Partial Public Class StampaDaLayout
 

@@ -1,8 +1,8 @@
 Imports System.IO
-Imports PdfSharp.Pdf
-Imports PdfSharp.Drawing
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
+Imports PdfSharpCore.Pdf
+Imports PdfSharpCore.Drawing
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
 
 Partial Public Class StampaDaLayout
 
@@ -33,7 +33,7 @@ Partial Public Class StampaDaLayout
         Dim section As Section = document.AddSection()
         Dim renderer As DocumentRenderer = New DocumentRenderer(document)
         Dim paragrafo As Paragraph = section.AddParagraph()
-        Dim img As Shapes.Image = paragrafo.AddImage(immagine)
+        Dim img As Shapes.Image = paragrafo.AddImage(ImmaginePdf.DaFile(immagine))
         ' The bitmap is opened only to read its pixel size, and it is disposed after rendering.
         Dim b As New Bitmap(immagine)
         ' The pixel ratio picks the sizing side. A wide image gets only a width, and the locked
@@ -72,8 +72,8 @@ Partial Public Class StampaDaLayout
         Dim height As String = TryParse(drL("height"), "")
         Dim Percorso As String = ClsCurrent.CurrentPathAzienda & TryParse(drL("Etichetta"), "")
         ' If the file is missing, nothing is drawn and no error is raised.
-        If IO.File.Exists(Percorso) = True Then
-            Dim img As Shapes.Image = paragrafo.AddImage(Percorso)
+        If System.IO.File.Exists(Percorso) = True Then
+            Dim img As Shapes.Image = paragrafo.AddImage(ImmaginePdf.DaFile(Percorso))
             Dim b As New Bitmap(Percorso)
             Dim prop As Double = b.Width / b.Height
             ' The Borders column doubles as a flag here. PROPORZIONINO, in any case, stretches the

@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
-Imports PdfSharp.Pdf
-Imports PdfSharp.Drawing
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel
+Imports PdfSharpCore.Pdf
+Imports PdfSharpCore.Drawing
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel
 Imports System.IO
 Imports GestionaleSempliceDataModels
 
@@ -31,7 +31,6 @@ Public Class StampaDocumentiDaLayout
     Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
 
     Const unicode As Boolean = False
-    Const embedding As PdfFontEmbedding = PdfFontEmbedding.Default
 
     Private mydoc As PdfDocument
     Private mypag As PdfPage

@@ -1,8 +1,8 @@
 Imports System.IO
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports GestionaleSempliceDataModels
 Imports System.Data.SqlClient
 Imports Quartz
@@ -21,10 +21,9 @@ Public Class StampaFattura
     Private XNFatt As Double = 30
     Private immagine As String = ClsCurrent.CurrentPathAzienda
     Private Const unicode As Boolean = False
-    Private Const embedding As PdfSharp.Pdf.PdfFontEmbedding = PdfSharp.Pdf.PdfFontEmbedding.Default
-    Private mydoc As PdfSharp.Pdf.PdfDocument
-    Private mypag As PdfSharp.Pdf.PdfPage
-    Private mygfx As PdfSharp.Drawing.XGraphics
+    Private mydoc As PdfSharpCore.Pdf.PdfDocument
+    Private mypag As PdfSharpCore.Pdf.PdfPage
+    Private mygfx As PdfSharpCore.Drawing.XGraphics
 
     Private XIndirizzo As Double = 320
     Private XmargineS As Double = 30
@@ -44,8 +43,8 @@ Public Class StampaFattura
     ''' and opens it. Otherwise it draws on the caller's page and leaves saving to the caller.
     ''' </summary>
     Public Sub StampaDocumento(ByVal IdOrdine As Integer, ByVal IdTipologia As Integer,
-                               ByVal fileSalv As String, ByRef pdfdoc As PdfSharp.Pdf.PdfDocument,
-                               ByRef pdfpage As PdfSharp.Pdf.PdfPage, ByRef gfx As PdfSharp.Drawing.XGraphics)
+                               ByVal fileSalv As String, ByRef pdfdoc As PdfSharpCore.Pdf.PdfDocument,
+                               ByRef pdfpage As PdfSharpCore.Pdf.PdfPage, ByRef gfx As PdfSharpCore.Drawing.XGraphics)
 
 
         Dim connection As New SqlClient.SqlConnection
@@ -55,9 +54,9 @@ Public Class StampaFattura
             ' Both must be Nothing for a new document. If only one is Nothing, the caller's three
             ' objects are used as they are, including gfx.
             If pdfdoc Is Nothing And pdfpage Is Nothing Then
-                mydoc = New PdfSharp.Pdf.PdfDocument
+                mydoc = New PdfSharpCore.Pdf.PdfDocument
                 mypag = mydoc.AddPage()
-                mygfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+                mygfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
             Else
                 mydoc = pdfdoc
                 mypag = pdfpage
@@ -147,7 +146,7 @@ Public Class StampaFattura
 
 
                 Dim Ds As New Stampa
-                If IO.File.Exists(immagine) Then
+                If System.IO.File.Exists(immagine) Then
                     ' The logo width moves the seller header to the right. If the logo file is
                     ' missing, wlogo keeps its previous value, which is 0 on a new instance.
                     wlogo = Ds.StampaLogoCedente(mygfx, XmargineS, Yrow)

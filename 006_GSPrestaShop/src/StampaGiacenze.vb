@@ -1,8 +1,8 @@
-Imports MigraDoc
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Tables
 
 Imports GestionaleSempliceDataModels
 
@@ -12,9 +12,9 @@ Imports GestionaleSempliceDataModels
 ''' </summary>
 Public Class StampaGiacenze
 
-    Private mydoc As PdfSharp.Pdf.PdfDocument
-    Private mypag As PdfSharp.Pdf.PdfPage
-    Private mygfx As PdfSharp.Drawing.XGraphics
+    Private mydoc As PdfSharpCore.Pdf.PdfDocument
+    Private mypag As PdfSharpCore.Pdf.PdfPage
+    Private mygfx As PdfSharpCore.Drawing.XGraphics
 
     Private numeroPagina As Integer = 1
     Private PagineTot As Integer = 2
@@ -66,9 +66,9 @@ Public Class StampaGiacenze
                     PagineTot = PagineTot + 1
                 End If
 
-                mydoc = New PdfSharp.Pdf.PdfDocument
+                mydoc = New PdfSharpCore.Pdf.PdfDocument
                 mypag = mydoc.AddPage()
-                mygfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+                mygfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
 
                 ' One MigraDoc section collects every title, table and footer. Each object is
                 ' drawn separately at fixed coordinates with RenderObject, so MigraDoc's own
@@ -106,7 +106,7 @@ Public Class StampaGiacenze
                         printFooter(mygfx, Sec, objRenderer)
 
                         mypag = mydoc.AddPage()
-                        mygfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+                        mygfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
 
                         paragr = Sec.AddParagraph
                         paragr.Format.Alignment = ParagraphAlignment.Left
@@ -143,8 +143,8 @@ Public Class StampaGiacenze
 
                 ' The file name is appended directly to pathassoluto, so the path must end with a
                 ' separator.
-                If (IO.Directory.Exists(pathassoluto)) = False Then
-                    IO.Directory.CreateDirectory(pathassoluto)
+                If (System.IO.Directory.Exists(pathassoluto)) = False Then
+                    System.IO.Directory.CreateDirectory(pathassoluto)
                 End If
 
 
@@ -180,10 +180,10 @@ Public Class StampaGiacenze
         Tabella.LeftPadding = 4
         Tabella.RightPadding = 4
 
-        Tabella.Rows.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Center
+        Tabella.Rows.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Center
 
 
-        Tabella.Rows.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.Exactly
+        Tabella.Rows.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.Exactly
 
         Tabella.Rows.Height = 20
 
@@ -219,7 +219,7 @@ Public Class StampaGiacenze
     ''' Draws "Pagina n" Yrow+10 points above the bottom edge, then increments the counter. Call it
     ''' once per page, in page order.
     ''' </summary>
-    Private Sub printFooter(ByVal mygfx As PdfSharp.Drawing.XGraphics, ByVal sec As Section,
+    Private Sub printFooter(ByVal mygfx As PdfSharpCore.Drawing.XGraphics, ByVal sec As Section,
                             render As DocumentRenderer)
 
         Dim pFooter As Paragraph = sec.AddParagraph()

@@ -1,11 +1,11 @@
 Imports System.Data.SqlClient
 Imports System.IO
 Imports GestionaleSempliceDataModels
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 
 ''' <summary>
 ''' Draws one credit note onto a single PDF page. Unlike the order and quote prints, it reads no
@@ -29,7 +29,7 @@ Public Class StampaNotaCredito
     ''' The path is read once, when the instance is built. The logo is drawn only if a file exists
     ''' at this path.
     ''' </summary>
-    Dim immagine As String = CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathAzienda
     Dim XIndirizzo As Double = 320
 
     Dim XmargineS As Double = 30
@@ -43,7 +43,6 @@ Public Class StampaNotaCredito
 
 
     Const unicode As Boolean = False
-    Const embedding As PdfFontEmbedding = PdfFontEmbedding.Default
 
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage
@@ -54,7 +53,7 @@ Public Class StampaNotaCredito
     ''' Pass pdfdoc and pdfpage both as Nothing to get a standalone file at fileSalv. Otherwise the
     ''' caller owns saving.
     ''' </summary>
-    Public Sub StampaDocumento(IdOrdine As Integer, IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharp.Pdf.PdfDocument, ByRef pdfpage As PdfSharp.Pdf.PdfPage, ByRef gfx As PdfSharp.Drawing.XGraphics)
+    Public Sub StampaDocumento(IdOrdine As Integer, IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharpCore.Pdf.PdfDocument, ByRef pdfpage As PdfSharpCore.Pdf.PdfPage, ByRef gfx As PdfSharpCore.Drawing.XGraphics)
 
 
         Dim Cn As New SqlConnection
@@ -64,7 +63,7 @@ Public Class StampaNotaCredito
 
             If pdfdoc Is Nothing And pdfpage Is Nothing Then
 
-                mydoc = New PdfSharp.Pdf.PdfDocument
+                mydoc = New PdfSharpCore.Pdf.PdfDocument
                 mypag = mydoc.AddPage()
                 mygfx = XGraphics.FromPdfPage(mypag)
 

@@ -1,11 +1,11 @@
 Imports System.Data.SqlClient
 Imports System.IO
 Imports GestionaleSempliceDataModels
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 
 ''' <summary>
 ''' Draws one quote onto a single PDF page, either into a new document that it saves and opens, or
@@ -28,7 +28,7 @@ Public Class StampaPreventivo
     ''' The path is read once, when the instance is built. The logo is drawn only if a file exists
     ''' at this path.
     ''' </summary>
-    Dim immagine As String = CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathAzienda
     Dim XIndirizzo As Double = 320
 
     Dim XmargineS As Double = 30
@@ -42,7 +42,6 @@ Public Class StampaPreventivo
 
 
     Const unicode As Boolean = False
-    Const embedding As PdfFontEmbedding = PdfFontEmbedding.Default
 
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage
@@ -53,7 +52,7 @@ Public Class StampaPreventivo
     ''' Pass pdfdoc and pdfpage both as Nothing to get a standalone file at fileSalv. Otherwise
     ''' drawing goes onto the supplied page and the caller saves it.
     ''' </summary>
-    Public Sub StampaDocumento(IdOrdine As Integer, IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharp.Pdf.PdfDocument, ByRef pdfpage As PdfSharp.Pdf.PdfPage, ByRef gfx As PdfSharp.Drawing.XGraphics)
+    Public Sub StampaDocumento(IdOrdine As Integer, IdTipologia As Integer, fileSalv As String, ByRef pdfdoc As PdfSharpCore.Pdf.PdfDocument, ByRef pdfpage As PdfSharpCore.Pdf.PdfPage, ByRef gfx As PdfSharpCore.Drawing.XGraphics)
 
 
         Dim Cn As New SqlConnection
@@ -63,7 +62,7 @@ Public Class StampaPreventivo
 
             If pdfdoc Is Nothing And pdfpage Is Nothing Then
 
-                mydoc = New PdfSharp.Pdf.PdfDocument
+                mydoc = New PdfSharpCore.Pdf.PdfDocument
                 mypag = mydoc.AddPage()
                 mygfx = XGraphics.FromPdfPage(mypag)
 

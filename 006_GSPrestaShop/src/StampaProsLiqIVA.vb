@@ -1,13 +1,13 @@
 Imports GSPrestaShop.Utility
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports PdfSharpCore
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports System.IO
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Styles
-Imports MigraDoc.DocumentObjectModel.Tables
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Styles
+Imports MigraDocCore.DocumentObjectModel.Tables
+Imports MigraDocCore.Rendering
 
 Imports DevComponents.DotNetBar
 Imports System.Drawing.Printing
@@ -52,7 +52,7 @@ Public Class StampaProsLiqIVA
         mypag = mydoc.AddPage()
 
         ' Get an XGraphics object for drawing
-        mygfx = PdfSharp.Drawing.XGraphics.FromPdfPage(mypag)
+        mygfx = PdfSharpCore.Drawing.XGraphics.FromPdfPage(mypag)
 
         Dim doc As Document = New Document
         Dim sec As Section = doc.AddSection()
@@ -68,7 +68,7 @@ Public Class StampaProsLiqIVA
         ' added to the section is laid out before it is drawn.
         render.PrepareDocument()
         render.RenderObject(mygfx, XmargineS, Yrow, mygfx.PageSize.Width - XmargineS - XmargineD, paragraph)
-        Dim st As New SupportUtility.Stampa
+        Dim st As New Stampa
 
         If System.IO.File.Exists(immagine) Then
             wlogo = st.StampaLogoCedente(mygfx, XmargineS, Yrow + 30)

@@ -1,9 +1,9 @@
-Imports PdfSharp.Pdf
-Imports PdfSharp.Drawing
-Imports PdfSharp
-Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports PdfSharpCore.Pdf
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore
+Imports MigraDocCore.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports System.Data.SqlClient
 Imports System.IO
 Imports System.IO.Directory
@@ -131,7 +131,7 @@ Public Class StampaRegIvaAcq
             Dim doc As Document = New Document()
             Dim sec As Section = doc.AddSection()
 
-            Dim renderer As MigraDoc.Rendering.DocumentRenderer = New MigraDoc.Rendering.DocumentRenderer(doc)
+            Dim renderer As MigraDocCore.Rendering.DocumentRenderer = New MigraDocCore.Rendering.DocumentRenderer(doc)
 
             Dim diffe As Decimal = 0.1D
             Dim ts As String = ""
@@ -157,7 +157,7 @@ Public Class StampaRegIvaAcq
 
             'stampa intestazione tabella
 
-            Dim table As MigraDoc.DocumentObjectModel.Tables.Table = CreaTabella(sec)
+            Dim table As MigraDocCore.DocumentObjectModel.Tables.Table = CreaTabella(sec)
 
 
             'stampa colonne della tabella lettura/scrittura
@@ -322,21 +322,21 @@ Public Class StampaRegIvaAcq
         End Try
     End Sub
 
-    Private Function CreaTabella(ByVal sec As Section) As MigraDoc.DocumentObjectModel.Tables.Table
+    Private Function CreaTabella(ByVal sec As Section) As MigraDocCore.DocumentObjectModel.Tables.Table
         Dim inizio As Integer = 8
-        Dim table As MigraDoc.DocumentObjectModel.Tables.Table = sec.AddTable()
+        Dim table As MigraDocCore.DocumentObjectModel.Tables.Table = sec.AddTable()
         table.Borders.Visible = False
-        table.BottomPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(2)
-        table.TopPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(2)
-        table.LeftPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(4)
-        table.RightPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(4)
+        table.BottomPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(2)
+        table.TopPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(2)
+        table.LeftPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(4)
+        table.RightPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(4)
 
 
-        table.Rows.HeightRule = MigraDoc.DocumentObjectModel.Tables.RowHeightRule.Exactly
+        table.Rows.HeightRule = MigraDocCore.DocumentObjectModel.Tables.RowHeightRule.Exactly
         ' 60 points for the invoice row; together with the 15-point totals row this gives the 75
         ' used for paging.
         table.Rows.Height = hsezreg - hsezsubreg
-        table.Rows.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Top
+        table.Rows.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Top
 
         'definizione delle colonne
         table.AddColumn(Wprot)
@@ -374,18 +374,18 @@ Public Class StampaRegIvaAcq
 
         Return (table)
     End Function
-    Private Function CreaTabellaRiepilogo(ByVal sec As Section) As MigraDoc.DocumentObjectModel.Tables.Table
+    Private Function CreaTabellaRiepilogo(ByVal sec As Section) As MigraDocCore.DocumentObjectModel.Tables.Table
         Dim inizio As Integer = 8
-        Dim table As MigraDoc.DocumentObjectModel.Tables.Table = sec.AddTable()
+        Dim table As MigraDocCore.DocumentObjectModel.Tables.Table = sec.AddTable()
 
         table.Borders.Visible = False
-        table.BottomPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(2)
-        table.TopPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(2)
-        table.LeftPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(4)
-        table.RightPadding = MigraDoc.DocumentObjectModel.Unit.FromPoint(4)
+        table.BottomPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(2)
+        table.TopPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(2)
+        table.LeftPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(4)
+        table.RightPadding = MigraDocCore.DocumentObjectModel.Unit.FromPoint(4)
 
 
-        table.Rows.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Center
+        table.Rows.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Center
 
         'definizione delle colonne
         Dim wcol As Double = (mygfx.PageSize.Width - XmargineS - XmargineD) / 3
@@ -426,7 +426,7 @@ Public Class StampaRegIvaAcq
 
 
 
-    Private Sub printfooter(ByVal anno As String, ByVal mygfx As XGraphics, ByVal sec As Section, ByVal render As MigraDoc.Rendering.DocumentRenderer)
+    Private Sub printfooter(ByVal anno As String, ByVal mygfx As XGraphics, ByVal sec As Section, ByVal render As MigraDocCore.Rendering.DocumentRenderer)
         Dim p As Paragraph
         p = sec.AddParagraph
         ' The page number comes from numeroPagina and advances after each footer.

@@ -4,15 +4,15 @@ Imports System.Drawing.Printing
 Imports System.Data.SqlClient
 Imports BN.B2B.Library.InvoicingBaseTypes
 
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports System.IO
 
 Imports SD = GestionaleSempliceDataModels
-Imports PdfSharp
-Imports PdfSharp.Fonts
-Imports PdfSharp.Pdf
-Imports PdfSharp.Drawing
+Imports PdfSharpCore
+Imports PdfSharpCore.Fonts
+Imports PdfSharpCore.Pdf
+Imports PdfSharpCore.Drawing
 
 
 ''' <summary>
@@ -132,7 +132,7 @@ Public Class StampaRegIvaVendite
 
             Dim mydocument As New Document()
             Dim section As Section = mydocument.AddSection()
-            Dim render As MigraDoc.Rendering.DocumentRenderer = New MigraDoc.Rendering.DocumentRenderer(mydocument)
+            Dim render As MigraDocCore.Rendering.DocumentRenderer = New MigraDocCore.Rendering.DocumentRenderer(mydocument)
             Dim toll As Decimal = 0.1
             Dim currenttotalisconto As String = ""
 
@@ -407,8 +407,8 @@ Public Class StampaRegIvaVendite
         Return tab
     End Function
 
-    Private Sub printfooter(ByVal anno As String, ByVal mygfx As XGraphics, ByVal sec As MigraDoc.DocumentObjectModel.Section, ByVal render As MigraDoc.Rendering.DocumentRenderer)
-        Dim para1 As MigraDoc.DocumentObjectModel.Paragraph
+    Private Sub printfooter(ByVal anno As String, ByVal mygfx As XGraphics, ByVal sec As MigraDocCore.DocumentObjectModel.Section, ByVal render As MigraDocCore.Rendering.DocumentRenderer)
+        Dim para1 As MigraDocCore.DocumentObjectModel.Paragraph
         para1 = sec.AddParagraph
         para1.AddText("Pag. " & anno & "/" & numeroPagina)
         render.PrepareDocument()

@@ -1,12 +1,12 @@
 Imports System.IO
 Imports System.Data.SqlClient
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
+Imports PdfSharpCore.Drawing
+Imports PdfSharpCore.Pdf
 Imports GestionaleSempliceDataModels
 
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel.Tables
 ''' <summary>
 ''' Draws each page with PdfSharp graphics and places MigraDoc paragraphs and tables on it at fixed
 ''' coordinates. Pages are split by counting rows, not by MigraDoc's own page flow.
@@ -20,8 +20,8 @@ Public Class StampaRegistriSpese
     Dim totaleAnticipazioni As Decimal = 0
     Dim totaleIva As Decimal = 0
     Dim XNFatt As Double = 30
-    Dim pathassoluto As String = CurrentPathFilePdf
-    Dim immagine As String = CurrentPathAzienda
+    Dim pathassoluto As String = ClsCurrent.CurrentPathFilePdf
+    Dim immagine As String = ClsCurrent.CurrentPathAzienda
 
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage
@@ -384,7 +384,7 @@ Public Class StampaRegistriSpese
         ' (75 - 15). That keeps the per-invoice height equal to hsezreg, which the page capacity
         ' is based on.
         tab.Rows.Height = hsezreg - hsezsubreg
-        tab.Rows.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Top
+        tab.Rows.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Top
         tab.AddColumn(Wprot) 'protocollo
         tab.Columns(0).Format.Alignment = ParagraphAlignment.Left
         tab.AddColumn(Wdoc) 'documento
@@ -428,7 +428,7 @@ Public Class StampaRegistriSpese
         tab.RightPadding = 4
         ' No height rule is set here, so row heights follow their content, while the page capacity
         ' assumes 15 points per row.
-        tab.Rows.VerticalAlignment = MigraDoc.DocumentObjectModel.Tables.VerticalAlignment.Top
+        tab.Rows.VerticalAlignment = MigraDocCore.DocumentObjectModel.Tables.VerticalAlignment.Top
         ' Column widths 150 + 300 + 70 = 520, the same total as the per-invoice table.
         tab.AddColumn(Wcont) 'contropartita
         tab.Columns(0).Format.Alignment = ParagraphAlignment.Left

@@ -50,7 +50,54 @@ namespace PlugingImportPrestaShop
             /// </summary>
             UpdateStatoOrdine=33,
             MessaggiOrdini = 35,
-            SegnacomeimportatoMessaggioOrdine=36
+            SegnacomeimportatoMessaggioOrdine=36,
+            /// <summary>
+            /// The names Sincronizza uses for the same lists; each has the number of the list above.
+            /// ToString of such a number may give either name; the "limit_" keys only need it to be
+            /// the same each time.
+            /// </summary>
+            eWPS_category = Category,
+            eWPS_product = Product,
+            eWPS_attribute_group = Attribute_group,
+            eWPS_attribute_group_lang = Attribute_group_lang,
+            eWPS_attribute_group_shop = Attribute_group_shop,
+            eWPS_attribute = Attribute,
+            eWPS_attribute_lang = Attribute_lang,
+            eWPS_attribute_shop = Attribute_shop,
+            eWPS_product_lang = Product_lang,
+            eWPS_product_attribute = Product_attribute,
+            eWPS_product_attribute_combination = Product_attribute_combination,
+            eWPS_category_group = Category_group,
+            eWPS_shop = Shop,
+            eWPS_category_lang = Category_lang,
+            eWPS_category_product = Category_product,
+            eWPS_category_shop = Category_shop,
+            eBas_Lang = Lingue,
+            eWPS_manufacturer = Produttori,
+            eWPS_stock_available = Stock_available,
+            eSincronizzaMovimentoMAgazzino = Sincronizzamovimento,
+            eOccorreinEcounter = Getcount,
+            eVersione = GetVersione,
+            eEstraiMessaggiOrdine = MessaggiOrdini,
+            eAggiornaMessaggioOrdine = SegnacomeimportatoMessaggioOrdine
+        }
+
+        /// <summary>
+        /// Action types of the e-mail template rows made for a new language (Bas_TipoAzioni ids,
+        /// as SrvBasEmailTemplate.Add makes them).
+        /// </summary>
+        public enum TipoAzione : byte
+        {
+            eVendita = 2,
+            eQuotazioneVendita = 3
+        }
+
+        /// <summary>
+        /// Document type of web orders (Bas_TipologiaDocumento id 7, Ordine).
+        /// </summary>
+        public enum TipoDocumento : byte
+        {
+            eOrdineWeb = 7
         }
     }
 }

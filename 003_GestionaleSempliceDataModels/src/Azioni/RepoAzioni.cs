@@ -1,4 +1,3 @@
-using GestionaleSempliceDataModels.Models;
 using GSModel.Azioni;
 using System;
 using System.Collections.Generic;

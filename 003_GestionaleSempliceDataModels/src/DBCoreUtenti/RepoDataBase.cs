@@ -1,4 +1,3 @@
-using GestionaleSempliceDataModels.Models;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -8,7 +8,6 @@ using SupportUtility;
 using GSModel.Clienti;
 using GestionaleSempliceDataModels.Service.DBCoreUtenti;
 using GestionaleSempliceDataModels.DBCoreUtenti;
-using SupportUtility.Logging;
 
 namespace GSBLL.Clienti
 {

@@ -13,7 +13,8 @@ namespace GSBLL.Ordini
     {
         public List<KeyPairValues<short>> getListaPerDropDown(short idLang, byte FlgVisualizza)
         {
-            return _service.GetAll().Where(f => f.Id_Lang == idLang)
+            // FlgVisualizza 1 keeps only the states marked to show on orders; 0 lists them all.
+            return _service.GetAll().Where(f => f.Id_Lang == idLang && (FlgVisualizza == 0 || f.Bas_StatoOrdineImport.Flg_VissuOrdini))
                 .AsEnumerable().Select(s => new KeyPairValues<short>() { Key = s.IdStOrdineImport, Value = s.DesStOrdineImport })
                 .OrderBy(o => o.Value).ToList();
         }

@@ -36,16 +36,17 @@ namespace GSBLL.TabelleDiBase
             //primi dati ordine
             var o = _ordine.Get(idOrder);
             //lista prodotti con cui interfacciare
-            ICollection<DTOProdottoOrdine> prodottiOrdinati = _prdord.FindAll(f=>f.idOrdine == idOrder);
-            // Type 3 lines are shipping and type 0 lines are products. Carrier is the first
-            // shipping line's name, or null if there is none.
+            ICollection<DTOProdottoOrdine> prodottiOrdinati = _prdord.FindAll(f=>f.idOrdine == idOrder && f.idProdotto != null);
+            // Lines without a product are left out. Type 3 lines are shipping and type 0 lines are
+            // products. Carrier is the first shipping line's name, or null if there is none.
             var web = new WebUpdateOrder(){ 
                 //valore preliminari sulla testata
                 IdOrder = o.WPS_IdOrdine.TryParse(0),
                 IdStatus = o.IdStOrdineImport.TryParse(short.Parse("0")),
                 TotalPaid = o.totale.TryParseDecimal(0),
                 Carrier = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).FirstOrDefault()?.nome,
-                TotalProducts = prodottiOrdinati.Where(f=>f.IdTipoProdotto==0).Sum(s=>s.Lordo).TryParseDecimal(0),
+                TotalProducts = prodottiOrdinati.Where(f=>f.IdTipoProdotto==0).Sum(s=>s.Imponibile).TryParseDecimal(0),
+                TotalShippingTaxExl = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).Sum(s => s.Imponibile).TryParseDecimal(0),
                 TotalShippingTaxInc = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).Sum(s => s.Lordo).TryParseDecimal(0),
             };
 

@@ -27,9 +27,9 @@ namespace GSBLL.Utenti
         }
         public DTOUtente ValidateUser(DTOUtente ute)
         {
-            DTOUtente t = FindAll(f => f.Utente == ute.Utente && f.Password == ute.Password && f.FlgAttivo == 1).FirstOrDefault();
-            ute.IsValid = t != null;
-            return ute;
+            DTOUtente t = FindAll(f => f.Utente == ute.Utente && f.Password == ute.Password && f.FlgAttivo == 1).FirstOrDefault() ?? ute;
+            t.IsValid = t != ute;
+            return t;
         }
     }
 }

@@ -17,10 +17,10 @@ Namespace Scheduler
 
         Public Sub New()
             schedFact = New StdSchedulerFactory()
-            sched = schedFact.GetScheduler()
+            sched = schedFact.GetScheduler().Result
         End Sub
 
-        Public Sub Execute(context As IJobExecutionContext) Implements IJob.Execute
+        Public Async Function Execute(context As IJobExecutionContext) As Task Implements IJob.Execute
             Try
 
                 'Evito che 2 job concorrenti  interferiscano fra loro
@@ -59,7 +59,7 @@ Namespace Scheduler
                 Call sched.ResumeJob(New JobKey("qrzemailjob"))
             End Try
 
-        End Sub
+        End Function
 
     End Class
 End Namespace

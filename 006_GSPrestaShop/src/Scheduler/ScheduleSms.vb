@@ -16,10 +16,10 @@ Namespace Scheduler
 
         Public Sub New()
             schedFact = New StdSchedulerFactory()
-            sched = schedFact.GetScheduler()
+            sched = schedFact.GetScheduler().Result
         End Sub
 
-        Public Sub Execute(context As IJobExecutionContext) Implements IJob.Execute
+        Public Async Function Execute(context As IJobExecutionContext) As Task Implements IJob.Execute
             Try
 
                 ' The setting is read once per run, before the pause, and the same value is copied
@@ -65,7 +65,7 @@ Namespace Scheduler
                 Call sched.ResumeJob(New JobKey("qrzsmsjob"))
             End Try
 
-        End Sub
+        End Function
 
     End Class
 End Namespace

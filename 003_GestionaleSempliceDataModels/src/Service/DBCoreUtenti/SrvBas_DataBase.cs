@@ -7,10 +7,9 @@ using System.Data.Entity;
 namespace GestionaleSempliceDataModels.Service.DBCoreUtenti
 {
     /// <summary>
-    /// Service for Bas_DataBase, which is built on BaseServiceGS and so uses the GSDataModel
-    /// context.
+    /// Service for Bas_DataBase, which lives in the DBCoreUtenti master database.
     /// </summary>
-    public class SrvBas_DataBase : BaseServiceGS<Bas_DataBase>
+    public class SrvBas_DataBase : BaseServiceCoreUtenti<Bas_DataBase>
     {
     }
 }

@@ -1,5 +1,6 @@
 using GSModel.DBCoreUtenti.Database;
 using Newtonsoft.Json;
+using System;
 using System.IO;
 using System.Text;
 
@@ -12,12 +13,12 @@ namespace GestionaleSempliceDataModels.Service.DBCoreUtenti
     {
 
         /// <summary>
-        /// The path depends on the current working directory, not on the program's folder. The
-        /// Settings folder must already exist, or the write throws.
+        /// The file sits in the program's folder (Settings/db.set). The Settings folder must
+        /// already exist, or the write throws.
         /// </summary>
         public void SalvaDatiConnessioneMaster(DTOBas_DataBase db)
         {
-            File.WriteAllText(Path.Combine(Directory.GetCurrentDirectory(), "Settings", "db.set"), JsonConvert.SerializeObject(db, Formatting.Indented));
+            File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings", "db.set"), JsonConvert.SerializeObject(db, Formatting.Indented));
         }
 
         /// <summary>
@@ -25,7 +26,7 @@ namespace GestionaleSempliceDataModels.Service.DBCoreUtenti
         /// </summary>
         public DTOBas_DataBase LeggiDatiConnessioneMaster()
         {
-            return  JsonConvert.DeserializeObject<DTOBas_DataBase>(File.ReadAllText(Path.Combine(Directory.GetCurrentDirectory(), "Settings", "db.set"), Encoding.UTF8));
+            return  JsonConvert.DeserializeObject<DTOBas_DataBase>(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings", "db.set"), Encoding.UTF8));
         }
     }
 }

@@ -1,0 +1,21 @@
+namespace GestionaleSempliceDataModels
+{
+    using System;
+    using System.ComponentModel.DataAnnotations;
+    using System.ComponentModel.DataAnnotations.Schema;
+    
+    [Table("WPS_attribute_group_shop")]
+    public class WPS_attribute_group_shop
+    {
+        [Key]
+        [DatabaseGenerated(DatabaseGeneratedOption.None)]
+        [Column(Order = 0)]
+        public int id_attribute_group { get; set; }
+        [Key]
+        [DatabaseGenerated(DatabaseGeneratedOption.None)]
+        [Column(Order = 1)]
+        public byte id_shop { get; set; }
+        public int WPS_id_attribute_group { get; set; }
+        public int WPS_id_shop { get; set; }
+    }
+}

@@ -1,0 +1,122 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.NuovoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AttivaProdottoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FornitoreToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClienteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProdottoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FatturaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PreventivoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OrdineClienteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MenuStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NuovoToolStripMenuItem, Me.GestioneToolStripMenuItem, Me.AttivaProdottoToolStripMenuItem})
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(1024, 24)
+        Me.MenuStrip1.TabIndex = 0
+        '
+        'NuovoToolStripMenuItem
+        '
+        Me.NuovoToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FornitoreToolStripMenuItem, Me.ClienteToolStripMenuItem, Me.ProdottoToolStripMenuItem, Me.FatturaToolStripMenuItem, Me.PreventivoToolStripMenuItem, Me.OrdineClienteToolStripMenuItem})
+        Me.NuovoToolStripMenuItem.Name = "NuovoToolStripMenuItem"
+        Me.NuovoToolStripMenuItem.Text = "Nuovo"
+        '
+        'AttivaProdottoToolStripMenuItem
+        '
+        Me.AttivaProdottoToolStripMenuItem.Name = "AttivaProdottoToolStripMenuItem"
+        Me.AttivaProdottoToolStripMenuItem.Text = "Attiva prodotto"
+        '
+        'FornitoreToolStripMenuItem
+        '
+        Me.FornitoreToolStripMenuItem.Name = "FornitoreToolStripMenuItem"
+        Me.FornitoreToolStripMenuItem.Text = "Fornitore"
+        Me.FornitoreToolStripMenuItem.Visible = False
+        '
+        'ClienteToolStripMenuItem
+        '
+        Me.ClienteToolStripMenuItem.Name = "ClienteToolStripMenuItem"
+        Me.ClienteToolStripMenuItem.Text = "Cliente"
+        Me.ClienteToolStripMenuItem.Visible = False
+        '
+        'ProdottoToolStripMenuItem
+        '
+        Me.ProdottoToolStripMenuItem.Name = "ProdottoToolStripMenuItem"
+        Me.ProdottoToolStripMenuItem.Text = "Prodotto"
+        Me.ProdottoToolStripMenuItem.Visible = False
+        '
+        'FatturaToolStripMenuItem
+        '
+        Me.FatturaToolStripMenuItem.Name = "FatturaToolStripMenuItem"
+        Me.FatturaToolStripMenuItem.Text = "Fattura"
+        Me.FatturaToolStripMenuItem.Visible = False
+        '
+        'PreventivoToolStripMenuItem
+        '
+        Me.PreventivoToolStripMenuItem.Name = "PreventivoToolStripMenuItem"
+        Me.PreventivoToolStripMenuItem.Text = "Preventivo"
+        Me.PreventivoToolStripMenuItem.Visible = False
+        '
+        'OrdineClienteToolStripMenuItem
+        '
+        Me.OrdineClienteToolStripMenuItem.Name = "OrdineClienteToolStripMenuItem"
+        Me.OrdineClienteToolStripMenuItem.Text = "Ordine cliente"
+        Me.OrdineClienteToolStripMenuItem.Visible = False
+        '
+        'GestioneToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
+        Me.GestioneToolStripMenuItem.Text = "Gestione"
+        '
+        'Main
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1024, 700)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.IsMdiContainer = True
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "Main"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents NuovoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AttivaProdottoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FornitoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClienteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProdottoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FatturaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreventivoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrdineClienteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GestioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

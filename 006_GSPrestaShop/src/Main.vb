@@ -1,0 +1,20 @@
+''' <summary>
+''' The MDI parent the program opens after the company is chosen. "Nuovo" holds the items that
+''' FrmLicencing shows once the product is activated; "Gestione" holds one item for each screen
+''' that no other screen opens.
+''' </summary>
+Public Class Main
+
+    Private Sub Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Text = projectName & " - " & ClsCurrent.CurrentDBAliasName
+    End Sub
+
+    ''' <summary>
+    ''' Opens a screen as a child of Main.
+    ''' </summary>
+    Private Sub Apri(frm As Form)
+        frm.MdiParent = Me
+        frm.Show()
+    End Sub
+
+End Class

@@ -1,0 +1,31 @@
+using System;
+
+namespace SupportUtility
+{
+    /// <summary>
+    /// Reads a value of any kind as the type of its default: a null, DBNull or a value that does
+    /// not convert (in the current culture) gives the default.
+    /// Also extension methods: 004 calls x.TryParse(0).
+    /// </summary>
+    public static class Utilities
+    {
+        public static T TryParse<T>(this object value, T def)
+        {
+            try
+            {
+                if (value == null || value == DBNull.Value)
+                    return def;
+                return (T)Convert.ChangeType(value, typeof(T));
+            }
+            catch
+            {
+                return def;
+            }
+        }
+
+        public static decimal TryParseDecimal(this object value, decimal def)
+        {
+            return TryParse(value, def);
+        }
+    }
+}

@@ -1,0 +1,15 @@
+namespace SupportUtility
+{
+    /// <summary>
+    /// The members 006 frmAccount.4.vb calls as SupportUtility.Utility.
+    /// </summary>
+    public static class Utility
+    {
+        public static string projectName = "GestionaleSemplice";
+
+        public static string TryParse(object value, string def)
+        {
+            return Utilities.TryParse(value, def);
+        }
+    }
+}

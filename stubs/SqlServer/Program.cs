@@ -1,0 +1,2 @@
+// Stands in for SQL Server's process entry point.
+Console.WriteLine("x");
