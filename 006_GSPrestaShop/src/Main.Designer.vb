@@ -29,6 +29,10 @@ Partial Class Main
         Me.PreventivoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OrdineClienteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GestioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneUtentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -89,8 +93,29 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
+        '
+        'GestioneUtentiToolStripMenuItem
+        '
+        Me.GestioneUtentiToolStripMenuItem.Name = "GestioneUtentiToolStripMenuItem"
+        Me.GestioneUtentiToolStripMenuItem.Text = "Gestione utenti"
+        '
+        'MovimentiToolStripMenuItem
+        '
+        Me.MovimentiToolStripMenuItem.Name = "MovimentiToolStripMenuItem"
+        Me.MovimentiToolStripMenuItem.Text = "Tipi di movimento"
+        '
+        'StampaRegistriSpeseToolStripMenuItem
+        '
+        Me.StampaRegistriSpeseToolStripMenuItem.Name = "StampaRegistriSpeseToolStripMenuItem"
+        Me.StampaRegistriSpeseToolStripMenuItem.Text = "Stampa riepilogo spese"
+        '
+        'OpzioniToolStripMenuItem
+        '
+        Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
+        Me.OpzioniToolStripMenuItem.Text = "Opzioni"
         '
         'Main
         '
@@ -119,4 +144,8 @@ Partial Class Main
     Friend WithEvents PreventivoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OrdineClienteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GestioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GestioneUtentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -17,4 +17,20 @@ Public Class Main
         frm.Show()
     End Sub
 
+    Private Sub GestioneUtentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GestioneUtentiToolStripMenuItem.Click
+        Apri(New FrmGestioneUtenti)
+    End Sub
+
+    Private Sub MovimentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MovimentiToolStripMenuItem.Click
+        Apri(New FrmMovimenti)
+    End Sub
+
+    Private Sub StampaRegistriSpeseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StampaRegistriSpeseToolStripMenuItem.Click
+        Apri(New FrmStampaRegistriSpese)
+    End Sub
+
+    Private Sub OpzioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpzioniToolStripMenuItem.Click
+        Apri(New Opzioni)
+    End Sub
+
 End Class

@@ -6,7 +6,7 @@ Imports GestionaleSempliceDataModels
 ''' server does not answer, then the databases (License.Script.ValidaDatabase creates them from
 ''' Script\*.sql when missing), then the company (FrmSelNegozio), then Main.
 ''' </summary>
-Module Program
+Public Module Program
 
     ''' <summary>The version of the database scripts, compared with the project table.</summary>
     Public Const VersioneDatabase As Integer = 1
@@ -32,7 +32,7 @@ Module Program
         End Try
     End Sub
 
-    Private Function ServerRaggiungibile() As Boolean
+    Public Function ServerRaggiungibile() As Boolean
         Return File.Exists(Path.Combine(Application.StartupPath, "Settings", "db.set")) AndAlso License.Script.TestConnection(CurrentSession.DbMasterConnection)
     End Function
 

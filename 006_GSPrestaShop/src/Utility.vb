@@ -47,6 +47,8 @@ Public Module Utility
     ''' </summary>
     Public Function TryParse(Of T)(value As Object, def As T) As T
         If GetType(T).IsEnum Then Return DirectCast([Enum].ToObject(GetType(T), TryParse(value, Convert.ToInt64(def))), T)
+        ' A value that is not IConvertible (e.g. a MigraDoc Unit, "40mm") is read as text by its ToString.
+        If GetType(T) Is GetType(String) AndAlso value IsNot Nothing AndAlso TypeOf value IsNot IConvertible Then Return DirectCast(CObj(value.ToString()), T)
         Return SupportUtility.Utilities.TryParse(value, def)
     End Function
 

@@ -8,7 +8,7 @@ Public Module ImmaginePdf
 
     Public Function DaFile(percorso As String) As ImageSource.IImageSource
         If ImageSource.ImageSourceImpl Is Nothing Then ImageSource.ImageSourceImpl = New PdfSharpCore.Utils.ImageSharpImageSource(Of SixLabors.ImageSharp.PixelFormats.Rgba32)
-        Return ImageSource.FromFile(percorso, Nothing)
+        Return ImageSource.FromFile(percorso)
     End Function
 
 End Module
