@@ -27,7 +27,7 @@ public sealed class SqlType
     };
 }
 
-public sealed class Column { public string Name; public SqlType Type; public bool Nullable = true; }
+public sealed class Column { public string Name; public SqlType Type; }
 
 public sealed class TdsMessage { public byte Type, Status; public byte[] Data; }
 
@@ -296,7 +296,7 @@ public sealed class TdsWriter
     public void ColMetadata(IList<Column> cols)
     {
         B(0x81); UShort(cols.Count);
-        foreach (var c in cols) { Int(0); UShort(c.Nullable ? 0x09 : 0x08); TypeInfo(c.Type); BVarChar(c.Name); }
+        foreach (var c in cols) { Int(0); UShort(0x09); TypeInfo(c.Type); BVarChar(c.Name); }   // always nullable: Mono's SqlClient misreads NOT NULL variable-length columns
     }
     public void Row(IList<Column> cols, object[] values)
     {

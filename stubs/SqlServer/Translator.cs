@@ -124,6 +124,15 @@ sealed class Translator
             case DefaultLiteral: return "DEFAULT";
             case IdentifierLiteral idl: return Lit(idl.Value);
             case ParenthesisExpression pe: return "(" + Gen(pe.Expression) + ")";
+            case VariableTableReference vt: return Var(vt.Variable.Name) + (vt.Alias != null ? " AS " + Q(vt.Alias.Value) : "");
+            case SchemaObjectFunctionTableReference sf:
+                {
+                    var (sel, fsc) = s.InlineFunction(sf.SchemaObject.DatabaseIdentifier?.Value ?? Db, sf.SchemaObject.BaseIdentifier.Value, sf.Parameters, scope);
+                    var inner = new Translator(s, fsc).Scan(sel);
+                    var sql = inner.Select(sel);
+                    foreach (var p in inner.Params) Params[p.Key] = p.Value;
+                    return "(" + sql + ") AS " + Q(sf.Alias?.Value ?? sf.SchemaObject.BaseIdentifier.Value);
+                }
             case BinaryExpression be: return Binary(be);
             case FunctionCall fc: return Function(fc);
             case ParameterlessCall pc: return pc.ParameterlessCallType switch
@@ -185,8 +194,8 @@ sealed class Translator
 
     string Column(ColumnReferenceExpression c)
     {
-        if (c.ColumnType == ColumnType.Wildcard) return c.MultiPartIdentifier == null ? "*" : Q(c.MultiPartIdentifier.Identifiers[^1].Value) + ".*";
-        if (c.MultiPartIdentifier == null) return c.ColumnType == ColumnType.IdentityCol ? "`$IDENTITY`" : "*";
+        if (c.ColumnType == Microsoft.SqlServer.TransactSql.ScriptDom.ColumnType.Wildcard) return c.MultiPartIdentifier == null ? "*" : Q(c.MultiPartIdentifier.Identifiers[^1].Value) + ".*";
+        if (c.MultiPartIdentifier == null) return c.ColumnType == Microsoft.SqlServer.TransactSql.ScriptDom.ColumnType.IdentityCol ? "`$IDENTITY`" : "*";
         var ids = c.MultiPartIdentifier.Identifiers.Select(i => i.Value).ToList();
         if (ids.Count == 1 && RoutineVars == null && ids[0].Equals("NULL", StringComparison.OrdinalIgnoreCase) && c.MultiPartIdentifier.Identifiers[0].QuoteType == QuoteType.NotQuoted) return "NULL";
         if (ids.Count >= 4) ids = new() { ids[^4], ids[^2], ids[^1] };
@@ -196,7 +205,7 @@ sealed class Translator
 
     // ------------------------------------------------------------------ variables and parameters
     public static string VarKey(string name) => name.TrimStart('@').ToLowerInvariant();
-    static string Safe(string name) => new string(VarKey(name).Select(ch => char.IsLetterOrDigit(ch) && ch < 128 ? ch : '_').ToArray());
+    public static string Safe(string name) => new string(VarKey(name).Select(ch => char.IsLetterOrDigit(ch) && ch < 128 ? ch : '_').ToArray());
 
     string Var(string name)
     {
@@ -207,7 +216,7 @@ sealed class Translator
         }
         var v = scope.Find(name) ?? throw new SqlError(137, 15, $"Must declare the scalar variable \"{name}\".");
         if (v.Table != null) return Q(v.Table);
-        var p = "v_" + Safe(name) + "_" + (uint)VarKey(name).GetHashCode() % 1000;
+        var p = "v" + scope.Id + "_" + Safe(name);
         Params["@" + p] = v.Value ?? DBNull.Value;
         return "@" + p;
     }
@@ -482,17 +491,18 @@ sealed class Translator
             return null;
         }
         foreach (var t in tables.Values) { var ty = Catalog.ColumnType(s, t.db, t.table, col); if (ty != null) return ty; }
-        foreach (var d in derived.Values) { var ty = DerivedColumn(d, col); if (ty != null) return ty; }
         return null;
     }
+    int depth;
     SqlType DerivedColumn(QueryDerivedTable d, string col)
     {
-        var q = d.QueryExpression as QuerySpecification;
-        if (q == null) return null;
+        if (d.QueryExpression is not QuerySpecification q || depth > 8) return null;
         foreach (var e in q.SelectElements.OfType<SelectScalarExpression>())
         {
             var name = e.ColumnName?.Value ?? (e.Expression as ColumnReferenceExpression)?.MultiPartIdentifier?.Identifiers[^1].Value;
-            if (string.Equals(name, col, StringComparison.OrdinalIgnoreCase)) return e.Expression is ColumnReferenceExpression cr && ReferenceEquals(cr.MultiPartIdentifier?.Identifiers[^1].Value, col) ? null : TypeOf(e.Expression);
+            if (!string.Equals(name, col, StringComparison.OrdinalIgnoreCase)) continue;
+            depth++;
+            try { return TypeOf(e.Expression); } finally { depth--; }
         }
         return null;
     }
@@ -639,6 +649,7 @@ sealed class Translator
                 }
             case "COL_LENGTH":
                 return $"(SELECT {Fn("int")}(IFNULL(CHARACTER_OCTET_LENGTH, IFNULL(NUMERIC_PRECISION, 8))) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = {Catalog.NamePart(A(0))} AND COLUMN_NAME = {A(1)})";
+            case "FULLTEXTSERVICEPROPERTY": return "0";
             case "SERVERPROPERTY": return ServerProperty((f.Parameters[0] as StringLiteral)?.Value ?? "");
             case "DATABASEPROPERTYEX":
                 return ((f.Parameters[1] as StringLiteral)?.Value ?? "").ToUpperInvariant() switch
@@ -668,6 +679,7 @@ sealed class Translator
         _ => $"{unit}({d})",
     };
 
+    static string Oid(string expr) => $"`__tsql`.`int`(CRC32(LOWER({expr})) & 2147483647)";
     public static string Fn(string name) => "`__tsql`.`" + name + "`";
 
     string ObjectId(FunctionCall f, List<string> a)
@@ -678,7 +690,7 @@ sealed class Translator
             var parts = sl.Value.Split('.').Select(p => p.Trim().Trim('[', ']')).ToList();
             name = Lit(parts[^1]);
             if (parts.Count >= 3 && parts[0] != "") db = Lit(parts[0]);
-            if (parts[^1].StartsWith('#')) return $"IF(EXISTS(SELECT 1 FROM information_schema.TEMP_TABLES_INFO WHERE 0), 1, NULL)";
+            if (parts[^1].StartsWith('#')) return s.TempTables.Contains(parts[^1]) ? $"{Oid(name)}" : "NULL";
         }
         else name = Catalog.NamePart(a[0]);
         var type = a.Count > 1 ? $" AND o.type IN (TRIM({a[1]}), IF(TRIM({a[1]}) = 'P', 'PC', ''))" : "";
@@ -826,7 +838,7 @@ static class Catalog
 {
     public const string Hidden = "'information_schema','mysql','performance_schema','sys','__tsql'";
     public static readonly string Databases =
-        "SELECT s.SCHEMA_NAME AS name, `__tsql`.`int`(CRC32(LOWER(s.SCHEMA_NAME)) & 32767) AS database_id, `__tsql`.`int`(CRC32(LOWER(s.SCHEMA_NAME)) & 32767) AS dbid, " +
+        "SELECT IFNULL(d.name, s.SCHEMA_NAME) AS name, `__tsql`.`int`(CRC32(LOWER(s.SCHEMA_NAME)) & 32767) AS database_id, `__tsql`.`int`(CRC32(LOWER(s.SCHEMA_NAME)) & 32767) AS dbid, " +
         "`__tsql`.`tinyint`(0) AS state, 'ONLINE' AS state_desc, 'SQL_Latin1_General_CP1_CI_AS' AS collation_name, `__tsql`.`tinyint`(130) AS compatibility_level, " +
         "`__tsql`.`tinyint`(130) AS cmptlevel, d.mdf AS filename, d.created AS create_date, d.created AS crdate, `__tsql`.`bit`(0) AS is_read_only, 'dbo' AS owner_sid " +
         "FROM information_schema.SCHEMATA s LEFT JOIN `__tsql`.`databases` d ON d.name = s.SCHEMA_NAME WHERE s.SCHEMA_NAME NOT IN (" + Hidden + ")";
