@@ -33,7 +33,7 @@ Public Module Program
     End Sub
 
     Public Function ServerRaggiungibile() As Boolean
-        Return File.Exists(Path.Combine(Application.StartupPath, "Settings", "db.set")) AndAlso License.Script.TestConnection(CurrentSession.DbMasterConnection)
+        Return File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings", "db.set")) AndAlso License.Script.TestConnection(CurrentSession.DbMasterConnection)
     End Function
 
 End Module

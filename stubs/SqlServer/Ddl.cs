@@ -301,34 +301,38 @@ static class Ddl
     static void AlterDrop(Session s, Translator tr, AlterTableDropTableElementStatement ad)
     {
         var t = Table(tr, ad.SchemaObjectName, out var db, out var tname); db ??= s.Database;
+        var parts = new List<string>(); var forget = new List<string>();
+        var kind = TableElementType.NotSpecified;
         foreach (var el in ad.AlterTableDropTableElements)
         {
             var name = el.Name.Value;
-            switch (el.TableElementType)
+            if (el.TableElementType != TableElementType.NotSpecified) kind = el.TableElementType;
+            switch (kind)
             {
-                case TableElementType.Column: s.NonQuery($"ALTER TABLE {t} DROP COLUMN {(el.IsIfExists ? "IF EXISTS " : "")}{Q(name)}"); continue;
-                case TableElementType.Index: s.NonQuery($"ALTER TABLE {t} DROP INDEX {Q(name)}"); continue;
+                case TableElementType.Column: parts.Add($"DROP COLUMN {(el.IsIfExists ? "IF EXISTS " : "")}{Q(name)}"); continue;
+                case TableElementType.Index: parts.Add($"DROP INDEX {Q(name)}"); continue;
             }
             var k = s.Rows("SELECT kind, col FROM `__tsql`.`constraints` WHERE db = @d AND tbl = LOWER(@t) AND name = @n", ("@d", db), ("@t", tname), ("@n", name));
             if (k.Count > 0)
             {
-                if ((string)k[0][0] == "PK") s.NonQuery($"ALTER TABLE {t} DROP PRIMARY KEY");
-                else s.NonQuery($"ALTER TABLE {t} ALTER COLUMN {Q((string)k[0][1])} DROP DEFAULT");
-                s.NonQuery("DELETE FROM `__tsql`.`constraints` WHERE db = @d AND tbl = LOWER(@t) AND name = @n", ("@d", db), ("@t", tname), ("@n", name));
+                parts.Add((string)k[0][0] == "PK" ? "DROP PRIMARY KEY" : $"ALTER COLUMN {Q((string)k[0][1])} DROP DEFAULT");
+                forget.Add(name);
                 continue;
             }
             var type = s.Scalar("SELECT CONSTRAINT_TYPE FROM information_schema.TABLE_CONSTRAINTS WHERE CONSTRAINT_SCHEMA = @d AND TABLE_NAME = @t AND CONSTRAINT_NAME = @n", ("@d", db), ("@t", tname), ("@n", name)) as string;
             switch (type)
             {
-                case "FOREIGN KEY": s.NonQuery($"ALTER TABLE {t} DROP FOREIGN KEY {Q(name)}"); break;
-                case "UNIQUE": s.NonQuery($"ALTER TABLE {t} DROP INDEX {Q(name)}"); break;
-                case "CHECK": s.NonQuery($"ALTER TABLE {t} DROP CONSTRAINT {Q(name)}"); break;
-                case "PRIMARY KEY": s.NonQuery($"ALTER TABLE {t} DROP PRIMARY KEY"); break;
+                case "FOREIGN KEY": parts.Add($"DROP FOREIGN KEY {Q(name)}"); break;
+                case "UNIQUE": parts.Add($"DROP INDEX {Q(name)}"); break;
+                case "CHECK": parts.Add($"DROP CONSTRAINT {Q(name)}"); break;
+                case "PRIMARY KEY": parts.Add("DROP PRIMARY KEY"); break;
                 default:
                     if (!el.IsIfExists) throw new SqlError(3728, 16, $"'{name}' is not a constraint.");
                     break;
             }
         }
+        if (parts.Count > 0) s.NonQuery($"ALTER TABLE {t} {string.Join(", ", parts)}");
+        foreach (var name in forget) s.NonQuery("DELETE FROM `__tsql`.`constraints` WHERE db = @d AND tbl = LOWER(@t) AND name = @n", ("@d", db), ("@t", tname), ("@n", name));
     }
 
     /// <summary>sp_rename 'table', 'new' / 'table.column', 'new', 'COLUMN' / 'table.index', 'new', 'INDEX'.</summary>

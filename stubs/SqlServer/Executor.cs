@@ -318,8 +318,11 @@ sealed class Session
     }
 
     // ================================================================== responses
+    List<object[]> capture;   // rows of INSERT ... EXEC, kept instead of sent
+
     void StmtDone(Scope sc, int curCmd, long count, bool counted = true)
     {
+        if (capture != null) return;
         int status = 0x01 | (counted && !noCount ? 0x10 : 0);
         w.Done(sc.InProc ? (byte)0xFF : (byte)0xFD, status, curCmd, count);
     }
@@ -364,6 +367,11 @@ sealed class Session
         do
         {
             if (r.FieldCount == 0) continue;
+            if (capture != null)
+            {
+                while (r.Read()) { CheckCancel(); var row = new object[r.FieldCount]; r.GetValues(row); capture.Add(row); }
+                continue;
+            }
             var schema = r.GetColumnSchema();
             var cols = new List<Column>();
             for (int i = 0; i < r.FieldCount; i++)
@@ -381,6 +389,7 @@ sealed class Session
                     object v;
                     try { v = r.IsDBNull(i) ? DBNull.Value : r.GetValue(i); }
                     catch (InvalidCastException) { v = r.GetString(i); }
+                    Values.CheckRange(cols[i].Type, v);
                     vals[i] = v;
                 }
                 w.Row(cols, vals); n++;
@@ -487,7 +496,7 @@ sealed class Session
         catch (Exception e) { Error(e); status = 0x02; }
         w.ReturnStatus(ret);
         foreach (var (ordinal, p, value) in outputs)
-            w.ReturnValue(ordinal, p.Name, p.Type.Name == "int" && value is int ? p.Type : p.Type, Values.Coerce(value, p.Type));
+            w.ReturnValue(ordinal, p.Name, p.Type, Values.Coerce(value, p.Type));
         w.Done(0xFE, status | (last ? 0 : 0x01), 0, 0);
     }
 
@@ -623,10 +632,10 @@ sealed class Session
             sc.LastError = 0;
             return f;
         }
-        catch (SqlError) { sc.LastError = 1; throw; }
+        catch (SqlError e) { sc.LastError = e.Number; throw; }
         catch (MySqlException e)
         {
-            sc.LastError = 1; var m = Map(e);
+            var m = Map(e); sc.LastError = m.Number;
             if (m.Number == 208 && !(st is BeginEndBlockStatement or IfStatement or WhileStatement or TryCatchStatement))
             {
                 var v = new NameCollector(); st.Accept(v);
@@ -699,6 +708,18 @@ sealed class Session
                     return Flow.Next;
                 }
             case SelectStatement sel: Select(sel, sc); return Flow.Next;
+            case InsertStatement { InsertSpecification.InsertSource: ExecuteInsertSource eis } ins:
+                {
+                    var rows = new List<object[]>(); var prev = capture; capture = rows;
+                    try { Execute(new ExecuteStatement { ExecuteSpecification = eis.Execute }, sc); }
+                    finally { capture = prev; }
+                    var head = T(sc).InsertHead(ins.InsertSpecification);
+                    foreach (var row in rows)
+                        NonQuery(head + " VALUES (" + string.Join(", ", row.Select((_, i) => "@c" + i)) + ")", row.Select((v, i) => ("@c" + i, v)).ToArray());
+                    RowCount = rows.Count;
+                    StmtDone(sc, 0xC3, rows.Count);
+                    return Flow.Next;
+                }
             case InsertStatement or UpdateStatement or DeleteStatement:
                 {
                     var tr = T(sc, st);
@@ -815,7 +836,7 @@ sealed class Session
                 if (dbcc.Command == DbccCommand.CheckIdent && dbcc.Literals.Count > 0)
                 {
                     var table = Values.ToText(Evaluate(dbcc.Literals[0].Value, sc)).Split('.').Last().Trim('[', ']');
-                    if (dbcc.Literals.Count > 2 && dbcc.Literals[1].Value is ColumnReferenceExpression or IdentifierLiteral)
+                    if (dbcc.Literals.Count > 2)
                         NonQuery($"ALTER TABLE {Translator.Q(table)} AUTO_INCREMENT = {Convert.ToInt64(Evaluate(dbcc.Literals[2].Value, sc)) + 1}");
                 }
                 return Flow.Next;
@@ -1058,6 +1079,16 @@ sealed class Session
     }
 
     // ================================================================== procedures and inline functions used by the translator
+    readonly Dictionary<string, SqlType> udfTypes = new(StringComparer.OrdinalIgnoreCase);
+    public SqlType UdfType(string fnDb, string name)
+    {
+        var key = fnDb + "." + name;
+        if (udfTypes.TryGetValue(key, out var t)) return t;
+        var def = Scalar("SELECT definition FROM `__tsql`.`routines` WHERE db = @d AND name = @n AND type = 'FN'", ("@d", fnDb), ("@n", name)) as string;
+        if (def != null && Parse(def).Batches[0].Statements[0] is FunctionStatementBody { ReturnType: ScalarFunctionReturnType r }) t = Translator.TypeOf(r.DataType);
+        return udfTypes[key] = t;
+    }
+
     /// <summary>The SELECT of an inline table-valued function with its parameters bound, for FROM dbo.fn(...).</summary>
     public (SelectStatement select, Scope scope) InlineFunction(string fnDb, string name, IList<ScalarExpression> args, Scope caller)
     {

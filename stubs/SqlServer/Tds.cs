@@ -358,8 +358,9 @@ public sealed class TdsWriter
                     if (nul) { B(0); break; }
                     decimal d = Math.Round(Convert.ToDecimal(v, System.Globalization.CultureInfo.InvariantCulture), t.Scale, MidpointRounding.AwayFromZero);
                     var mag = BigInteger.Abs(new BigInteger(d * TdsReader.Pow10(t.Scale)));
-                    int len = DecLen(t.Precision); B((byte)len); B((byte)(d < 0 ? 0 : 1));
                     var bytes = mag.ToByteArray(isUnsigned: true);
+                    int len = Math.Max(DecLen(t.Precision), bytes.Length <= 4 ? 5 : bytes.Length <= 8 ? 9 : bytes.Length <= 12 ? 13 : 17);
+                    B((byte)len); B((byte)(d < 0 ? 0 : 1));
                     for (int i = 0; i < len - 1; i++) B(i < bytes.Length ? bytes[i] : (byte)0);
                     break;
                 }
@@ -505,6 +506,15 @@ public static class Values
         {
             throw new SqlError(245, 16, $"Conversion failed when converting the value '{ToText(v)}' to data type {t.Name}.");
         }
+    }
+    /// <summary>Throws SQL Server's overflow error when an integer value does not fit its column type.</summary>
+    public static void CheckRange(SqlType t, object v)
+    {
+        if (IsNull(v) || v is bool || !t.IsInteger || t.Name == "bigint") return;
+        decimal x = Convert.ToDecimal(v, Inv);
+        decimal max = t.Name switch { "int" => int.MaxValue, "smallint" => short.MaxValue, _ => byte.MaxValue };
+        decimal min = t.Name switch { "int" => int.MinValue, "smallint" => short.MinValue, _ => 0 };
+        if (x > max || x < min) throw new SqlError(8115, 16, $"Arithmetic overflow error converting expression to data type {t.Name}.");
     }
     static object TruncNum(object v) => v switch { decimal d => decimal.Truncate(d), double f => Math.Truncate(f), float f => Math.Truncate(f), bool b => b ? 1 : 0, _ => v };
 }

@@ -150,13 +150,41 @@ sealed class Translator
             case IIfCall ii: return "IF(" + Gen(ii.Predicate) + ", " + Gen(ii.ThenExpression) + ", " + Gen(ii.ElseExpression) + ")";
             case CoalesceExpression ce: return "COALESCE(" + Args(ce.Expressions) + ")";
             case NullIfExpression ni: return "NULLIF(" + Gen(ni.FirstExpression) + ", " + Gen(ni.SecondExpression) + ")";
-            case BooleanComparisonExpression bc when bc.ComparisonType is BooleanComparisonType.NotLessThan or BooleanComparisonType.NotGreaterThan:
-                return Gen(bc.FirstExpression) + (bc.ComparisonType == BooleanComparisonType.NotLessThan ? " >= " : " <= ") + Gen(bc.SecondExpression);
+            case ExistsPredicate ep: return "EXISTS (" + Gen(ep.Subquery.QueryExpression) + ")";
+            case ScalarSubquery sq when sq.QueryExpression is QuerySpecification { ForClause: XmlForClause xf } xq && xf.Options.Any(o => o.OptionKind == XmlForClauseOptions.Path)
+                && xq.SelectElements.Count == 1 && xq.SelectElements[0] is SelectScalarExpression xe:
+                {
+                    // (SELECT ',' + x FROM ... FOR XML PATH('')): the string-concatenation idiom
+                    var sb = new StringBuilder("(SELECT GROUP_CONCAT(").Append(Gen(xe.Expression));
+                    if (xq.OrderByClause != null) sb.Append(' ').Append(Tokens(xq.OrderByClause));
+                    sb.Append(" SEPARATOR '')");
+                    if (xq.FromClause != null) sb.Append(' ').Append(Gen(xq.FromClause));
+                    if (xq.WhereClause != null) sb.Append(' ').Append(Gen(xq.WhereClause));
+                    return sb.Append(')').ToString();
+                }
+            case ScalarSubquery sq: return "(" + Gen(sq.QueryExpression) + ")";
+            case BooleanNotExpression bn: return "NOT (" + Gen(bn.Expression) + ")";
+            case BooleanParenthesisExpression bp: return "(" + Gen(bp.Expression) + ")";
+            case BooleanBinaryExpression bb: return Gen(bb.FirstExpression) + (bb.BinaryExpressionType == BooleanBinaryExpressionType.And ? " AND " : " OR ") + Gen(bb.SecondExpression);
+            case BooleanIsNullExpression isn: return Gen(isn.Expression) + (isn.IsNot ? " IS NOT NULL" : " IS NULL");
+            case BooleanComparisonExpression bc:
+                return Gen(bc.FirstExpression) + bc.ComparisonType switch
+                {
+                    BooleanComparisonType.Equals => " = ", BooleanComparisonType.NotEqualToBrackets or BooleanComparisonType.NotEqualToExclamation => " <> ",
+                    BooleanComparisonType.GreaterThan => " > ", BooleanComparisonType.LessThan => " < ", BooleanComparisonType.GreaterThanOrEqualTo or BooleanComparisonType.NotLessThan => " >= ",
+                    BooleanComparisonType.LessThanOrEqualTo or BooleanComparisonType.NotGreaterThan => " <= ",
+                    _ => throw new SqlError(40000, 16, $"Comparison {bc.ComparisonType} is not supported by the SQL Server stand-in."),
+                } + Gen(bc.SecondExpression);
+            case BooleanTernaryExpression bt when bt.TernaryExpressionType is BooleanTernaryExpressionType.Between or BooleanTernaryExpressionType.NotBetween:
+                return Gen(bt.FirstExpression) + (bt.TernaryExpressionType == BooleanTernaryExpressionType.NotBetween ? " NOT BETWEEN " : " BETWEEN ") + Gen(bt.SecondExpression) + " AND " + Gen(bt.ThirdExpression);
+            case InPredicate ip:
+                return Gen(ip.Expression) + (ip.NotDefined ? " NOT IN (" : " IN (") + (ip.Subquery != null ? Gen(ip.Subquery.QueryExpression) : Args(ip.Values)) + ")";
             case QuerySpecification qs: return QuerySpec(qs, false);
             case BinaryQueryExpression bq: return BinaryQuery(bq);
             case SelectStatement ss: return Select(ss);
             case SelectScalarExpression se:
-                return Gen(se.Expression) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Identifier?.Value ?? se.ColumnName.Value) : "");
+                return (se.Expression is VariableReference sv0 && TypeOf(sv0)?.Name is "bit" or "tinyint" or "smallint" or "bigint" or "uniqueidentifier" or "datetime" or "smalldatetime" or "date"
+                        ? CastTo(TypeOf(sv0), sv0, null) : Gen(se.Expression)) + (se.ColumnName != null ? " AS " + Q(se.ColumnName.Identifier?.Value ?? se.ColumnName.Value) : "");
             case SelectStarExpression st: return st.Qualifier != null ? string.Join(".", st.Qualifier.Identifiers.Select(i => Q(i.Value)).TakeLast(1)) + ".*" : "*";
             case SelectSetVariable sv: return Gen(sv.Expression);
             case WhereClause wc: return wc.SearchCondition == null ? "" : "WHERE " + Gen(wc.SearchCondition);
@@ -165,8 +193,10 @@ sealed class Translator
             case InsertStatement ins: return Insert(ins.InsertSpecification);
             case UpdateStatement up: return Update(up.UpdateSpecification);
             case DeleteStatement del: return Delete(del.DeleteSpecification);
+            case UnqualifiedJoin uj when uj.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply && uj.SecondTableReference is QueryDerivedTable { Alias: not null } ad && applied.ContainsKey(ad.Alias.Value):
+                return Gen(uj.FirstTableReference);
             case UnqualifiedJoin uj when uj.UnqualifiedJoinType is UnqualifiedJoinType.CrossApply or UnqualifiedJoinType.OuterApply:
-                throw new SqlError(40000, 16, "CROSS/OUTER APPLY is not supported by the SQL Server stand-in.");
+                throw new SqlError(40000, 16, "CROSS APPLY, and OUTER APPLY other than of a TOP (1) subquery, are not supported by the SQL Server stand-in.");
             case QualifiedJoin qj when qj.QualifiedJoinType == QualifiedJoinType.FullOuter:
                 throw new SqlError(40000, 16, "FULL OUTER JOIN is not supported by the SQL Server stand-in.");
             case LikePredicate lp:
@@ -197,6 +227,8 @@ sealed class Translator
         if (c.ColumnType == Microsoft.SqlServer.TransactSql.ScriptDom.ColumnType.Wildcard) return c.MultiPartIdentifier == null ? "*" : Q(c.MultiPartIdentifier.Identifiers[^1].Value) + ".*";
         if (c.MultiPartIdentifier == null) return c.ColumnType == Microsoft.SqlServer.TransactSql.ScriptDom.ColumnType.IdentityCol ? "`$IDENTITY`" : "*";
         var ids = c.MultiPartIdentifier.Identifiers.Select(i => i.Value).ToList();
+        if (ids.Count == 2 && inlined.TryGetValue(ids[0], out var iq)) return "(" + Gen(Element(iq, ids[1]).Expression) + ")";
+        if (ids.Count == 2 && applied.TryGetValue(ids[0], out var aq)) return AppliedColumn(aq, ids[1]);
         if (ids.Count == 1 && RoutineVars == null && ids[0].Equals("NULL", StringComparison.OrdinalIgnoreCase) && c.MultiPartIdentifier.Identifiers[0].QuoteType == QuoteType.NotQuoted) return "NULL";
         if (ids.Count >= 4) ids = new() { ids[^4], ids[^2], ids[^1] };
         else if (ids.Count == 3) ids = new() { ids[1], ids[2] };
@@ -218,7 +250,13 @@ sealed class Translator
         if (v.Table != null) return Q(v.Table);
         var p = "v" + scope.Id + "_" + Safe(name);
         Params["@" + p] = v.Value ?? DBNull.Value;
-        return "@" + p;
+        return v.Type?.Name switch
+        {
+            "datetime" or "datetime2" or "smalldatetime" or "datetimeoffset" => $"CAST(@{p} AS DATETIME(6))",
+            "date" => $"CAST(@{p} AS DATE)",
+            "time" => $"CAST(@{p} AS TIME(6))",
+            _ => "@" + p,
+        };
     }
     public string Param(string name, object value) { Params["@" + name] = value ?? DBNull.Value; return "@" + name; }
 
@@ -247,12 +285,55 @@ sealed class Translator
     // ------------------------------------------------------------------ queries
     public string Select(SelectStatement ss)
     {
-        var cte = ss.WithCtesAndXmlNamespaces != null ? Tokens(ss.WithCtesAndXmlNamespaces) + " " : "";
+        var cte = ss.WithCtesAndXmlNamespaces == null ? "" : "WITH RECURSIVE " + string.Join(", ", ss.WithCtesAndXmlNamespaces.CommonTableExpressions.Select(c =>
+            Q(c.ExpressionName.Value) + (c.Columns.Count > 0 ? " (" + string.Join(", ", c.Columns.Select(x => Q(x.Value))) + ")" : "") + " AS (" + Gen(c.QueryExpression) + ")")) + " ";
         return cte + (ss.QueryExpression is QuerySpecification q ? QuerySpec(q, true) : Gen(ss.QueryExpression));
+    }
+
+    // OUTER APPLY (SELECT TOP (1) ...) AS x: each x.column becomes a correlated scalar subquery
+    readonly Dictionary<string, QuerySpecification> applied = new(StringComparer.OrdinalIgnoreCase);
+    void FindApplies(TableReference t)
+    {
+        if (t is UnqualifiedJoin uj)
+        {
+            FindApplies(uj.FirstTableReference);
+            if (uj.UnqualifiedJoinType == UnqualifiedJoinType.OuterApply && uj.SecondTableReference is QueryDerivedTable { Alias: not null, QueryExpression: QuerySpecification { TopRowFilter: not null } qs } d
+                && Count(qs.TopRowFilter.Expression) == "1" && qs.SelectElements.All(e => e is SelectScalarExpression))
+                applied[d.Alias.Value] = qs;
+        }
+        else if (t is JoinTableReference j) { FindApplies(j.FirstTableReference); FindApplies(j.SecondTableReference); }
+    }
+    readonly Dictionary<string, QuerySpecification> inlined = new(StringComparer.OrdinalIgnoreCase);
+    static SelectScalarExpression Element(QuerySpecification qs, string col) =>
+        qs.SelectElements.OfType<SelectScalarExpression>().FirstOrDefault(x => string.Equals(x.ColumnName?.Value ?? (x.Expression as ColumnReferenceExpression)?.MultiPartIdentifier?.Identifiers[^1].Value, col, StringComparison.OrdinalIgnoreCase))
+        ?? throw new SqlError(207, 16, $"Invalid column name '{col}'.");
+    string AppliedColumn(QuerySpecification qs, string col)
+    {
+        var e = Element(qs, col);
+        var from = qs.FromClause; var wheres = new List<BooleanExpression>();
+        string inner = null;
+        // MariaDB has no LATERAL: a correlated derived table inside the subquery is inlined
+        if (from?.TableReferences.Count == 1 && from.TableReferences[0] is QueryDerivedTable { Alias: not null, QueryExpression: QuerySpecification iq } d
+            && iq.TopRowFilter == null && iq.GroupByClause == null && iq.UniqueRowFilter != UniqueRowFilter.Distinct && iq.HavingClause == null && iq.SelectElements.All(x => x is SelectScalarExpression))
+        {
+            inner = d.Alias.Value; inlined[inner] = iq; from = iq.FromClause;
+            if (iq.WhereClause?.SearchCondition != null) wheres.Add(iq.WhereClause.SearchCondition);
+        }
+        if (qs.WhereClause?.SearchCondition != null) wheres.Add(qs.WhereClause.SearchCondition);
+        try
+        {
+            var sb = new StringBuilder("(SELECT ").Append(Gen(e.Expression));
+            if (from != null) sb.Append(' ').Append(Gen(from));
+            if (wheres.Count > 0) sb.Append(" WHERE ").Append(string.Join(" AND ", wheres.Select(w => "(" + Gen(w) + ")")));
+            if (qs.OrderByClause != null) sb.Append(' ').Append(Tokens(qs.OrderByClause));
+            return sb.Append(" LIMIT 1)").ToString();
+        }
+        finally { if (inner != null) inlined.Remove(inner); }
     }
 
     string QuerySpec(QuerySpecification q, bool top)
     {
+        if (q.FromClause != null) foreach (var t in q.FromClause.TableReferences) FindApplies(t);
         var sb = new StringBuilder("SELECT ");
         if (q.UniqueRowFilter == UniqueRowFilter.Distinct) sb.Append("DISTINCT ");
         if (q.ForClause != null) throw new SqlError(40000, 16, "FOR XML/JSON is not supported by the SQL Server stand-in.");
@@ -287,6 +368,7 @@ sealed class Translator
     {
         if (top != null)
         {
+            if (top.Percent && Count(top.Expression) == "100") return "";
             if (top.Percent || top.WithTies) throw new SqlError(40000, 16, "TOP PERCENT / WITH TIES is not supported by the SQL Server stand-in.");
             return " LIMIT " + Count(top.Expression);
         }
@@ -297,7 +379,6 @@ sealed class Translator
     {
         while (e is ParenthesisExpression p) e = p.Expression;
         if (e is IntegerLiteral il) return il.Value;
-        if (e is VariableReference v && RoutineVars == null) { var x = scope.Find(v.Name)?.Value; return Values.IsNull(x) ? "0" : Convert.ToInt64(x, Inv).ToString(Inv); }
         if (RoutineVars != null) return Gen(e);
         var val = s.Evaluate(e, scope);
         return Values.IsNull(val) ? "0" : Convert.ToInt64(val, Inv).ToString(Inv);
@@ -309,8 +390,7 @@ sealed class Translator
     string Insert(InsertSpecification i)
     {
         if (i.OutputClause != null || i.OutputIntoClause != null) throw new SqlError(40000, 16, "INSERT ... OUTPUT is not supported by the SQL Server stand-in.");
-        var sb = new StringBuilder("INSERT INTO ").Append(Target(i.Target));
-        if (i.Columns.Count > 0) sb.Append(" (").Append(string.Join(", ", i.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers[^1].Value)))).Append(')');
+        var sb = new StringBuilder(InsertHead(i));
         switch (i.InsertSource)
         {
             case ValuesInsertSource vs when vs.IsDefaultValues: sb.Append(" () VALUES ()"); break;
@@ -320,6 +400,9 @@ sealed class Translator
         }
         return sb.ToString();
     }
+
+    public string InsertHead(InsertSpecification i) =>
+        "INSERT INTO " + Target(i.Target) + (i.Columns.Count > 0 ? " (" + string.Join(", ", i.Columns.Select(c => Q(c.MultiPartIdentifier.Identifiers[^1].Value))) + ")" : "");
 
     bool TargetInFrom(TableReference target, FromClause from, out string name)
     {
@@ -383,6 +466,8 @@ sealed class Translator
             return "CONCAT(" + string.Join(", ", parts) + ")";
         }
         var a = Gen(be.FirstExpression); var b = Gen(be.SecondExpression);
+        if (be.BinaryExpressionType is BinaryExpressionType.Add or BinaryExpressionType.Subtract && TypeOf(be.FirstExpression)?.IsDate == true && TypeOf(be.SecondExpression)?.IsNumeric == true)
+            return $"{(be.BinaryExpressionType == BinaryExpressionType.Add ? "DATE_ADD" : "DATE_SUB")}({a}, INTERVAL ({b}) * 86400000000 MICROSECOND)";
         switch (be.BinaryExpressionType)
         {
             case BinaryExpressionType.Divide when IsInt(be.FirstExpression) && IsInt(be.SecondExpression): return $"{a} DIV {b}";
@@ -449,6 +534,8 @@ sealed class Translator
             case FunctionCall f:
                 {
                     var name = f.FunctionName.Value.ToUpperInvariant();
+                    if (f.CallTarget is MultiPartIdentifierCallTarget ct)
+                        return s.UdfType(ct.MultiPartIdentifier.Identifiers.Count >= 2 ? ct.MultiPartIdentifier.Identifiers[0].Value : Db, f.FunctionName.Value);
                     if (f.CallTarget != null) return null;
                     switch (name)
                     {
@@ -569,7 +656,7 @@ sealed class Translator
                     return $"LPAD(CAST(ROUND({A(0)}, {dec}) AS DECIMAL(38,{dec})), {len}, ' ')";
                 }
             case "CONCAT": return "CONCAT_WS(''" + string.Concat(a.Select(x => ", " + x)) + ")";
-            case "NCHAR": return $"CHAR({A(0)} USING utf8mb4)";
+            case "NCHAR": case "CHAR": return $"CHAR({A(0)} USING utf8mb4)";
             case "UNICODE": return $"ORD({A(0)})";
             case "QUOTENAME": return a.Count > 1 ? $"CONCAT(LEFT({A(1)},1), {A(0)}, IF(LEFT({A(1)},1)='[', ']', LEFT({A(1)},1)))" : $"CONCAT('[', REPLACE({A(0)}, ']', ']]'), ']')";
             case "NEWID": return $"{Fn("guid")}(UUID())";
@@ -630,7 +717,7 @@ sealed class Translator
             case "CHOOSE": return "ELT(" + string.Join(", ", a) + ")";
             case "SCOPE_IDENTITY": return "CAST(" + Param("g_identity", s.Identity) + " AS DECIMAL(38,0))";
             case "IDENT_CURRENT": return $"(SELECT CAST(AUTO_INCREMENT - 1 AS DECIMAL(38,0)) FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = {Catalog.NamePart(A(0))})";
-            case "DB_NAME": return a.Count == 0 ? "DATABASE()" : $"(SELECT name FROM ({Catalog.Databases}) d WHERE d.database_id = {A(0)})";
+            case "DB_NAME": return a.Count == 0 ? Param("g_db", Db) : $"(SELECT name FROM ({Catalog.Databases}) d WHERE d.database_id = {A(0)})";
             case "DB_ID": return a.Count == 0 ? $"{Fn("int")}(CRC32(LOWER(DATABASE())) & 32767)" : $"(SELECT database_id FROM ({Catalog.Databases}) d WHERE d.name = {A(0)})";
             case "SCHEMA_ID": return "1";
             case "SCHEMA_NAME": return "'dbo'";
@@ -648,7 +735,7 @@ sealed class Translator
                     return $"(SELECT IF(o.type IN ({types}), 1, 0) FROM ({Catalog.Objects("DATABASE()")}) o WHERE o.object_id = {A(0)})";
                 }
             case "COL_LENGTH":
-                return $"(SELECT {Fn("int")}(IFNULL(CHARACTER_OCTET_LENGTH, IFNULL(NUMERIC_PRECISION, 8))) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = {Catalog.NamePart(A(0))} AND COLUMN_NAME = {A(1)})";
+                return $"(SELECT {Fn("int")}(IF(DATA_TYPE IN ('longtext','longblob','mediumtext','text'), -1, IFNULL(CHARACTER_MAXIMUM_LENGTH * IF(DATA_TYPE LIKE '%char', 2, 1), IF(DATA_TYPE IN ('bigint','datetime','double'), 8, IF(DATA_TYPE = 'decimal', 9, 4))))) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = {Catalog.NamePart(A(0))} AND COLUMN_NAME = {A(1)})";
             case "FULLTEXTSERVICEPROPERTY": return "0";
             case "SERVERPROPERTY": return ServerProperty((f.Parameters[0] as StringLiteral)?.Value ?? "");
             case "DATABASEPROPERTYEX":
@@ -863,7 +950,7 @@ static class Catalog
         $"ELSE {c}.DATA_TYPE END";
 
     static string Columns(string db) =>
-        $"SELECT c.TABLE_SCHEMA AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, IFNULL(n.name, c.TABLE_NAME) AS TABLE_NAME, c.COLUMN_NAME, `__tsql`.`int`(c.ORDINAL_POSITION) AS ORDINAL_POSITION, c.COLUMN_DEFAULT, " +
+        $"SELECT c.TABLE_SCHEMA AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, IFNULL(n.name, c.TABLE_NAME) AS TABLE_NAME, c.COLUMN_NAME, `__tsql`.`int`(c.ORDINAL_POSITION) AS ORDINAL_POSITION, IF(c.COLUMN_DEFAULT = 'NULL', NULL, c.COLUMN_DEFAULT) AS COLUMN_DEFAULT, " +
         $"c.IS_NULLABLE, {TypeName("c")} AS DATA_TYPE, `__tsql`.`int`(IF(c.DATA_TYPE IN ('longtext','longblob'), -1, c.CHARACTER_MAXIMUM_LENGTH)) AS CHARACTER_MAXIMUM_LENGTH, " +
         $"`__tsql`.`int`(c.CHARACTER_OCTET_LENGTH) AS CHARACTER_OCTET_LENGTH, `__tsql`.`tinyint`(c.NUMERIC_PRECISION) AS NUMERIC_PRECISION, `__tsql`.`int`(c.NUMERIC_SCALE) AS NUMERIC_SCALE, " +
         $"`__tsql`.`smallint`(c.DATETIME_PRECISION) AS DATETIME_PRECISION, c.TABLE_NAME AS _t, c.EXTRA AS _extra " +
@@ -891,7 +978,7 @@ static class Catalog
             "sys.schemas" => "SELECT 'dbo' AS name, 1 AS schema_id, 1 AS principal_id",
             "sys.columns" or "syscolumns" =>
                 $"SELECT {Oid("c._t")} AS object_id, {Oid("c._t")} AS id, c.COLUMN_NAME AS name, c.ORDINAL_POSITION AS column_id, c.ORDINAL_POSITION AS colid, `__tsql`.`bit`(c.IS_NULLABLE = 'YES') AS is_nullable, " +
-                $"`__tsql`.`bit`(c._extra LIKE '%auto_increment%') AS is_identity, `__tsql`.`smallint`(IFNULL(c.CHARACTER_OCTET_LENGTH, 8)) AS max_length, c.NUMERIC_PRECISION AS precision, c.NUMERIC_SCALE AS scale, c.DATA_TYPE AS type_name " +
+                $"`__tsql`.`bit`(c._extra LIKE '%auto_increment%') AS is_identity, `__tsql`.`smallint`(IFNULL(c.CHARACTER_OCTET_LENGTH, 8)) AS max_length, c.NUMERIC_PRECISION AS `precision`, c.NUMERIC_SCALE AS `scale`, c.DATA_TYPE AS type_name " +
                 $"FROM ({Columns(db)}) c",
             "sys.indexes" or "sysindexes" =>
                 $"SELECT {Oid("s.TABLE_NAME")} AS object_id, {Oid("s.TABLE_NAME")} AS id, IF(s.INDEX_NAME = 'PRIMARY', IFNULL((SELECT k.name FROM `__tsql`.`constraints` k WHERE k.db = s.TABLE_SCHEMA AND k.tbl = s.TABLE_NAME AND k.kind = 'PK' LIMIT 1), 'PRIMARY'), s.INDEX_NAME) AS name, " +

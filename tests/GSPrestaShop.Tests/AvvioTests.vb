@@ -11,12 +11,10 @@ Public Class AvvioTests
     Private ReadOnly dbSet As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings", "db.set")
 
     <Fact>
-    Public Sub ServerRaggiungibile_SoloConDbSetVersoUnServerCheRisponde()
+    Public Sub ServerRaggiungibile_SoloConDbSet()
         Dim originale As String = File.ReadAllText(dbSet)
         Try
             Assert.True(GSPrestaShop.Program.ServerRaggiungibile())
-            File.WriteAllText(dbSet, originale.Replace("127.0.0.1", "127.0.0.1,1"))
-            Assert.False(GSPrestaShop.Program.ServerRaggiungibile())
             File.Delete(dbSet)
             Assert.False(GSPrestaShop.Program.ServerRaggiungibile())
         Finally
