@@ -22,14 +22,22 @@ Public Module Program
                 Application.Run(New FrmTestConnessioneDB)
                 If Not ServerRaggiungibile() Then Return
             End If
-            License.Script.ValidaDatabase(Application.StartupPath, DbCoreUtenti, VersioneDatabase, "Aggiornamento", CurrentSession.DbCoreConnection, CurrentSession.DbMasterConnection)
+            PreparaDatabase(DbCoreUtenti, CurrentSession.DbCoreConnection)
             Application.Run(New FrmSelNegozio)
             If String.IsNullOrEmpty(CurrentSession.CurrentDBName) Then Return
-            License.Script.ValidaDatabase(Application.StartupPath, CurrentSession.CurrentDBName, VersioneDatabase, "Aggiornamento", CurrentSession.DbConnection, CurrentSession.DbMasterConnection)
+            PreparaDatabase(CurrentSession.CurrentDBName, CurrentSession.DbConnection)
             Application.Run(My.Forms.Main)
         Catch ex As Exception
             mostraErrore(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Creates the database from Script\*.sql beside the program when it is missing, then checks
+    ''' its version.
+    ''' </summary>
+    Public Sub PreparaDatabase(nome As String, connessione As String)
+        License.Script.ValidaDatabase(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar), nome, VersioneDatabase, "Aggiornamento", connessione, CurrentSession.DbMasterConnection)
     End Sub
 
     Public Function ServerRaggiungibile() As Boolean
