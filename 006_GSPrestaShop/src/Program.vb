@@ -19,11 +19,15 @@ Public Module Program
         Try
             GSBLL.AutoMapperInitialize.Initialize()
             If Not ServerRaggiungibile() Then
-                Application.Run(New FrmTestConnessioneDB)
+                Using frm As New FrmTestConnessioneDB
+                    frm.ShowDialog()
+                End Using
                 If Not ServerRaggiungibile() Then Return
             End If
             PreparaDatabase(DbCoreUtenti, CurrentSession.DbCoreConnection)
-            Application.Run(New FrmSelNegozio)
+            Using frm As New FrmSelNegozio
+                frm.ShowDialog()
+            End Using
             If String.IsNullOrEmpty(CurrentSession.CurrentDBName) Then Return
             PreparaDatabase(CurrentSession.CurrentDBName, CurrentSession.DbConnection)
             Application.Run(My.Forms.Main)
