@@ -11,8 +11,11 @@ if [ -z "${DISPLAY:-}" ]; then
   pgrep -f "Xvfb :99" >/dev/null || { Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }
 fi
 rm -rf TestResults
-MONO_IOMAP=all LANG=it_IT.UTF-8 dotnet test GestionaleSemplice.slnx --no-build --logger trx --results-directory TestResults
-status=$?
+# One project after the other: both make the databases through the same server.
+status=0
+for t in tests/GS.Tests tests/GSPrestaShop.Tests; do
+  MONO_IOMAP=all LANG=it_IT.UTF-8 dotnet test "$t" --no-build --logger trx --results-directory TestResults || status=1
+done
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as ET
 p = f = 0
