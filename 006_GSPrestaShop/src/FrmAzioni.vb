@@ -188,8 +188,8 @@ Public Class FrmAzioni
     Public Sub LoadTipoAzioni()
         cboTipologia.DisplayMember = "Value"
         cboTipologia.ValueMember = "Key"
-        Dim repoTPAzioni As New RepoTipoAzioni
-        cboTipologia.DataSource = repoTPAzioni.ListaTipoAzioni
+        Dim repoTPAzioni As New GSBLL.TabelleDiBase.BLLBasTipoAzioni
+        cboTipologia.DataSource = repoTPAzioni.getListaPerDropDown
         repoTPAzioni = Nothing
     End Sub
 
