@@ -12,7 +12,7 @@ namespace GS.Tests
 {
     /// <summary>
     /// Makes the databases as the program's start does (License.Script with the shipped scripts),
-    /// through the SQL Server stand-in; the company database is made anew for each run.
+    /// through the SQL Server stand-in; the test company database is made anew for each run.
     /// </summary>
     public class DatabaseFixture
     {
@@ -22,7 +22,9 @@ namespace GS.Tests
         {
             string cartella = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar);
             File.Delete(Path.Combine(cartella, "Database", Azienda + ".mdf"));
-            License.Script.ValidaDatabase(cartella, "GSPCoreUtenti", 1, "Aggiornamento", CurrentSession.DbCoreConnection, CurrentSession.DbMasterConnection);
+            // The users' database is made only when missing, so the program's own one is kept.
+            if (!License.Script.TestConnection(CurrentSession.DbCoreConnection))
+                License.Script.ValidaDatabase(cartella, "GSPCoreUtenti", 1, "Aggiornamento", CurrentSession.DbCoreConnection, CurrentSession.DbMasterConnection);
             CurrentSession.CurrentDBName = Azienda;
             License.Script.ValidaDatabase(cartella, Azienda, 1, "Aggiornamento", CurrentSession.DbConnection, CurrentSession.DbMasterConnection);
             AutoMapperInitialize.Initialize();

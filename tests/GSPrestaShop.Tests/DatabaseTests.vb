@@ -89,7 +89,10 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub FrmSelNegozio_ApreLUnicoNegozio()
-        GSPrestaShop.Program.PreparaDatabase(GSPrestaShop.Program.DbCoreUtenti, CurrentSession.DbCoreConnection)
+        ' The users' database is made only when missing, so the program's own one is kept.
+        If Not License.Script.TestConnection(CurrentSession.DbCoreConnection) Then
+            GSPrestaShop.Program.PreparaDatabase(GSPrestaShop.Program.DbCoreUtenti, CurrentSession.DbCoreConnection)
+        End If
         CurrentSession.CurrentDBName = Nothing
         Using frm As New FrmSelNegozio
             frm.Show()
