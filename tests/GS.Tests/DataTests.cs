@@ -22,9 +22,13 @@ namespace GS.Tests
         {
             string cartella = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar);
             File.Delete(Path.Combine(cartella, "Database", Azienda + ".mdf"));
-            // The users' database is made only when missing, so the program's own one is kept.
+            // The users' database is made only when missing, so the program's own one is kept; the
+            // failed login is not to be answered again from the connection pool.
             if (!License.Script.TestConnection(CurrentSession.DbCoreConnection))
+            {
+                System.Data.SqlClient.SqlConnection.ClearAllPools();
                 License.Script.ValidaDatabase(cartella, "GSPCoreUtenti", 1, "Aggiornamento", CurrentSession.DbCoreConnection, CurrentSession.DbMasterConnection);
+            }
             CurrentSession.CurrentDBName = Azienda;
             License.Script.ValidaDatabase(cartella, Azienda, 1, "Aggiornamento", CurrentSession.DbConnection, CurrentSession.DbMasterConnection);
             AutoMapperInitialize.Initialize();

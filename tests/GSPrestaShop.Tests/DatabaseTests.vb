@@ -89,8 +89,10 @@ Public Class DatabaseTests
 
     <Fact>
     Public Sub FrmSelNegozio_ApreLUnicoNegozio()
-        ' The users' database is made only when missing, so the program's own one is kept.
+        ' The users' database is made only when missing, so the program's own one is kept; the
+        ' failed login is not to be answered again from the connection pool.
         If Not License.Script.TestConnection(CurrentSession.DbCoreConnection) Then
+            System.Data.SqlClient.SqlConnection.ClearAllPools()
             GSPrestaShop.Program.PreparaDatabase(GSPrestaShop.Program.DbCoreUtenti, CurrentSession.DbCoreConnection)
         End If
         CurrentSession.CurrentDBName = Nothing
