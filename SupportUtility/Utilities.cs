@@ -4,7 +4,8 @@ namespace SupportUtility
 {
     /// <summary>
     /// Reads a value of any kind as the type of its default: a null, DBNull or a value that does
-    /// not convert (in the current culture) gives the default.
+    /// not convert (in the current culture) gives the default. An enum is read through its number,
+    /// and a value that is not IConvertible (e.g. a MigraDoc Unit, "40mm") as text by its ToString.
     /// Also extension methods: 004 calls x.TryParse(0).
     /// </summary>
     public static class Utilities
@@ -15,6 +16,10 @@ namespace SupportUtility
             {
                 if (value == null || value == DBNull.Value)
                     return def;
+                if (typeof(T).IsEnum)
+                    return (T)Enum.ToObject(typeof(T), Convert.ToInt64(value));
+                if (typeof(T) == typeof(string) && !(value is IConvertible))
+                    return (T)(object)value.ToString();
                 return (T)Convert.ChangeType(value, typeof(T));
             }
             catch

@@ -43,12 +43,9 @@ Public Module Utility
 #Region "Conversions"
     ''' <summary>
     ''' The value as the type of the default; Nothing, DBNull or a value that does not convert give
-    ''' the default. The work is SupportUtility.Utilities.TryParse's; an enum goes through its number.
+    ''' the default. The work is SupportUtility.Utilities.TryParse's.
     ''' </summary>
     Public Function TryParse(Of T)(value As Object, def As T) As T
-        If GetType(T).IsEnum Then Return DirectCast([Enum].ToObject(GetType(T), TryParse(value, Convert.ToInt64(def))), T)
-        ' A value that is not IConvertible (e.g. a MigraDoc Unit, "40mm") is read as text by its ToString.
-        If GetType(T) Is GetType(String) AndAlso value IsNot Nothing AndAlso TypeOf value IsNot IConvertible Then Return DirectCast(CObj(value.ToString()), T)
         Return SupportUtility.Utilities.TryParse(value, def)
     End Function
 
