@@ -7,5 +7,13 @@ namespace DevComponents.DotNetBar
 {
     public class Office2007Form : Form
     {
+        // The screens end their dialogs with Dispose. Mono's Windows Forms then leaves the other
+        // forms disabled, as if the dialog were still open; closing it first ends the dialog as
+        // Windows does.
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing && Modal) Close();
+            base.Dispose(disposing);
+        }
     }
 }
