@@ -241,6 +241,7 @@ Partial Public Class Fattura
                             DaModificare.ImportoDaSaldare = importoDaSaldare
                             DaModificare.ImportoSaldato = importoSaldato
                             DaModificare.IdTipoDDT = IIf(IdTipoDDTinFAtt = 0, Nothing, IdTipoDDTinFAtt)
+                            DaModificare.IdRegime = IIf(Chk_RegimeMinimi.Checked, RegimeCauzionMinIVA, Nothing)
                             If DataScadenza.Equals(New Date(1900, 1, 1)) = False Then
                                 DaModificare.DataSca = DataScadenza
                             End If

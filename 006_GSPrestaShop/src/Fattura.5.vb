@@ -256,6 +256,7 @@ Partial Public Class Fattura
 
         txt_testoLibero.Text = ""
         chk_testolibero.Checked = False
+        chk_testolibero.Enabled = True
         Utility.SetDropDownValuePair(CboIva, Decimal.Parse("-1"))
         ' "0" is the key for no customer document selected.
         Utility.SetDropDownValuePairString(CboDocCliente, "0")
@@ -483,7 +484,7 @@ Partial Public Class Fattura
 
             If e.ColumnIndex = 4 Then
 
-                If (CType(dgrProdotti.Rows.Item(e.RowIndex).Cells(4).Value, System.Drawing.Bitmap).Flags = 2) Then Exit Sub
+                If TypeOf dgrProdotti.Rows.Item(e.RowIndex).Cells(4).Value Is System.Drawing.Bitmap AndAlso CType(dgrProdotti.Rows.Item(e.RowIndex).Cells(4).Value, System.Drawing.Bitmap).Flags = 2 Then Exit Sub
 
                 Dim result As DialogResult = MessageBox.Show("Sicuro di voler procedere con la cancellazione?", Utility.projectName, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 If result = DialogResult.No Then Exit Sub
@@ -597,7 +598,7 @@ Partial Public Class Fattura
                 ' The discount is added back, so the price before discount gives the typed gross.
                 ' For example, a gross of 122.00 at 22 with no discount and quantity 2 gives
                 ' 100.0000 taxable and a price of 50.0000.
-                importoImponibilePercentuale = (Lordo / (1 + percentualeIva / 100)) + DapagareSconto
+                importoImponibilePercentuale = (Lordo / (1 + Math.Max(percentualeIva, 0) / 100)) + DapagareSconto
 
                 txt_Imponibile.Text = Utility.EuroOut(importoImponibilePercentuale, 4)
                 txtPrezzo.Text = Utility.EuroOut(importoImponibilePercentuale / Qta, 4)

@@ -435,7 +435,7 @@ Partial Public Class FatturaAcquisto
         txt_protocollo.Text = CStr(protocollo)
     End Sub
 
-    Private FromPagamenti As Boolean = False
+    Public FromPagamenti As Boolean = False
     Private Sub dgrPagamenti_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgrPagamenti.CellDoubleClick
         Try
             If e.RowIndex = -1 Then Exit Sub

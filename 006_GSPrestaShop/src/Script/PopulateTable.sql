@@ -1031,3 +1031,46 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
+-- Sales documents (Fattura): a document's lines, its header, and the customer's addresses for the document's pickers.
+-- Sel_DettaglioFatture: the lines in their order; ExistsCollegato = 1 when a line of another document refers to this one.
+-- The second result set is the stock movement type of the document (FrmRecesso reads it).
+CREATE PROCEDURE [dbo].[Sel_DettaglioFatture] @idFattura bigint AS
+BEGIN
+SELECT po.IdProdOrdine, po.idProdotto, po.nome, po.riferimento, po.qta, po.prezzo, po.sconto, po.ImportoSconto, po.iva,
+po.Imponibile, po.Lordo, po.IdDDT, po.IdTipologiaRow, po.IdFatturaDacconto, po.SiglaMisura, po.Id_Product_Attribute,
+po.ConformitaRecesso AS conformitarecesso, tp.FlgMovMagazzino, o.IdStOrdineImport,
+CASE WHEN (SELECT COUNT(*) FROM ProdottoOrdine c WHERE c.IdProdOrdineCollegato = po.IdProdOrdine) > 0 THEN 1 ELSE 0 END AS ExistsCollegato
+FROM ProdottoOrdine po
+INNER JOIN Ordine o ON o.idOrdine = po.idOrdine
+LEFT JOIN Prodotto p ON p.idProdotto = po.idProdotto
+LEFT JOIN Bas_TipologiaProdotti tp ON tp.IdTipoProd = p.tipologia
+WHERE po.idOrdine = @idFattura
+ORDER BY po.IdProdOrdine
+SELECT TOP 1 idTipoMovimento FROM MovimentoMagazzino WHERE idDocumentoVendita = @idFattura
+END
+GO
+-- Sel_FatturaByID: the header of one document.
+CREATE PROCEDURE [dbo].[Sel_FatturaByID] @idOrdine bigint AS
+BEGIN
+SELECT o.*
+FROM Ordine o
+WHERE o.idOrdine = @idOrdine
+END
+GO
+-- Sel_IndirizziClientiDocumenti: a customer's active addresses (or one address by id), each as a line for the
+-- pickers (Key, Value) and as the text printed on the document, with the literal char(10) between its lines.
+CREATE PROCEDURE [dbo].[Sel_IndirizziClientiDocumenti] @idCliente int, @idIndirizzo bigint AS
+BEGIN
+SELECT i.idIndirizzoCliente AS [Key],
+ISNULL(i.indirizzo, '') + ' ' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') AS [Value],
+ISNULL(i.Company, '') + 'char(10)' + ISNULL(i.Nome, '') + ' ' + ISNULL(i.Cognome, '') + 'char(10)' + ISNULL(i.indirizzo, '') + ' ' + ISNULL(i.indirizzo2, '') + 'char(10)' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') + ' ' + ISNULL(pr.Sigla, '') AS IndirizzoSpedizioni,
+ISNULL(cl.ragioneSociale, '') + 'char(10)' + ISNULL(cl.nome, '') + ' ' + ISNULL(cl.cognome, '') + 'char(10)' + ISNULL(i.indirizzo, '') + ' ' + ISNULL(i.indirizzo2, '') + 'char(10)' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') + ' ' + ISNULL(pr.Sigla, '') + 'char(10)P.IVA ' + ISNULL(cl.piva, '') + ' C.F. ' + ISNULL(cl.cf, '') AS IndirizzoFatturazioni,
+i.idCliente AS IdParent, CAST(ISNULL(i.predefinito, 0) AS bit) AS predefinito
+FROM IndirizzoCliente i
+INNER JOIN Cliente cl ON cl.idCliente = i.idCliente
+LEFT JOIN Comune c ON c.IDComune = i.idComune
+LEFT JOIN Provincia pr ON pr.IDProvincia = c.IDProvincia
+WHERE i.attivo = 1 AND (@idCliente = 0 OR i.idCliente = @idCliente) AND (@idIndirizzo = 0 OR i.idIndirizzoCliente = @idIndirizzo)
+ORDER BY i.predefinito DESC, i.idIndirizzoCliente
+END
+GO
