@@ -33,6 +33,9 @@ Partial Class Main
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DocumentiAttiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OrdiniClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DocumentiTrasportoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -93,7 +96,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -116,6 +119,21 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
+        '
+        'DocumentiAttiviToolStripMenuItem
+        '
+        Me.DocumentiAttiviToolStripMenuItem.Name = "DocumentiAttiviToolStripMenuItem"
+        Me.DocumentiAttiviToolStripMenuItem.Text = "Documenti attivi"
+        '
+        'OrdiniClientiToolStripMenuItem
+        '
+        Me.OrdiniClientiToolStripMenuItem.Name = "OrdiniClientiToolStripMenuItem"
+        Me.OrdiniClientiToolStripMenuItem.Text = "Ordini clienti"
+        '
+        'DocumentiTrasportoToolStripMenuItem
+        '
+        Me.DocumentiTrasportoToolStripMenuItem.Name = "DocumentiTrasportoToolStripMenuItem"
+        Me.DocumentiTrasportoToolStripMenuItem.Text = "Documenti di trasporto"
         '
         'Main
         '
@@ -148,4 +166,7 @@ Partial Class Main
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiAttiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrdiniClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiTrasportoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
