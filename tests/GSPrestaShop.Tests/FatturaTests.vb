@@ -255,6 +255,34 @@ Public Class FatturaTests
     End Sub
 
     <Fact>
+    Public Sub Ordine_UnoStatoCheAvvisaIlClienteAccodaLEmail()
+        Using db As New GSDataModel
+            Dim modello = db.Bas_EmailTemplate.Add(New Bas_EmailTemplate With {.CodTemplate = "SPEDITO"})
+            db.SaveChanges()
+            db.Bas_EmailTemplateLang.Add(New Bas_EmailTemplateLang With {.Id_Template = modello.Id_Template, .Id_Lang = 1, .Id_TipoAzione = 2, .Oggetto = "Ordine {rifordine}", .Testo = "Ciao {nome}"})
+            Dim stato = db.Bas_StatoOrdineImport.Single(Function(s) s.IdStOrdineImport = 4)
+            stato.Flg_SendEmail = True
+            stato.Id_EmailTemplate = modello.Id_Template
+            db.SaveChanges()
+        End Using
+        Using timer = ChiudiMessaggi()
+            Dim frm = Apri(7, 0, 0)
+            Controllo(Of ComboBox)(frm, "cboCliente").SelectedValue = idCliente
+            Controllo(Of ComboBox)(frm, "cboIndirizzoDestinazione").SelectedIndex = 1
+            AggiungiProdotto(frm, idPenna, "1")
+            Controllo(Of TextBox)(frm, "txt_RifWeb").Text = "W42"
+            Controllo(Of ComboBox)(frm, "CboStatoOrdine").SelectedValue = 4S
+            Controllo(Of Button)(frm, "cmdSave").PerformClick()
+            Assert.True(frm.IsDisposed)
+        End Using
+        Using db As New GSDataModel
+            Dim azione = db.Dat_Azioni.Single
+            Assert.Equal({"mario@example.com", "Ordine W42", "Ciao Mario"}, {azione.Email, azione.OggettoAzione, azione.TestoAzione})
+            Assert.Equal(2S, CShort(azione.IdAccountEmail))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Numerazione_ProgressivoPerSerieEAnno()
         Using frm As New FrmNumerazioneDocumenti With {.IdTipologia = 3}
             frm.Show()

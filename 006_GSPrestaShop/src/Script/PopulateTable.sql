@@ -1049,10 +1049,14 @@ ORDER BY po.IdProdOrdine
 SELECT TOP 1 idTipoMovimento FROM MovimentoMagazzino WHERE idDocumentoVendita = @idFattura
 END
 GO
--- Sel_FatturaByID: the header of one document.
+-- Sel_FatturaByID: the header of one document; the header fields GSModel.Ordini.DTOOrdine names beyond the table's come empty.
 CREATE PROCEDURE [dbo].[Sel_FatturaByID] @idOrdine bigint AS
 BEGIN
-SELECT o.*
+SELECT o.*, CAST(0 AS tinyint) AS FlgVikRentCar, CAST(0 AS tinyint) AS FlgRitAcconto, CAST(0 AS tinyint) AS IdValuta,
+CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(12,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
+CAST(NULL AS decimal(12,2)) AS ContributiTotale, CAST(NULL AS int) AS IdIvaContributi, CAST(NULL AS tinyint) AS IdRitenuta,
+CAST(NULL AS decimal(12,2)) AS Dovuto, CAST(NULL AS decimal(12,2)) AS ImponibileRitenuta, CAST(NULL AS decimal(12,2)) AS TotaleRitenuta,
+CAST(NULL AS varchar(50)) AS PrgContratto, CAST(NULL AS varchar(500)) AS OtherFields, CAST(NULL AS varchar(10)) AS DataExportPCH4
 FROM Ordine o
 WHERE o.idOrdine = @idOrdine
 END
