@@ -259,6 +259,8 @@ Public Module Utility
                 Exit Sub
             End If
         Next
+        ' A combo bound to a list keeps its first item at the first -1 and lets it go at the second.
+        cbo.SelectedIndex = -1
         cbo.SelectedIndex = -1
     End Sub
 
