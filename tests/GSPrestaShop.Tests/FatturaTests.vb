@@ -198,6 +198,25 @@ Public Class FatturaTests
     End Sub
 
     <Fact>
+    Public Sub Duplica_UnNuovoDocumentoConLeStesseRighe()
+        Dim id As Long = SalvaFattura()
+        Using timer = ChiudiMessaggi()
+            Dim frm As New Fattura With {.tipologia = 1, .idOrdine = CInt(id), .IdSottoTipoFattura = 1, .Duplica = True}
+            frm.Show()
+            Controllo(Of Button)(frm, "cmdSave").PerformClick()
+            Assert.True(frm.IsDisposed)
+        End Using
+        Using db As New GSDataModel
+            Dim originale = db.Ordine.Single(Function(o) o.idOrdine = id)
+            Dim copia = db.Ordine.OrderByDescending(Function(o) o.idOrdine).First
+            Assert.NotEqual(id, copia.idOrdine)
+            Assert.Equal(originale.numero + 1, copia.numero)
+            Assert.Equal(originale.ProdottoOrdine1.Select(Function(r) r.nome).OrderBy(Function(n) n), copia.ProdottoOrdine1.Select(Function(r) r.nome).OrderBy(Function(n) n))
+            Assert.Equal(2, originale.ProdottoOrdine1.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NotaDiCredito_DaUnaFattura()
         Dim id As Long = SalvaFattura()
         Using timer = ChiudiMessaggi()
