@@ -159,6 +159,16 @@ Public Class ZalmeLia
                 AggiungiColonna("prezzoii", "Prezzo (ii)", stile:="#,##0.00")
                 AggiungiColonna("PercRicarico", "Ricarico %", stile:="#,##0.00")
                 OrderBy = "Nome|ASC"
+            Case 7 ' CercaProdotti: one row per product and combination
+                AggiungiColonna("idProdotto", "Id", False)
+                AggiungiColonna("id_product_attribute", "IdCombinazione", False)
+                AggiungiColonna("Nome", "Prodotto", larghezza:=250)
+                AggiungiColonna("Combinazione", "Combinazione", larghezza:=150)
+                AggiungiColonna("riferimento", "Riferimento")
+                AggiungiColonna("ean", "Codice a Barre")
+                AggiungiColonna("Quantity", "Quantità", stile:="#,##0")
+                AggiungiColonna("prezzo", "Prezzo (ie)", stile:="#,##0.00")
+                OrderBy = "Nome|ASC"
             Case 5 ' ElePagamentiDettaglio: cells 1 sales document, 2 purchase invoice, 3 tipologia, 12 IdSottoTipoFattura
                 AggiungiColonna("idPagamento", "Id", False)
                 AggiungiColonna("idOrdine", "idOrdine", False)
