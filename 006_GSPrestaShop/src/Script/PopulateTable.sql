@@ -1031,3 +1031,59 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
+-- Products (issue 10): the combination's description, the product list and search, one product.
+-- dbo.DesCombinazione: the names of a combination's attributes in a language, "Rosso - XL".
+CREATE FUNCTION [dbo].[DesCombinazione] (@id_product_attribute int, @IdLang int)
+RETURNS varchar(500)
+AS
+BEGIN
+    DECLARE @des varchar(500) = ''
+    DECLARE @id int = 0
+    DECLARE @nome varchar(128)
+    WHILE 1 = 1
+    BEGIN
+        SET @nome = NULL
+        SELECT TOP 1 @id = c.id_attribute, @nome = ISNULL(al.name, '') FROM WPS_product_attribute_combination c LEFT JOIN WPS_attribute_lang al ON al.id_attribute = c.id_attribute AND al.id_lang = @IdLang WHERE c.id_product_attribute = @id_product_attribute AND c.id_attribute > @id ORDER BY c.id_attribute
+        IF @nome IS NULL BREAK
+        SET @des = @des + CASE WHEN @des = '' THEN '' ELSE ' - ' END + @nome
+    END
+    RETURN @des
+END
+GO
+-- dbo.Sel_ListaProdottiPaging: one page of products (one row per combination with @AddCombinazioni = 1),
+-- filtered by @varchar (a condition on the aliases p, WPL, WPA) and by the type's FlgMovMagazzino
+-- (-1 all), sorted by @OrderBY (a column of the result); @intPageSize 0 gives every row.
+-- Quantity is the shop's stock (WPS_stock_available); the ii prices add the VAT.
+CREATE PROCEDURE [dbo].[Sel_ListaProdottiPaging]
+    @intPage int, @intPageSize int, @OrderBY nvarchar(200), @varchar nvarchar(max), @IdLang int, @AddCombinazioni smallint, @FlgMovMagazzino smallint, @idShop smallint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT COUNT(*) OVER () AS intTotalHits, X.* FROM (SELECT p.idProdotto, p.tipologia, ISNULL(WPA.id_product_attribute, 0) AS id_product_attribute, ISNULL(WPSA.quantity, 0) AS Quantity, ISNULL(WPL.name, p.nome) AS Nome, CASE WHEN WPA.id_product_attribute IS NULL THEN '''' ELSE dbo.DesCombinazione(WPA.id_product_attribute, @IdLang) END AS Combinazione, ISNULL(WPA.reference, p.riferimento) AS riferimento, ISNULL(WPA.ean13, p.ean) AS ean, p.descrizione AS Descrizione, WCL.name AS categoria, ISNULL(p.CostoAcquisto, 0) AS CostoAcquisto, ISNULL(p.CostoAcquisto, 0) * (100 + ISNULL(IA.tasso, I.tasso)) / 100 AS CostoAcquistoii, ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) AS prezzo, (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0)) * (100 + I.tasso) / 100 AS prezzoii, CASE WHEN ISNULL(p.CostoAcquisto, 0) = 0 THEN 0 ELSE (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) - p.CostoAcquisto) * 100 / p.CostoAcquisto END AS PercRicarico FROM Prodotto p INNER JOIN Iva I ON I.idIva = p.idIva LEFT JOIN Iva IA ON IA.idIva = p.IdIvaAcquisto LEFT JOIN Bas_TipologiaProdotti BTP ON BTP.IdTipoProd = p.tipologia LEFT JOIN WPS_product_lang WPL ON WPL.id_product = p.idProdotto AND WPL.id_lang = @IdLang AND WPL.id_shop = @idShop LEFT JOIN WPS_category_lang WCL ON WCL.id_category = p.idCategoria AND WCL.id_lang = @IdLang AND WCL.id_shop = @idShop LEFT JOIN WPS_product_attribute WPA ON WPA.id_product = p.idProdotto AND @AddCombinazioni = 1 LEFT JOIN WPS_stock_available WPSA ON WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) AND WPSA.id_shop = @idShop WHERE (@FlgMovMagazzino = -1 OR BTP.FlgMovMagazzino = @FlgMovMagazzino)'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N') X ORDER BY ' + @OrderBY + N', idProdotto, id_product_attribute'
+    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql, N'@IdLang int, @idShop smallint, @AddCombinazioni smallint, @FlgMovMagazzino smallint', @IdLang, @idShop, @AddCombinazioni, @FlgMovMagazzino
+END
+GO
+-- dbo.Sel_ProdottoByID: one product with its name in the language and shop, VAT rate, unit, type,
+-- shop stock (Giacenza) and the quantity on customer orders (Impegnati).
+CREATE PROCEDURE [dbo].[Sel_ProdottoByID]
+    @idProdotto int, @IdLang int, @IdShop int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT p.ean AS Ean, ISNULL(WPL.name, p.nome) AS Nome, p.descrizione AS Descrizione, p.riferimento AS Riferimento, p.idCategoria, p.idFornitore, p.idProduttore, p.tipologia, p.idIva, I.tasso, p.idMisura AS idmisura, p.prezzo, p.sconto, p.raee, p.h, p.w, p.l, p.peso,
+        ISNULL((SELECT SUM(WPSA.quantity) FROM WPS_stock_available WPSA WHERE WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = 0 AND WPSA.id_shop = @IdShop), 0) AS Giacenza,
+        ISNULL(M.sigla, p.misura) AS SiglaMisura,
+        ISNULL((SELECT SUM(PO.qta) FROM ProdottoOrdine PO INNER JOIN Ordine O ON O.idOrdine = PO.idOrdine WHERE PO.idProdotto = p.idProdotto AND O.tipologia = 7), 0) AS Impegnati,
+        BTP.FlgMovMagazzino, p.IdIvaAcquisto, p.CostoAcquisto AS costoAcquisto, p.ScortaMinima
+    FROM Prodotto p
+    INNER JOIN Iva I ON I.idIva = p.idIva
+    LEFT JOIN Misura M ON M.IdMisura = p.idMisura
+    LEFT JOIN Bas_TipologiaProdotti BTP ON BTP.IdTipoProd = p.tipologia
+    LEFT JOIN WPS_product_lang WPL ON WPL.id_product = p.idProdotto AND WPL.id_lang = @IdLang AND WPL.id_shop = @IdShop
+    WHERE p.idProdotto = @idProdotto
+END
+GO
