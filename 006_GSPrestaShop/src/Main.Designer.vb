@@ -33,6 +33,7 @@ Partial Class Main
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -93,7 +94,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -116,6 +117,11 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
+        '
+        'ProdottiToolStripMenuItem
+        '
+        Me.ProdottiToolStripMenuItem.Name = "ProdottiToolStripMenuItem"
+        Me.ProdottiToolStripMenuItem.Text = "Prodotti"
         '
         'Main
         '
@@ -148,4 +154,5 @@ Partial Class Main
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

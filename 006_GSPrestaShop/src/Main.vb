@@ -14,7 +14,13 @@ Public Class Main
     ''' </summary>
     Private Sub Apri(frm As Form)
         frm.MdiParent = Me
+        ' A child maximized before it is shown gets its anchored controls laid out under Mono as if
+        ' the caption were still there (the bottom bar of a list falls off the screen); shown at its
+        ' own size first, then maximized, it is laid out right.
+        Dim stato As FormWindowState = frm.WindowState
+        frm.WindowState = FormWindowState.Normal
         frm.Show()
+        frm.WindowState = stato
     End Sub
 
     Private Sub GestioneUtentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GestioneUtentiToolStripMenuItem.Click
@@ -31,6 +37,14 @@ Public Class Main
 
     Private Sub OpzioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpzioniToolStripMenuItem.Click
         Apri(New Opzioni)
+    End Sub
+
+    Private Sub ProdottiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProdottiToolStripMenuItem.Click
+        Apri(New FrmEleProdotti)
+    End Sub
+
+    Private Sub ProdottoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProdottoToolStripMenuItem.Click
+        Apri(New FrmProdotti)
     End Sub
 
 End Class
