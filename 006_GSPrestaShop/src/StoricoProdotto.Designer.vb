@@ -45,6 +45,7 @@ Partial Class StoricoProdotto
         Me.dgrStorico.Location = New System.Drawing.Point(12, 38)
         Me.dgrStorico.ReadOnly = True
         Me.dgrStorico.RowHeadersVisible = False
+        Me.dgrStorico.RowTemplate.Height = 20
         Me.dgrStorico.Size = New System.Drawing.Size(760, 330)
         Me.dgrStorico.TabIndex = 0
         Me.dgrStorico.Name = "dgrStorico"
