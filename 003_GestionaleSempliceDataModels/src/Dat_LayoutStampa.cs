@@ -11,6 +11,7 @@ namespace GestionaleSempliceDataModels
         public int IdDatLayout { get; set; }
         public int IdLayout { get; set; }
         public int idModulo { get; set; }
+        public Nullable<int> ColumnItem { get; set; }
         [StringLength(100)]
         public string Etichetta { get; set; }
         [StringLength(10)]

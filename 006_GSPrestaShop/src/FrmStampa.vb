@@ -64,20 +64,21 @@ Public Class FrmStampa
             ' Index 0 counts as no layout chosen. Each item is a KeyValuePair whose Key is the
             ' layout id.
             If cbo_LayoutStampa.SelectedIndex > 0 Then
-                ' The preview writes to PathPdf plus nomeFile, so a later preview overwrites the
-                ' previous one.
-                doc.StampaDocumento(idOrdine, tipologia, PathPdf + nomeFile, Nothing, Nothing, Nothing, CInt(CType(Me.cbo_LayoutStampa.Items(Me.cbo_LayoutStampa.SelectedIndex), KeyValuePair).Key), False)
+                ' The preview has a file of its own, so a later preview overwrites the previous
+                ' one and the document saved by Stampa under nomeFile is never the one deleted.
+                Dim anteprima As String = PathPdf + "Anteprima " + nomeFile
+                doc.StampaDocumento(idOrdine, tipologia, anteprima, Nothing, Nothing, Nothing, CInt(CType(Me.cbo_LayoutStampa.Items(Me.cbo_LayoutStampa.SelectedIndex), KeyValuePair).Key), False)
+
+                Dim frm As New FrmAnteprimaStampa
+                frm.nomeFile = anteprima
+                frm.ShowDialog()
+                frm.Dispose()
+                ' Recorded only after the preview window has closed, so FormClosed deletes this same
+                ' path.
+                nomeFiledel = anteprima
             Else
                 MessageBox.Show("Selezionare un Layout di stampa!", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
-
-            Dim frm As New FrmAnteprimaStampa
-            frm.nomeFile = PathPdf + nomeFile
-            frm.ShowDialog()
-            frm.Dispose()
-            ' Recorded only after the preview window has closed, so FormClosed deletes this same
-            ' path.
-            nomeFiledel = PathPdf + nomeFile
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             Utility.mostraErrore(ex)

@@ -114,7 +114,7 @@ Partial Public Class StampaDaLayout
                     If dsLayout.Tables(0).Select("idModulo = " & 6).Length > 0 Then
                         If Utility.TryParse(dr("note"), "") <> "" Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 6)(0)
-                            StampaNoteDocumento(idtipologia, dr, myRowLayout, myGfx)
+                            StampaNoteDocumento(idtipologia, dr, myRowLayout, gfx)
                         End If
                     End If
 
@@ -258,7 +258,7 @@ Partial Public Class StampaDaLayout
                     If dsLayout.Tables(0).Select("idModulo = " & 6).Length > 0 Then
                         If Utility.TryParse(dr("note"), "") <> "" Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 6)(0)
-                            StampaNoteDocumento(idtipologia, dr, myRowLayout, myGfx)
+                            StampaNoteDocumento(idtipologia, dr, myRowLayout, gfx)
                         End If
                     End If
 
@@ -321,6 +321,8 @@ Partial Public Class StampaDaLayout
                 ' move on for each skipped column, so later values stay under their headers.
                 Dim myRows() As DataRow = dsLayout.Tables(0).Select("IdModulo = 13", "ColumnItem ASC")
                 For Each myRowRiferimenti In myRows
+                    ' The column read for this product's cell; the layout row itself stays as it is.
+                    Dim colonna As String = Utility.TryParse(myRowRiferimenti("ColonnaDBProdotti"), "")
                     ' A zero quantity leaves its cell empty.
                     If Utility.TryParse(myRowRiferimenti("ColonnaDBProdotti"), "").ToLower = "qta" And Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0) = 0 Then
                         'salto il campo quantità se vale 0
@@ -329,10 +331,8 @@ Partial Public Class StampaDaLayout
 
                         If Utility.TryParse(myRowRiferimenti("ColonnaDBProdotti"), "").ToLower = "prezzo" And Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0) = 0 Then
                             If InStr(Utility.TryParse(myRowRiferimenti("CustomOption"), "").ToLower, "accontoimpsuprezzosi") <> 0 Then
-                                ' This writes into the shared layout row. Every later product, and
-                                ' later documents using this dsLayout, will read "imponibile" for
-                                ' this column.
-                                myRowRiferimenti("ColonnaDBProdotti") = "imponibile"
+                                ' This product's cell shows its taxable amount instead.
+                                colonna = "imponibile"
                             Else
                                 'salto il campo prezzo il campo se vale 0
                                 myRowCells = myRowCells + 1
@@ -359,17 +359,17 @@ Partial Public Class StampaDaLayout
                             ' still advances.
                             Select Case myRowRiferimenti("TipoEtichetta")
                                 Case Is = "stringa"
-                                    myrow.Cells(myRowCells).AddParagraph(clearString(Utility.TryParse(p(myRowRiferimenti("ColonnaDBProdotti")), "")))
+                                    myrow.Cells(myRowCells).AddParagraph(clearString(Utility.TryParse(p(colonna), "")))
                                 Case Is = "decimal"
-                                    myrow.Cells(myRowCells).AddParagraph(clearString(Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0)))
+                                    myrow.Cells(myRowCells).AddParagraph(clearString(Utility.tryparseDecimal(p(colonna), 0)))
                                 Case Is = "euro"
-                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0), "2"))
+                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(colonna), 0), "2"))
                                 Case Is = "euro2"
-                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0), 2))
+                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(colonna), 0), 2))
                                 Case Is = "euro3"
-                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0), 3))
+                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(colonna), 0), 3))
                                 Case Is = "euro4"
-                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(myRowRiferimenti("ColonnaDBProdotti")), 0), 4))
+                                    myrow.Cells(myRowCells).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(p(colonna), 0), 4))
                             End Select
 
                             myRowCells = myRowCells + 1

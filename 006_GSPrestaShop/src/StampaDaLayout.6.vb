@@ -13,9 +13,9 @@ Imports GSModel
 Partial Public Class StampaDaLayout
 
     ''' <summary>
-    ''' Builds a "Descrizione" style from the layout row whose colonnadbprodotti matches colonnaDB.
-    ''' An empty font name or size falls back to the row with IdModulo 15, which must exist because
-    ''' element (0) of the Select result is read.
+    ''' Builds a "Descrizione" style from the layout row whose colonnadbprodotti matches colonnaDB,
+    ''' or else from the row with IdModulo 15, which must exist because element (0) of the Select
+    ''' result is read. An empty font name or size falls back to that row too.
     ''' </summary>
     Private Function GetFontDaColonnaDB(doc As MigraDocCore.DocumentObjectModel.Document, dslayout As DataSet, colonnaDB As String) As Style
 
@@ -30,6 +30,8 @@ Partial Public Class StampaDaLayout
                 Exit For
             End If
         Next
+        ' A layout with no such column measures with the product row's font.
+        If dreldett Is Nothing Then dreldett = dailayoutdett
 
         If Utility.TryParse(dreldett("ElementFontName"), "") <> "" Then
             style1.Font.Name = Utility.TryParse(dreldett("ElementFontName"), "")

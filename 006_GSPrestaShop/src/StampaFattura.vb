@@ -19,7 +19,7 @@ Public Class StampaFattura
     Private totaleAnticipazioni As Decimal = 0
     Private totaleIva As Decimal = 0
     Private XNFatt As Double = 30
-    Private immagine As String = ClsCurrent.CurrentPathAzienda
+    Private immagine As String = ClsCurrent.CurrentPathImgAziendale
     Private Const unicode As Boolean = False
     Private mydoc As PdfSharpCore.Pdf.PdfDocument
     Private mypag As PdfSharpCore.Pdf.PdfPage

@@ -29,7 +29,7 @@ Public Class StampaNotaCredito
     ''' The path is read once, when the instance is built. The logo is drawn only if a file exists
     ''' at this path.
     ''' </summary>
-    Dim immagine As String = ClsCurrent.CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
     Dim XIndirizzo As Double = 320
 
     Dim XmargineS As Double = 30

@@ -21,7 +21,7 @@ Public Class StampaProsLiqIVA
     Dim totaleAnticipazioni As Decimal = 0
     Dim totaleIva As Decimal = 0
     Dim XNFatt As Double = 30
-    Dim immagine As String = ClsCurrent.CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage
     Dim mygfx As XGraphics

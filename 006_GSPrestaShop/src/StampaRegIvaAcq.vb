@@ -25,7 +25,7 @@ Public Class StampaRegIvaAcq
 
     Dim XNFatt As Double = 30
     Private pathassoluto As String = ClsCurrent.CurrentPathFilePdf
-    Private immagine As String = ClsCurrent.CurrentPathAzienda
+    Private immagine As String = ClsCurrent.CurrentPathImgAziendale
     Private XIndirizzo As Double = 320
     Private XmargineS As Double = 30
     Private XmargineD As Double = 30

@@ -37,7 +37,7 @@ Public Class StampaRegIvaVendite
     ''' </summary>
     ''' <remarks></remarks>
     Dim pathassoluto As String = ClsCurrent.CurrentPathFilePdf
-    Dim immagine As String = ClsCurrent.CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
 
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage

@@ -21,7 +21,7 @@ Public Class StampaRegistriSpese
     Dim totaleIva As Decimal = 0
     Dim XNFatt As Double = 30
     Dim pathassoluto As String = ClsCurrent.CurrentPathFilePdf
-    Dim immagine As String = ClsCurrent.CurrentPathAzienda
+    Dim immagine As String = ClsCurrent.CurrentPathImgAziendale
 
     Dim mydoc As PdfDocument
     Dim mypag As PdfPage

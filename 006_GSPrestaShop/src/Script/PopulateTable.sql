@@ -298,6 +298,7 @@ CREATE TABLE [dbo].[Dat_LayoutStampa] (
     [IdDatLayout] int NOT NULL IDENTITY(1,1),
     [IdLayout] int NOT NULL,
     [idModulo] int NOT NULL,
+    [ColumnItem] int NULL,
     [Etichetta] varchar(100) NULL,
     [PosX] varchar(10) NULL,
     [PosY] varchar(10) NULL,
@@ -1030,4 +1031,189 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (7, 'Recesso', 0, 0, 0)
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
+GO
+-- Printing from layouts (StampaDocumentiDaLayout): the procedures it reads and one plain layout
+-- per document kind. @IdTipologia 5 (Bolla di reso) is a purchase document (FatturaAcquisto),
+-- every other kind an Ordine. Invoice referenced by a credit note, for its print.
+CREATE FUNCTION [dbo].[GetRifFatturaNC] (@IdOrdine bigint) RETURNS varchar(100)
+AS
+BEGIN
+    DECLARE @rif varchar(100)
+    SELECT @rif = 'Rif. Fattura n. ' + Protocollo + ' del ' + CONVERT(varchar(10), dataOrdine, 103) FROM Ordine WHERE idOrdine = @IdOrdine
+    RETURN @rif
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_DocumentoStampa_byID] @IdTipologia int, @IdOrdine bigint
+AS
+BEGIN
+    IF @IdTipologia = 5
+        SELECT CAST(NULL AS tinyint) AS IdSTFattura, IFo.indirizzo AS indSpedizione, FA.Note AS note, FA.numero AS NumeroFattura, FA.data AS DataFattura,
+            ISNULL('Rif. Fattura n. ' + FR.numero + ' del ' + CONVERT(varchar(10), FR.data, 103), FA.Note) AS FatturaRif, CAST(NULL AS varchar(100)) AS TipoDDT,
+            F.ragioneSociale AS RagSocFatt, F.cognome AS cognomeFatt, F.nome AS nomeFatt, IFo.indirizzo AS IndirizzoFatt, C.CAP AS Cap, C.Nome AS DesComune, P.Sigla, F.cf AS CodFiscFatt, F.piva AS PIvaFatt,
+            F.ragioneSociale AS RagSocSped, F.cognome AS cognomeSped, F.nome AS nomeSped, C.CAP AS CapS, C.Nome AS DesComuneS, P.Sigla AS provS, F.tel AS TelSped, F.cell AS CelSped,
+            FA.imponibile AS TotaleImponibile, FA.imposte AS TotaleIva, FA.totale AS TotaleOrdine,
+            CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(5,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
+            CAST(NULL AS varchar(100)) AS RitenutaDes, CAST(NULL AS decimal(12,2)) AS ImponibileRitenuta, CAST(NULL AS decimal(12,2)) AS TotaleRitenuta, FA.totale AS Dovuto,
+            CAST(NULL AS varchar(100)) AS CausaleTrasporto, CAST(NULL AS varchar(100)) AS AspettoBeni, CAST(NULL AS varchar(100)) AS incaricatoTrasporto, CAST(NULL AS varchar(100)) AS PortoTrasporto,
+            CAST(NULL AS datetime) AS DataOraIniTrasp, CAST(NULL AS int) AS colli, CAST(NULL AS decimal(12,2)) AS peso, CAST(NULL AS decimal(12,2)) AS pesoNetto, CAST(NULL AS varchar(100)) AS Vettore,
+            CAST(NULL AS varchar(500)) AS Annotazioni, CAST(NULL AS tinyint) AS IdRegime, CAST(NULL AS varchar(500)) AS TestoStampa
+        FROM FatturaAcquisto FA INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+            LEFT JOIN FatturaAcquisto FR ON FR.idFatturaAcquisto = FA.IdFattRelativa
+            LEFT JOIN IndirizzoFornitore IFo ON IFo.idFornitore = F.idFornitore AND (IFo.idIndirizzoFornitore = FA.IdIndirizzoSpedizione OR (FA.IdIndirizzoSpedizione IS NULL AND IFo.predefinito = 1))
+            LEFT JOIN Comune C ON C.IDComune = IFo.idComune
+            LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
+        WHERE FA.idFatturaAcquisto = @IdOrdine
+    ELSE
+        SELECT O.IdSTFattura, InS.indirizzo AS indSpedizione, O.note, O.Protocollo AS NumeroFattura, O.dataOrdine AS DataFattura,
+            ISNULL(dbo.GetRifFatturaNC(O.idOrdineRelativo), O.note) AS FatturaRif, TD.DesTipoDdt AS TipoDDT,
+            CL.ragioneSociale AS RagSocFatt, CL.cognome AS cognomeFatt, CL.nome AS nomeFatt, InC.indirizzo AS IndirizzoFatt, IndCom.CAP AS Cap, IndCom.Nome AS DesComune, IndProv.Sigla, CL.cf AS CodFiscFatt, CL.piva AS PIvaFatt,
+            ISNULL(InS.Company, CL.ragioneSociale) AS RagSocSped, ISNULL(InS.Cognome, CL.cognome) AS cognomeSped, ISNULL(InS.Nome, CL.nome) AS nomeSped, IndComS.CAP AS CapS, IndComS.Nome AS DesComuneS, IndProvS.Sigla AS provS, InS.Tel AS TelSped, InS.Cel AS CelSped,
+            O.imponibile AS TotaleImponibile, O.imposta AS TotaleIva, O.totale AS TotaleOrdine,
+            CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(5,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
+            CAST(NULL AS varchar(100)) AS RitenutaDes, CAST(NULL AS decimal(12,2)) AS ImponibileRitenuta, CAST(NULL AS decimal(12,2)) AS TotaleRitenuta, O.totale AS Dovuto,
+            CT.DesCauTras AS CausaleTrasporto, AB.DesAspBeni AS AspettoBeni, IT.DesIncTras AS incaricatoTrasporto, PT.DesPorto AS PortoTrasporto,
+            O.DataOraIniTrasp, O.colli, O.peso, O.pesoNetto, V.nome AS Vettore, O.Annotazioni, O.IdRegime, R.TestoStampa
+        FROM Ordine O LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
+            LEFT JOIN IndirizzoCliente InC ON InC.idIndirizzoCliente = O.idIndirizzoFatturazione
+            LEFT JOIN Comune IndCom ON IndCom.IDComune = InC.idComune
+            LEFT JOIN Provincia IndProv ON IndProv.IDProvincia = IndCom.IDProvincia
+            LEFT JOIN IndirizzoCliente InS ON InS.idIndirizzoCliente = O.idIndirizzoSpedizione
+            LEFT JOIN Comune IndComS ON IndComS.IDComune = InS.idComune
+            LEFT JOIN Provincia IndProvS ON IndProvS.IDProvincia = IndComS.IDProvincia
+            LEFT JOIN Bas_AspettoBeni AB ON AB.IdApsBeni = O.IdApsBeni
+            LEFT JOIN Bas_CausaliTrasporto CT ON CT.IdCauTras = O.IdCauTras
+            LEFT JOIN Bas_IncaricatoTrasporto IT ON IT.IdIncTras = O.IdIncTras
+            LEFT JOIN Bas_PortoTrasporto PT ON PT.IdPorto = O.IdPorto
+            LEFT JOIN Bas_TipoDDT TD ON TD.IdTipoDDT = O.IdTipoDDT
+            LEFT JOIN Vettore V ON V.idVettore = O.idVettore
+            LEFT JOIN Bas_Regimi R ON R.IdRegime = O.IdRegime
+        WHERE O.idOrdine = @IdOrdine
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ProdottiPerStampa] @IdTipologia int, @IdOrdine bigint
+AS
+BEGIN
+    IF @IdTipologia = 5
+    BEGIN
+        SELECT PF.Nome AS nome, P.riferimento, PF.qta, PF.prezzo, CAST(NULL AS decimal(5,2)) AS sconto, CAST(NULL AS decimal(12,4)) AS importosconto, PF.iva AS Iva, PF.qta * PF.prezzo AS Imponibile, CAST(NULL AS varchar(5)) AS misura
+        FROM ProdottoFatturaAcquisto PF LEFT JOIN Prodotto P ON P.idProdotto = PF.idProdotto WHERE PF.idFatturaAcquisto = @IdOrdine ORDER BY PF.IdFAProdotto
+        SELECT PF.iva AS PIva, 0 AS FLGFCI, SUM(PF.qta * PF.prezzo) AS SubImponibile, ROUND(SUM(PF.qta * PF.prezzo) * PF.iva / 100, 2) AS SubImposta, I.descrizione AS Tipologia
+        FROM ProdottoFatturaAcquisto PF LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PF.iva
+        WHERE PF.idFatturaAcquisto = @IdOrdine GROUP BY PF.iva, I.descrizione ORDER BY PF.iva DESC
+        SELECT PF.Nome, PF.qta * PF.prezzo AS lordo FROM ProdottoFatturaAcquisto PF WHERE PF.idFatturaAcquisto = @IdOrdine AND PF.IdTipologiaRow = 2
+    END
+    ELSE
+    BEGIN
+        SELECT PO.nome, PO.riferimento, PO.qta, PO.prezzo, PO.sconto, PO.ImportoSconto AS importosconto, PO.iva AS Iva, PO.Imponibile, PO.SiglaMisura AS misura
+        FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine ORDER BY PO.IdProdOrdine
+        SELECT PO.iva AS PIva, 0 AS FLGFCI, SUM(PO.Imponibile) AS SubImponibile, ROUND(SUM(PO.Imponibile) * PO.iva / 100, 2) AS SubImposta, I.descrizione AS Tipologia
+        FROM ProdottoOrdine PO LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PO.iva
+        WHERE PO.idOrdine = @IdOrdine GROUP BY PO.iva, I.descrizione ORDER BY PO.iva DESC
+        SELECT PO.nome AS Nome, PO.Lordo AS lordo FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine AND PO.IdTipologiaRow = 2
+    END
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_SpesePerStampa] @IdOrdine bigint
+AS
+SELECT BS.DesSpese, O.ImportoSpese * I.tasso / 100 + O.ImportoSpese AS SpeseConIva
+FROM Ordine O INNER JOIN Bas_Spese BS ON BS.IdSpese = O.IdSpese INNER JOIN Iva I ON I.idIva = O.IdIvaSpese
+WHERE O.idOrdine = @IdOrdine AND O.ImportoSpese <> 0
+GO
+CREATE PROCEDURE [dbo].[Sel_PagamentiPerStampa] @IdOrdine bigint
+AS
+SELECT P.data, P.importo, TP.nome, TP.descrizione
+FROM Pagamento P LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE P.idOrdine = @IdOrdine AND P.softdeleted = 0 ORDER BY P.data, P.idPagamento
+GO
+CREATE PROCEDURE [dbo].[Sel_LayoutStampa] @idLayout int, @IdTipologia int, @idTipoFattura int
+AS
+BEGIN
+    IF @idLayout = 0
+        SELECT TOP 1 @idLayout = IdLayout FROM Bas_LayoutStampa
+        WHERE IdTipoDoc = @IdTipologia AND FlgPredefinito = 1 AND (IdTipoFattura IS NULL OR IdTipoFattura = @idTipoFattura)
+        ORDER BY IdTipoFattura DESC
+    SELECT idModulo, ColumnItem, PosX, PosY, Width, Height, Borders, Etichetta, LabelFontName, LabelFontSize, LabelFontStyle, TextAlign,
+        ElementFontName, ElementFontSize, ElementFontStyle, ElementTextAlign, GrigliaTabella, TipoEtichetta, ColonnaDBProdotti, CustomOption
+    FROM Dat_LayoutStampa WHERE IdLayout = @idLayout ORDER BY idModulo, ColumnItem
+END
+GO
+SET IDENTITY_INSERT [dbo].[Bas_LayoutStampa] ON
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (1, 'Fattura', 1, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (2, 'Nota di credito', 2, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (3, 'Preventivo', 3, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (4, 'Bolla di reso', 5, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (5, 'Documento di trasporto', 6, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (6, 'Ordine', 7, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (7, 'Recesso', 8, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (8, 'Ricevuta fiscale', 10, 1)
+SET IDENTITY_INSERT [dbo].[Bas_LayoutStampa] OFF
+GO
+-- The invoice layout, on A4 in mm: logo, seller, customer, ship-to, type, notes, number, date, page,
+-- tax code, VAT no., the product table (12-15), VAT summary (16-18, 39), totals (19-22),
+-- payments and tax-regime note; fonts and alignment are set once for every row below.
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella]) VALUES
+(1, 1, NULL, NULL, '15mm', '12mm', '30mm', '15mm', NULL, NULL, NULL, NULL, NULL, NULL),
+(1, 2, NULL, NULL, '48mm', '12mm', '62mm', '35mm', NULL, '5mm', NULL, NULL, NULL, NULL),
+(1, 3, NULL, 'Destinatario', '115mm', '12mm', '80mm', '32mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 4, NULL, 'Destinazione', '115mm', '46mm', '80mm', '28mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 5, NULL, NULL, '15mm', '50mm', '95mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 6, NULL, NULL, '15mm', '62mm', '95mm', '12mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 7, NULL, NULL, '15mm', '77mm', '35mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 8, NULL, NULL, '52mm', '77mm', '30mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 9, NULL, NULL, '84mm', '77mm', '26mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 10, NULL, NULL, '115mm', '77mm', '38mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 11, NULL, NULL, '155mm', '77mm', '40mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 12, NULL, NULL, '15mm', '92mm', '180mm', '130mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 13, 1, 'Codice', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'riferimento', 'stringa', NULL),
+(1, 13, 2, 'Descrizione', NULL, NULL, '72mm', NULL, NULL, NULL, NULL, 'nome', 'stringa', NULL),
+(1, 13, 3, 'Q.tà', NULL, NULL, '14mm', NULL, NULL, NULL, NULL, 'qta', 'decimal', NULL),
+(1, 13, 4, 'Prezzo', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'prezzo', 'euro2', NULL),
+(1, 13, 5, 'Sconto', NULL, NULL, '16mm', NULL, NULL, NULL, NULL, 'sconto', 'decimal', NULL),
+(1, 13, 6, 'Iva', NULL, NULL, '12mm', NULL, NULL, NULL, NULL, 'Iva', 'decimal', NULL),
+(1, 13, 7, 'Importo', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'Imponibile', 'euro2', NULL),
+(1, 14, NULL, NULL, NULL, NULL, NULL, '6mm', NULL, NULL, NULL, NULL, NULL, NULL),
+(1, 15, NULL, NULL, NULL, NULL, NULL, '5mm', 'Bottom', NULL, NULL, NULL, NULL, NULL),
+(1, 16, NULL, 'Iva %', '15mm', '226mm', '18mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 17, NULL, 'Imponibile', '33mm', '226mm', '30mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 1),
+(1, 18, NULL, 'Imposta', '63mm', '226mm', '27mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 1),
+(1, 39, NULL, 'Aliquota', '90mm', '226mm', '45mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 19, NULL, 'Totale imponibile', '140mm', '226mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 20, NULL, 'Totale Iva', '140mm', '236mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 21, NULL, NULL, '140mm', '246mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 22, NULL, NULL, '140mm', '256mm', '55mm', '12mm', 'Top Bottom Left Right', NULL, '4mm', NULL, 'euro2', 0),
+(1, 23, NULL, NULL, '15mm', '248mm', '120mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 24, NULL, NULL, '15mm', '272mm', '180mm', '10mm', NULL, NULL, NULL, NULL, NULL, NULL)
+GO
+-- Credit note, quote, order, withdrawal and receipt as the invoice; the supplier return without
+-- charges and payments; the transport document without prices and totals, with its own columns
+-- and the transport boxes.
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella])
+SELECT L.IdLayout, D.idModulo, D.ColumnItem, D.Etichetta, D.PosX, D.PosY, D.Width, D.Height, D.Borders, D.LabelFontSize, D.ElementFontSize, D.ColonnaDBProdotti, D.TipoEtichetta, D.GrigliaTabella
+FROM Dat_LayoutStampa D INNER JOIN Bas_LayoutStampa L ON L.IdLayout IN (2, 3, 4, 5, 6, 7, 8)
+WHERE D.IdLayout = 1 AND NOT (L.IdLayout = 4 AND D.idModulo IN (21, 23)) AND NOT (L.IdLayout = 5 AND (D.idModulo = 13 OR D.idModulo BETWEEN 16 AND 24 OR D.idModulo = 39))
+GO
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella]) VALUES
+(5, 13, 1, 'Codice', NULL, NULL, '30mm', NULL, NULL, NULL, NULL, 'riferimento', 'stringa', NULL),
+(5, 13, 2, 'Descrizione', NULL, NULL, '115mm', NULL, NULL, NULL, NULL, 'nome', 'stringa', NULL),
+(5, 13, 3, 'U.M.', NULL, NULL, '15mm', NULL, NULL, NULL, NULL, 'misura', 'stringa', NULL),
+(5, 13, 4, 'Q.tà', NULL, NULL, '20mm', NULL, NULL, NULL, NULL, 'qta', 'decimal', NULL),
+(5, 25, NULL, NULL, '15mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 26, NULL, NULL, '60mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 27, NULL, NULL, '105mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 28, NULL, NULL, '150mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 29, NULL, NULL, '15mm', '236mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 30, NULL, NULL, '60mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 31, NULL, NULL, '90mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 32, NULL, NULL, '120mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 33, NULL, NULL, '150mm', '236mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 37, NULL, NULL, '15mm', '246mm', '180mm', '12mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 34, NULL, NULL, '15mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 35, NULL, NULL, '75mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 36, NULL, NULL, '135mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0)
+GO
+UPDATE [dbo].[Dat_LayoutStampa] SET [LabelFontName] = 'DejaVu Sans', [ElementFontName] = 'DejaVu Sans', [LabelFontSize] = ISNULL([LabelFontSize], '3mm'),
+    [ElementFontSize] = ISNULL([ElementFontSize], '3mm'), [LabelFontStyle] = 'Bold', [TextAlign] = 'Left', [ElementTextAlign] = CASE WHEN [TipoEtichetta] LIKE 'euro%' THEN 'Right' ELSE 'Left' END
+UPDATE [dbo].[Dat_LayoutStampa] SET [TextAlign] = 'Right' WHERE [idModulo] = 13 AND [TipoEtichetta] IN ('decimal', 'euro2')
+UPDATE [dbo].[Dat_LayoutStampa] SET [ElementFontStyle] = 'Bold' WHERE [idModulo] = 22
+UPDATE [dbo].[Dat_LayoutStampa] SET [Etichetta] = 'Recesso' WHERE [IdLayout] = 7 AND [idModulo] = 5
 GO
