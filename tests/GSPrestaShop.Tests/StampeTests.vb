@@ -45,6 +45,11 @@ Public Class StampeTests
         ClsCurrent.CurrentPathAzienda = Cartella
         ClsCurrent.CurrentPathImgAziendale = Cartella & "azienda.jpg"
         Directory.CreateDirectory(Cartella)
+        ' A company logo, drawn by every print in the box of layout row 1.
+        Using logo As New Drawing.Bitmap(300, 100)
+            Drawing.Graphics.FromImage(logo).Clear(Drawing.Color.SteelBlue)
+            logo.Save(ClsCurrent.CurrentPathImgAziendale, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
     End Sub
 
     Private Shared Function Comando(sql As String, valori As Object()) As SqlCommand
