@@ -22,7 +22,9 @@ Public Class Benvenuto
             dgrAzioni.Rows.Clear()
             For Each tipo In New BLLBasTipoAzioni().getListaPerDropDown().Where(Function(t) t.Key <> 0)
                 For Each az In azioni.getAzioniOrdiernedaEseguire(tipo.Key)
-                    dgrAzioni.Rows.Add(az.DataAzione, tipo.Value, az.NomeAzione, az.OggettoAzione, If(tipo.Key = 3, az.Cellulare, az.Email))
+                    Dim riga As New DataGridViewRow
+                    riga.CreateCells(dgrAzioni, az.DataAzione, tipo.Value, az.NomeAzione, az.OggettoAzione, If(tipo.Key = 3, az.Cellulare, az.Email))
+                    dgrAzioni.Rows.Add(riga)
                 Next
             Next
             dgrAzioni.Sort(colData, System.ComponentModel.ListSortDirection.Ascending)
