@@ -15,7 +15,7 @@ Partial Public Class FrmAccount
     ''' exception is shown to the user and stops the rest of the loading, so later controls keep
     ''' their designer values.
     ''' </summary>
-    Private Sub Opzioni_Load(sender As Object, e As EventArgs)
+    Private Sub Opzioni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             'Carica la configurazione del account per i mittenti dell'email
             Dim dtEmail = Utility.GetImpostazioniAccountEmail()
@@ -131,10 +131,14 @@ Partial Public Class FrmAccount
             txtPecSdi.Text = o.getValore
             ' The handlers run after all checkboxes are set, so anything they derive from the
             ' checked state matches the loaded values. They are called with Nothing for sender and
-            ' args, so they must not depend on either. Only these three handlers are run here.
+            ' args, so they must not depend on either. Each tab's handler is run here.
             ckbAbilitaMail_CheckedChanged(Nothing, Nothing)
             ckbAbilitaMailAZ_CheckedChanged(Nothing, Nothing)
             ckbAbilitaMailPecFE_CheckedChanged(Nothing, Nothing)
+            ckbAbilitaMailEva_CheckedChanged(Nothing, Nothing)
+            ckbAbilitaMailEvaCli_CheckedChanged(Nothing, Nothing)
+            ckbSMTPAbilitaEvaDisp_CheckedChanged(Nothing, Nothing)
+            ckbAbilitaMailRecesso_CheckedChanged(Nothing, Nothing)
 
         Catch ex As Exception
 

@@ -1127,7 +1127,7 @@ Partial Class FrmAccount
         Me.txtpwdPecFE.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.txtpwdPecFE.Size = New System.Drawing.Size(311, 20)
         Me.txtpwdPecFE.TabIndex = 124
-        Me.txtpwdPecFE.Tag = "SMTPPwdAZ"
+        Me.txtpwdPecFE.Tag = "SMTPPwdPecFE"
         'Label41
         Me.Label41.AutoSize = True
         Me.Label41.Location = New System.Drawing.Point(60, 116)
@@ -1142,7 +1142,7 @@ Partial Class FrmAccount
         Me.txtemailPecFE.Name = "txtemailPecFE"
         Me.txtemailPecFE.Size = New System.Drawing.Size(311, 20)
         Me.txtemailPecFE.TabIndex = 122
-        Me.txtemailPecFE.Tag = "SMTPMailAZ"
+        Me.txtemailPecFE.Tag = "SMTPMailPecFE"
         'txtuserPecFE
         Me.txtuserPecFE.BackColor = System.Drawing.Color.Yellow
         Me.txtuserPecFE.Location = New System.Drawing.Point(120, 87)
@@ -1150,7 +1150,7 @@ Partial Class FrmAccount
         Me.txtuserPecFE.Name = "txtuserPecFE"
         Me.txtuserPecFE.Size = New System.Drawing.Size(311, 20)
         Me.txtuserPecFE.TabIndex = 123
-        Me.txtuserPecFE.Tag = "SMTPUserAZ"
+        Me.txtuserPecFE.Tag = "SMTPUserPecFE"
         'txtSmtpPecFE
         Me.txtSmtpPecFE.BackColor = System.Drawing.Color.Yellow
         Me.txtSmtpPecFE.Location = New System.Drawing.Point(120, 37)
@@ -1158,7 +1158,7 @@ Partial Class FrmAccount
         Me.txtSmtpPecFE.Name = "txtSmtpPecFE"
         Me.txtSmtpPecFE.Size = New System.Drawing.Size(311, 20)
         Me.txtSmtpPecFE.TabIndex = 121
-        Me.txtSmtpPecFE.Tag = "SMTPServerAZ"
+        Me.txtSmtpPecFE.Tag = "SMTPServerPecFE"
         'Label42
         Me.Label42.AutoSize = True
         Me.Label42.Location = New System.Drawing.Point(81, 66)

@@ -169,9 +169,10 @@ Partial Public Class FrmAccount
 #End Region
 
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
-        ' The form is only hidden, so the instance and its entered values stay alive for the next
-        ' time it is shown.
-        Me.Hide()
+        ' Opened with ShowDialog (Opzioni), so closing only hides it: the instance and its entered
+        ' values stay alive. Hide would end the dialog too, but under Mono it leaves the other
+        ' windows disabled.
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -205,14 +206,14 @@ Partial Public Class FrmAccount
         End If
 
         If ckbAbilitaMailAZ.Checked And (txtSmtpAZ.Text.Trim = "" Or txtemailAZ.Text.Trim = "" Or txtuserAZ.Text.Trim = "" Or txtpwdAZ.Text.Trim = "") Then
-            msg = "- valorizzare tutti i campi obbligatori (in giallo) nel Tab ""E-mail da Azioni"""
+            msg += vbCrLf & "- valorizzare tutti i campi obbligatori (in giallo) nel Tab ""E-mail da Azioni"""
         End If
 
         ' The e-invoicing tab is incomplete if the SDI address, server, sender address, user or
         ' password is blank. The SDI address is checked here even though it is stored as a setting
         ' and not on account 8.
         If ckbAbilitaMailPecFE.Checked And (Not (txtPecSdi.Text.Trim <> "" AndAlso txtSmtpPecFE.Text.Trim <> "" AndAlso txtemailPecFE.Text.Trim <> "" AndAlso txtuserPecFE.Text.Trim <> "") OrElse txtpwdPecFE.Text.Trim = "") Then
-            msg = "- valorizzare tutti i campi obbligatori (in giallo) nel Tab 'PEC per Fatturazione Elettronica'"
+            msg += vbCrLf & "- valorizzare tutti i campi obbligatori (in giallo) nel Tab 'PEC per Fatturazione Elettronica'"
         End If
 
         If Not msg.Equals("") Then

@@ -47,7 +47,7 @@ Partial Public Class FrmAccount
             ' Credentials, which would drop the user name and password.
             smtp.UseDefaultCredentials = False
             smtp.Credentials = New NetworkCredential(userCheck, pwdCheck)
-            smtp.EnableSsl = ckbSSL.Checked
+            smtp.EnableSsl = ckbSSLEva.Checked
             ' Send blocks the UI thread until the server answers or Timeout runs out (100000 ms by
             ' default). The wait cursor covers that time.
             smtp.Send(message)
@@ -80,7 +80,7 @@ Partial Public Class FrmAccount
             smtp.DeliveryMethod = SmtpDeliveryMethod.Network
             smtp.UseDefaultCredentials = False
             smtp.Credentials = New NetworkCredential(userCheck, pwdCheck)
-            smtp.EnableSsl = ckbSSL.Checked
+            smtp.EnableSsl = ckbSMTPSSLEvaCli.Checked
             smtp.Send(message)
             MessageBox.Show("Email inviata con successo!", SupportUtility.Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -110,7 +110,7 @@ Partial Public Class FrmAccount
             smtp.DeliveryMethod = SmtpDeliveryMethod.Network
             smtp.UseDefaultCredentials = False
             smtp.Credentials = New NetworkCredential(userCheck, pwdCheck)
-            smtp.EnableSsl = ckbSSL.Checked
+            smtp.EnableSsl = ckbSMTPSSLEvaDisp.Checked
             smtp.Send(message)
             MessageBox.Show("Email inviata con successo!", SupportUtility.Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -144,6 +144,34 @@ Partial Public Class FrmAccount
             smtp.Credentials = New NetworkCredential(userCheck, pwdCheck)
             ' In SmtpClient, EnableSsl means STARTTLS on the same connection, not implicit TLS.
             smtp.EnableSsl = ckbSSLRecesso.Checked
+            smtp.Send(message)
+            MessageBox.Show("Email inviata con successo!", SupportUtility.Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Catch ex As Exception
+            mostraErrore(ex)
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Test of the "Email da Azioni" account (2), as the other tabs' tests.
+    ''' </summary>
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Try
+            Salva(False)
+            Me.Cursor = Cursors.WaitCursor
+            Dim fromAddress As String = SupportUtility.Utility.TryParse(txtemailAZ.Text, "")
+            Dim message As New System.Net.Mail.MailMessage()
+            message.From = New System.Net.Mail.MailAddress(fromAddress, fromAddress)
+            message.[To].Add(fromAddress.Replace(";", ","))
+            message.Subject = "Email di test da " & SupportUtility.Utility.projectName
+            message.Body = "Test avvenuto con successo"
+            message.IsBodyHtml = False
+            Dim smtp As New SmtpClient(SupportUtility.Utility.TryParse(txtSmtpAZ.Text, ""))
+            smtp.DeliveryMethod = SmtpDeliveryMethod.Network
+            smtp.UseDefaultCredentials = False
+            smtp.Credentials = New NetworkCredential(SupportUtility.Utility.TryParse(txtuserAZ.Text, ""), SupportUtility.Utility.TryParse(txtpwdAZ.Text, ""))
+            smtp.EnableSsl = ckbSSLAZ.Checked
             smtp.Send(message)
             MessageBox.Show("Email inviata con successo!", SupportUtility.Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
