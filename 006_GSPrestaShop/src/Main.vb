@@ -1,12 +1,16 @@
 ''' <summary>
 ''' The MDI parent the program opens after the company is chosen. "Nuovo" holds the items that
 ''' FrmLicencing shows once the product is activated; "Gestione" holds one item for each screen
-''' that no other screen opens.
+''' that no other screen opens. Its first child is the welcome screen (Benvenuto); Azienda opens
+''' over it until the first-run setup has been gone through.
 ''' </summary>
 Public Class Main
 
     Private Sub Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Text = projectName & " - " & ClsCurrent.CurrentDBAliasName
+        Apri(Benvenuto)
+        ' Azienda saves "zavesetting" when its setup is gone through.
+        If New Setting("zavesetting").getValore() <> "no" Then Apri(Azienda)
     End Sub
 
     ''' <summary>
@@ -27,6 +31,10 @@ Public Class Main
 
     Private Sub StampaRegistriSpeseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StampaRegistriSpeseToolStripMenuItem.Click
         Apri(New FrmStampaRegistriSpese)
+    End Sub
+
+    Private Sub AttivaProdottoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AttivaProdottoToolStripMenuItem.Click
+        Apri(New FrmLicencing)
     End Sub
 
     Private Sub OpzioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpzioniToolStripMenuItem.Click
