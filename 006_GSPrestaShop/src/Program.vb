@@ -1,5 +1,7 @@
 Imports System.IO
 Imports GestionaleSempliceDataModels
+Imports Quartz
+Imports Quartz.Impl
 
 ''' <summary>
 ''' The start: the server address (FrmTestConnessioneDB) when Settings\db.set is missing or the
@@ -30,6 +32,7 @@ Public Module Program
             End Using
             If String.IsNullOrEmpty(CurrentSession.CurrentDBName) Then Return
             PreparaDatabase(CurrentSession.CurrentDBName, CurrentSession.DbConnection)
+            AvviaScheduler()
             Application.Run(My.Forms.Main)
         Catch ex As Exception
             mostraErrore(ex)
@@ -42,6 +45,18 @@ Public Module Program
     ''' </summary>
     Public Sub PreparaDatabase(nome As String, connessione As String)
         License.Script.ValidaDatabase(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar), nome, VersioneDatabase, "Aggiornamento", connessione, CurrentSession.DbMasterConnection)
+    End Sub
+
+    ''' <summary>
+    ''' Starts the scheduler: every minute ScheduleEmail and ScheduleSms queue the company's e-mail
+    ''' and SMS actions due today for the jobs Email and Sms.
+    ''' </summary>
+    Public Sub AvviaScheduler()
+        Dim sched As IScheduler = New StdSchedulerFactory().GetScheduler().Result
+        For Each job In {JobBuilder.Create(Of Scheduler.ScheduleEmail).Build(), JobBuilder.Create(Of Scheduler.ScheduleSms).Build()}
+            sched.ScheduleJob(job, TriggerBuilder.Create().StartNow().WithSimpleSchedule(Function(s) s.WithIntervalInMinutes(1).RepeatForever()).Build()).Wait()
+        Next
+        sched.Start().Wait()
     End Sub
 
     Public Function ServerRaggiungibile() As Boolean

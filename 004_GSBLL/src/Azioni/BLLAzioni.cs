@@ -29,9 +29,10 @@ namespace GSBLL.Azioni
         {
             try
             {
-                // Picks actions not yet done and due by the end of today. TruncateTime compares
-                // dates only, so actions later today are included. Oldest come first.
-                return Mapper.Map<ICollection<DTOAzioneSend>>(_service.FindAll(f => f.IdTipoAzione == idtipoazione && f.DataEvasione == null &&
+                // Picks actions not yet done nor taken in charge, and due by the end of today.
+                // TruncateTime compares dates only, so actions later today are included. Oldest
+                // come first.
+                return Mapper.Map<ICollection<DTOAzioneSend>>(_service.FindAll(f => f.IdTipoAzione == idtipoazione && f.DataEvasione == null && f.DataPreCarico == null &&
                     DbFunctions.TruncateTime(f.DataAzione) <= DbFunctions.TruncateTime(DateTime.Now)).OrderBy(o=>o.DataAzione).ToList());
             }
             catch (Exception)

@@ -24,7 +24,7 @@ Namespace Scheduler
             Try
 
                 'Evito che 2 job concorrenti  interferiscano fra loro
-                Call sched.PauseJob(New JobKey("qrzemailjob"))
+                Call sched.PauseJob(New JobKey("qrzemailjob", "emailgroup"))
 
                 System.Threading.Thread.Sleep(5000)
                 Dim azbl As New BLLAzioni
@@ -56,7 +56,7 @@ Namespace Scheduler
 
             Finally
                 ' Runs even when fetching or scheduling throws.
-                Call sched.ResumeJob(New JobKey("qrzemailjob"))
+                Call sched.ResumeJob(New JobKey("qrzemailjob", "emailgroup"))
             End Try
 
         End Function

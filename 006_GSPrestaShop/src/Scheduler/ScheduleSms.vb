@@ -28,7 +28,7 @@ Namespace Scheduler
                 Dim SmsOauth As String = Utility.TryParse(setting_smsoauth.getValore, "")
 
                 'Evito che 2 job concorrenti interferiscano fra loro
-                Call sched.PauseJob(New JobKey("qrzsmsjob"))
+                Call sched.PauseJob(New JobKey("qrzsmsjob", "smsgroup"))
 
 
                 System.Threading.Thread.Sleep(5000)
@@ -62,7 +62,7 @@ Namespace Scheduler
 
             Finally
                 ' Runs even when reading the setting or scheduling throws.
-                Call sched.ResumeJob(New JobKey("qrzsmsjob"))
+                Call sched.ResumeJob(New JobKey("qrzsmsjob", "smsgroup"))
             End Try
 
         End Function
