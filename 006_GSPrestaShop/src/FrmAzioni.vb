@@ -721,7 +721,7 @@ Public Class FrmAzioni
 
                 filepathlocal = Utility.TryParse(ofdCaricaAllegato.FileName, "").Trim
 
-                nomefile = filepathlocal.Substring(filepathlocal.LastIndexOf("\") + 1, filepathlocal.Length - filepathlocal.LastIndexOf("\") - 1)
+                nomefile = Path.GetFileName(filepathlocal)
 
                 filePath = cartellatemp & nomefile
                 percorsoget = "Azioni\" & idazione.ToString & "\" & nomefile

@@ -33,6 +33,8 @@ Partial Class Main
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -116,6 +118,17 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        '
+        'AzioniToolStripMenuItem
+        '
+        Me.AzioniToolStripMenuItem.Name = "AzioniToolStripMenuItem"
+        Me.AzioniToolStripMenuItem.Text = "Nuova azione"
+        '
+        'ElencoAzioniToolStripMenuItem
+        '
+        Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
+        Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
         '
         'Main
         '
@@ -148,4 +161,6 @@ Partial Class Main
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -33,4 +33,15 @@ Public Class Main
         Apri(New Opzioni)
     End Sub
 
+    Private Sub AzioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AzioniToolStripMenuItem.Click
+        Apri(New FrmAzioni)
+    End Sub
+
+    ''' <summary>
+    ''' The default instance, which FrmAzioni reloads after a save.
+    ''' </summary>
+    Private Sub ElencoAzioniToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ElencoAzioniToolStripMenuItem.Click
+        Apri(FrmEleAzioni)
+    End Sub
+
 End Class

@@ -1031,3 +1031,57 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
+
+-- Actions (FrmAzioni, FrmCercaTestiAzioni, FrmEleAzioni through BLLAzioni.ListaAzioniPaging).
+-- An action's recipient: a customer as surname, name and company name, a supplier by company name.
+CREATE PROCEDURE [dbo].[Sel_Dat_AzioneByID] @idazione bigint
+AS
+SELECT a.IdTipoAzione AS idTipoAzione, a.DataAzione, a.NomeAzione,
+    CASE WHEN a.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') + ' ' + ISNULL(c.ragioneSociale, '')) END AS Destinatario,
+    a.OggettoAzione, a.TestoAzione, a.DesEsitoAzione, a.DataEvasione, a.IdCliente AS idCliente, a.IdFornitore AS idFornitore,
+    a.Cellulare, a.Email, a.DataPreCarico AS dataPreCarico
+FROM [dbo].[Dat_Azioni] a
+LEFT JOIN [dbo].[Cliente] c ON c.idCliente = a.IdCliente
+LEFT JOIN [dbo].[Fornitore] f ON f.idFornitore = a.IdFornitore
+WHERE a.IdAzione = @idazione
+GO
+CREATE PROCEDURE [dbo].[Sel_Lista_AllegatiAzione] @idAzione bigint
+AS
+SELECT IdAllegato, IdAzione AS idAzione, Percorso AS percorso, DataCaricamento AS datacaricamento
+FROM [dbo].[Dat_AllegatiAzione]
+WHERE IdAzione = @idAzione
+ORDER BY IdAllegato
+GO
+-- The other actions that hold the same attachment file: the file is deleted only when none does.
+CREATE PROCEDURE [dbo].[Sel_Azioni_ByPercorsoAllegato] @idazione bigint, @percorso varchar(500)
+AS
+SELECT IdAzione
+FROM [dbo].[Dat_AllegatiAzione]
+WHERE Percorso = @percorso AND IdAzione <> @idazione
+GO
+-- The texts already sent to customers (@selCLiFor 0) or suppliers (1), each once with its last date.
+CREATE PROCEDURE [dbo].[Sel_TestoAzioniPaging] @intPage int, @intPageSize int, @OrderBY varchar(100), @DataDal datetime, @DataAl datetime, @selCLiFor smallint
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT TestoAzione, MAX(DataAzione) AS DataAzione, COUNT(*) OVER () AS intTotalHits FROM [dbo].[Dat_Azioni] WHERE '
+    + CASE WHEN @selCLiFor = 1 THEN N'IdFornitore' ELSE N'IdCliente' END
+    + N' IS NOT NULL AND (@DataDal IS NULL OR CAST(DataAzione AS date) >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR CAST(DataAzione AS date) <= CAST(@DataAl AS date))'
+    + N' GROUP BY TestoAzione ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @DataDal datetime, @DataAl datetime', @intPage, @intPageSize, @DataDal, @DataAl
+GO
+-- One page of actions. @varchar: a condition on the columns of o (Dat_Azioni), or empty; @Evase: -1 all, 0 to do, 1 done.
+CREATE PROCEDURE [dbo].[Sel_ListaAzioniPaging] @intPage int, @intPageSize int, @OrderBY varchar(100), @varchar varchar(1000), @DataDal datetime, @DataAl datetime, @Evase int, @idTipoAzione int
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT o.IdAzione, o.IdTipoAzione, o.TestoAzione, o.NomeAzione, o.OggettoAzione, o.DataAzione, o.Cellulare, o.Email, o.DataEvasione, o.DataPreCarico, o.DesEsitoAzione,'
+    + N' o.IdCliente, o.IdFornitore, o.IdOrdine, t.DesTipoAzione, CASE WHEN o.IdCliente IS NOT NULL THEN ''Cliente'' WHEN o.IdFornitore IS NOT NULL THEN ''Fornitore'' END AS TipoDestinatario,'
+    + N' CASE WHEN o.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(ISNULL(c.cognome, '''') + '' '' + ISNULL(c.nome, '''') + '' '' + ISNULL(c.ragioneSociale, '''')) END AS Destinatario,'
+    + N' CAST(COUNT(*) OVER () AS int) AS TotalHits'
+    + N' FROM [dbo].[Dat_Azioni] o INNER JOIN [dbo].[Bas_TipoAzioni] t ON t.IdTipoAzione = o.IdTipoAzione'
+    + N' LEFT JOIN [dbo].[Cliente] c ON c.idCliente = o.IdCliente LEFT JOIN [dbo].[Fornitore] f ON f.idFornitore = o.IdFornitore'
+    + N' WHERE (@idTipoAzione IS NULL OR o.IdTipoAzione = @idTipoAzione) AND (@DataDal IS NULL OR o.DataAzione >= @DataDal) AND (@DataAl IS NULL OR o.DataAzione <= @DataAl)'
+    + N' AND (@Evase = -1 OR (@Evase = 1 AND o.DataEvasione IS NOT NULL) OR (@Evase = 0 AND o.DataEvasione IS NULL))'
+    + CASE WHEN ISNULL(@varchar, '') = '' THEN N'' ELSE N' AND ' + @varchar END
+    + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @DataDal datetime, @DataAl datetime, @Evase int, @idTipoAzione int', @intPage, @intPageSize, @DataDal, @DataAl, @Evase, @idTipoAzione
+GO
