@@ -77,7 +77,7 @@ Public Class DatabaseTests
         GSPrestaShop.Program.PreparaDatabase(nome, CurrentSession.DbConnection)
         Using db As New GSDataModel
             Assert.Contains(db.Iva.ToList(), Function(i) i.predefinito)
-            Assert.Empty(db.Impostazioni.ToList())
+            Assert.DoesNotContain(db.Impostazioni.ToList(), Function(i) i.chiave = "TestAvvio")
         End Using
         Call New Setting("TestAvvio", "primo").save()
         Call New Setting("TestAvvio", "secondo").save()

@@ -1,5 +1,4 @@
 Imports System.Collections.Specialized
-Imports System.Configuration
 Imports System.Net
 Imports GSBLL.Azioni
 Imports GSModel.Azioni
@@ -8,7 +7,7 @@ Imports Quartz
 Namespace Scheduler
     ''' <summary>
     ''' Sends the SMS action that ScheduleSms queued (JobData "idazione", "smsOAuth"): the mobile
-    ''' number and the text go by HTTP POST to the gateway at appSettings SmsGateway, with the
+    ''' number and the text go by HTTP POST to the gateway at the setting SMSGATEWAY, with the
     ''' SMSOAUTH code as bearer token; then the action is marked done (ValidaAzioni), or released on
     ''' an error (RegistraErroreAzioni), so a later run tries it again.
     ''' </summary>
@@ -22,7 +21,7 @@ Namespace Scheduler
                 Dim azione As DTOAzioneSend = azbl.Get(idazione)
                 Using client As New WebClient
                     client.Headers(HttpRequestHeader.Authorization) = "Bearer " & context.MergedJobDataMap.GetString("smsOAuth")
-                    client.UploadValues(ConfigurationManager.AppSettings("SmsGateway"), New NameValueCollection From {{"destinatario", azione.Cellulare}, {"testo", azione.TestoAzione}})
+                    client.UploadValues(New Setting("SMSGATEWAY").getValore(), New NameValueCollection From {{"destinatario", azione.Cellulare}, {"testo", azione.TestoAzione}})
                 End Using
                 azbl.ValidaAzioni(idazione, "SMS inviato")
             Catch ex As Exception

@@ -1033,11 +1033,14 @@ SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
 
 -- Actions (FrmAzioni, FrmCercaTestiAzioni, FrmEleAzioni through BLLAzioni.ListaAzioniPaging).
+-- The SMS gateway the scheduler's Sms job sends to: the stand-in of this machine (stubs/SmsGateway).
+INSERT INTO [dbo].[Impostazioni] ([chiave], [valore]) VALUES ('SMSGATEWAY', 'http://127.0.0.1:8090/sms')
+GO
 -- An action's recipient: a customer as surname, name and company name, a supplier by company name.
 CREATE PROCEDURE [dbo].[Sel_Dat_AzioneByID] @idazione bigint
 AS
 SELECT a.IdTipoAzione AS idTipoAzione, a.DataAzione, a.NomeAzione,
-    CASE WHEN a.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') + ' ' + ISNULL(c.ragioneSociale, '')) END AS Destinatario,
+    CASE WHEN a.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(RTRIM(ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') + ' ' + ISNULL(c.ragioneSociale, ''))) END AS Destinatario,
     a.OggettoAzione, a.TestoAzione, a.DesEsitoAzione, a.DataEvasione, a.IdCliente AS idCliente, a.IdFornitore AS idFornitore,
     a.Cellulare, a.Email, a.DataPreCarico AS dataPreCarico
 FROM [dbo].[Dat_Azioni] a
@@ -1075,7 +1078,7 @@ AS
 DECLARE @sql nvarchar(max)
 SET @sql = N'SELECT o.IdAzione, o.IdTipoAzione, o.TestoAzione, o.NomeAzione, o.OggettoAzione, o.DataAzione, o.Cellulare, o.Email, o.DataEvasione, o.DataPreCarico, o.DesEsitoAzione,'
     + N' o.IdCliente, o.IdFornitore, o.IdOrdine, t.DesTipoAzione, CASE WHEN o.IdCliente IS NOT NULL THEN ''Cliente'' WHEN o.IdFornitore IS NOT NULL THEN ''Fornitore'' END AS TipoDestinatario,'
-    + N' CASE WHEN o.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(ISNULL(c.cognome, '''') + '' '' + ISNULL(c.nome, '''') + '' '' + ISNULL(c.ragioneSociale, '''')) END AS Destinatario,'
+    + N' CASE WHEN o.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(RTRIM(ISNULL(c.cognome, '''') + '' '' + ISNULL(c.nome, '''') + '' '' + ISNULL(c.ragioneSociale, ''''))) END AS Destinatario,'
     + N' CAST(COUNT(*) OVER () AS int) AS TotalHits'
     + N' FROM [dbo].[Dat_Azioni] o INNER JOIN [dbo].[Bas_TipoAzioni] t ON t.IdTipoAzione = o.IdTipoAzione'
     + N' LEFT JOIN [dbo].[Cliente] c ON c.idCliente = o.IdCliente LEFT JOIN [dbo].[Fornitore] f ON f.idFornitore = o.IdFornitore'
