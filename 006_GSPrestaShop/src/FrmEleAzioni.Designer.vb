@@ -39,8 +39,8 @@ Partial Class FrmEleAzioni
         Me.dgLista.Columns.Add("DataEvasione", "Evasa il")
         Me.dgLista.Columns.Add("DesEsitoAzione", "Esito")
         Me.dgLista.Columns(0).Visible = False
-        Me.dgLista.Columns(1).Width = 110
-        Me.dgLista.Columns(6).Width = 110
+        Me.dgLista.Columns(1).Width = 125
+        Me.dgLista.Columns(6).Width = 125
         Me.dgLista.Columns(4).Width = 180
         Me.dgLista.Columns(5).Width = 160
         '
