@@ -34,6 +34,8 @@ Partial Class Main
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -117,6 +119,17 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        '
+        'AzioniToolStripMenuItem
+        '
+        Me.AzioniToolStripMenuItem.Name = "AzioniToolStripMenuItem"
+        Me.AzioniToolStripMenuItem.Text = "Nuova azione"
+        '
+        'ElencoAzioniToolStripMenuItem
+        '
+        Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
+        Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
         '
         'ProdottiToolStripMenuItem
         '
@@ -155,4 +168,6 @@ Partial Class Main
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
