@@ -31,6 +31,8 @@ Partial Class Main
         Me.GestioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GestioneUtentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RepMagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
@@ -93,7 +95,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -106,6 +108,16 @@ Partial Class Main
         '
         Me.MovimentiToolStripMenuItem.Name = "MovimentiToolStripMenuItem"
         Me.MovimentiToolStripMenuItem.Text = "Tipi di movimento"
+        '
+        'MagazzinoToolStripMenuItem
+        '
+        Me.MagazzinoToolStripMenuItem.Name = "MagazzinoToolStripMenuItem"
+        Me.MagazzinoToolStripMenuItem.Text = "Movimenti di magazzino"
+        '
+        'RepMagazzinoToolStripMenuItem
+        '
+        Me.RepMagazzinoToolStripMenuItem.Name = "RepMagazzinoToolStripMenuItem"
+        Me.RepMagazzinoToolStripMenuItem.Text = "Report magazzino"
         '
         'StampaRegistriSpeseToolStripMenuItem
         '
@@ -146,6 +158,8 @@ Partial Class Main
     Friend WithEvents GestioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GestioneUtentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RepMagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

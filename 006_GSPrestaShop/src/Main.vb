@@ -25,6 +25,15 @@ Public Class Main
         Apri(New FrmMovimenti)
     End Sub
 
+    ''' <summary>The default instance, which FrmEleRecesso reloads after a deletion.</summary>
+    Private Sub MagazzinoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MagazzinoToolStripMenuItem.Click
+        Apri(FrmMagazzino)
+    End Sub
+
+    Private Sub RepMagazzinoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RepMagazzinoToolStripMenuItem.Click
+        Apri(New FrmRepMagazzino)
+    End Sub
+
     Private Sub StampaRegistriSpeseToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles StampaRegistriSpeseToolStripMenuItem.Click
         Apri(New FrmStampaRegistriSpese)
     End Sub

@@ -1031,3 +1031,92 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
+-- Stock (FrmMagazzino, ClsMagazzino, FrmRepMagazzino, StampaGiacenze): movements paged and one by id,
+-- the stock report and the stock at a date. A load (segno 1) adds, an unload takes away; the stock of
+-- the report is the shop's last imported stock plus the log rows not yet sent to the shop.
+CREATE PROCEDURE [dbo].[Sel_ListaMovimentiPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(100),
+    @varchar nvarchar(1000),
+    @IdShop tinyint
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT mm.idMovimento, mm.idProdotto, mm.DesMovimento AS Nome, mm.segno, '
+        + N'CASE WHEN o.idOrdine IS NOT NULL THEN td.DesTipoDoc + '' n. '' + CAST(o.numero AS nvarchar(20)) + ISNULL(nd.NameNumDoc, '''') '
+        + N'WHEN fa.idFatturaAcquisto IS NOT NULL THEN ''Fattura di acquisto n. '' + ISNULL(fa.numero, '''') ELSE '''' END AS NumDocumento, '
+        + N'mm.data, mm.qta, mm.causale, mm.Id_Product_Attribute, COUNT(*) OVER () AS intTotalHits '
+        + N'FROM MovimentoMagazzino mm '
+        + N'LEFT JOIN Ordine o ON o.idOrdine = mm.idDocumentoVendita '
+        + N'LEFT JOIN Bas_TipologiaDocumento td ON td.IdTipoDoc = o.tipologia '
+        + N'LEFT JOIN Bas_NumerazioneDocumenti nd ON nd.IdNumDoc = o.IdNumDoc '
+        + N'LEFT JOIN FatturaAcquisto fa ON fa.idFatturaAcquisto = mm.idFatturaAcquisto '
+        + N'WHERE mm.id_shop = @IdShop'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N', mm.idMovimento OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @IdShop tinyint', @intPage, @intPageSize, @IdShop
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_MovimentoMagazzinoByID]
+    @id bigint
+AS
+BEGIN
+    SELECT idMovimento, idProdotto, idTipoMovimento, data, qta, lotto, scadenza, causale, segno, idCliente, idFornitore,
+        idFatturaAcquisto, idDocumentoVendita, prezzoAcquisto, prezzoVendita
+    FROM MovimentoMagazzino WHERE idMovimento = @id
+END
+GO
+-- One row a product, or a row for each of its combinations with @AddCombinazioni 1; @FlgMovMagazzino -1
+-- takes every product type. The name is the shop's in that language, else the product's own.
+CREATE PROCEDURE [dbo].[Sel_ReportGiacenzaMagazzinoPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(100),
+    @varchar nvarchar(1000),
+    @IdLang int,
+    @AddCombinazioni int,
+    @FlgMovMagazzino int,
+    @IdShop tinyint
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT p.idProdotto, WPL.name AS Nome, '
+        + N'ISNULL(STUFF((SELECT '', '' + al.name FROM WPS_product_attribute_combination c JOIN WPS_attribute_lang al ON al.id_attribute = c.id_attribute AND al.id_lang = @IdLang WHERE c.id_product_attribute = WPA.id_product_attribute FOR XML PATH('''')), 1, 2, ''''), '''') AS Combinazione, '
+        + N'ISNULL(WPSA.quantity, 0) + ISNULL(lm.qta, 0) AS quantity, '
+        + N'ISNULL(NULLIF(WPA.reference, ''''), p.riferimento) AS riferimento, ISNULL(NULLIF(WPA.ean13, ''''), p.ean) AS ean, WS.name AS DesShop, '
+        + N'ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) AS prezzo, (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0)) * (100 + ISNULL(i.tasso, 0)) / 100 AS prezzoii, '
+        + N'ISNULL(p.CostoAcquisto, 0) AS CostoAcquisto, ISNULL(p.CostoAcquisto, 0) * (100 + ISNULL(ia.tasso, 0)) / 100 AS CostoAcquistoii, '
+        + N'ISNULL(acq.CostoTotaleAcq, 0) AS CostoTotaleAcq, ISNULL(acq.QtaAcquistate, 0) AS QtaAcquistate, '
+        + N'ISNULL(acq.CostoTotaleAcq / NULLIF(acq.QtaAcquistate, 0), 0) AS CostoMedioAcq, COUNT(*) OVER () AS intTotalHits '
+        + N'FROM Prodotto p '
+        + N'JOIN Bas_TipologiaProdotti tp ON tp.IdTipoProd = p.tipologia '
+        + N'JOIN (SELECT pr.idProdotto AS id_product, ISNULL(pl.name, pr.nome) AS name FROM Prodotto pr LEFT JOIN WPS_product_lang pl ON pl.id_product = pr.idProdotto AND pl.id_lang = @IdLang AND pl.id_shop = @IdShop) WPL ON WPL.id_product = p.idProdotto '
+        + N'LEFT JOIN WPS_product_attribute WPA ON WPA.id_product = p.idProdotto AND @AddCombinazioni = 1 '
+        + N'LEFT JOIN WPS_stock_available WPSA ON WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) AND WPSA.id_shop = @IdShop '
+        + N'LEFT JOIN (SELECT id_product, id_product_attribute, SUM(CASE WHEN segno = 1 THEN quantity ELSE -quantity END) AS qta FROM Log_MovimentiMagazzino WHERE id_shop = @IdShop GROUP BY id_product, id_product_attribute) lm '
+        + N'ON lm.id_product = p.idProdotto AND lm.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) '
+        + N'LEFT JOIN (SELECT idProdotto, Id_Product_Attribute, SUM(qta * ISNULL(prezzoAcquisto, 0)) AS CostoTotaleAcq, SUM(qta) AS QtaAcquistate FROM MovimentoMagazzino WHERE segno = 1 AND id_shop = @IdShop GROUP BY idProdotto, Id_Product_Attribute) acq '
+        + N'ON acq.idProdotto = p.idProdotto AND acq.Id_Product_Attribute = ISNULL(WPA.id_product_attribute, 0) '
+        + N'LEFT JOIN WPS_shop WS ON WS.id_shop = @IdShop '
+        + N'LEFT JOIN Iva i ON i.idIva = p.idIva '
+        + N'LEFT JOIN Iva ia ON ia.idIva = ISNULL(p.IdIvaAcquisto, p.idIva) '
+        + N'WHERE (@FlgMovMagazzino = -1 OR tp.FlgMovMagazzino = @FlgMovMagazzino)'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N', p.idProdotto, WPA.id_product_attribute OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @IdLang int, @AddCombinazioni int, @FlgMovMagazzino int, @IdShop tinyint',
+        @intPage, @intPageSize, @IdLang, @AddCombinazioni, @FlgMovMagazzino, @IdShop
+END
+GO
+-- Stock of each moved product on a date (end of day given by the caller), valued at its purchase cost.
+CREATE PROCEDURE [dbo].[joinGiacenze]
+    @fine datetime
+AS
+BEGIN
+    SELECT p.nome, p.riferimento, g.giacenza, ISNULL(mi.sigla, p.misura) AS sigla, g.giacenza * ISNULL(p.CostoAcquisto, 0) AS Valore
+    FROM (SELECT idProdotto, SUM(CASE WHEN segno = 1 THEN qta ELSE -qta END) AS giacenza FROM MovimentoMagazzino WHERE data <= @fine GROUP BY idProdotto) g
+    JOIN Prodotto p ON p.idProdotto = g.idProdotto
+    LEFT JOIN Misura mi ON mi.IdMisura = p.idMisura
+    ORDER BY p.nome
+END
+GO
