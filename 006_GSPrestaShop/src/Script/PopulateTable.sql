@@ -1136,7 +1136,7 @@ AS
 BEGIN
     DECLARE @sql nvarchar(max)
     SET @sql = N'SELECT p.idProdotto, WPL.name AS Nome, '
-        + N'ISNULL(STUFF((SELECT '', '' + al.name FROM WPS_product_attribute_combination c JOIN WPS_attribute_lang al ON al.id_attribute = c.id_attribute AND al.id_lang = @IdLang WHERE c.id_product_attribute = WPA.id_product_attribute FOR XML PATH('''')), 1, 2, ''''), '''') AS Combinazione, '
+        + N'CASE WHEN WPA.id_product_attribute IS NULL THEN '''' ELSE dbo.DesCombinazione(WPA.id_product_attribute, @IdLang) END AS Combinazione, '
         + N'ISNULL(WPSA.quantity, 0) + ISNULL(lm.qta, 0) AS quantity, '
         + N'ISNULL(NULLIF(WPA.reference, ''''), p.riferimento) AS riferimento, ISNULL(NULLIF(WPA.ean13, ''''), p.ean) AS ean, WS.name AS DesShop, '
         + N'ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) AS prezzo, (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0)) * (100 + ISNULL(i.tasso, 0)) / 100 AS prezzoii, '
