@@ -1085,6 +1085,8 @@ BEGIN
     LEFT JOIN Bas_TipologiaProdotti BTP ON BTP.IdTipoProd = p.tipologia
     LEFT JOIN WPS_product_lang WPL ON WPL.id_product = p.idProdotto AND WPL.id_lang = @IdLang AND WPL.id_shop = @IdShop
     WHERE p.idProdotto = @idProdotto
+END
+GO
 -- Stock (FrmMagazzino, ClsMagazzino, FrmRepMagazzino, StampaGiacenze): movements paged and one by id,
 -- the stock report and the stock at a date. A load (segno 1) adds, an unload takes away; the stock of
 -- the report is the shop's last imported stock plus the log rows not yet sent to the shop.
