@@ -239,7 +239,7 @@ Public Class MagazzinoTests
         Using t = Rispondi(file:=xlsx), frm As New FrmRepMagazzino
             frm.Show()
             C(Of TextBox)(frm, "txtCerca").Text = "MG-S"
-            CType(C(Of ComboBox)(frm, "cbo_CercaPer"), ComboBox).SelectedIndex = 2
+            C(Of ComboBox)(frm, "cbo_CercaPer").SelectedIndex = 2
             C(Of Button)(frm, "btn_cerca").PerformClick()
             Dim riga = C(Of DataGridView)(frm, "dgLista").Rows.Cast(Of DataGridViewRow).Single()
             Assert.Equal({"Maglia", "S", "10", "MG-S", "Negozio online", "14,00", "17,08", "5,00", "6,10", "50,00", "10,00", "5,00"},
