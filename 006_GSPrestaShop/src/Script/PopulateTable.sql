@@ -1031,3 +1031,85 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
+-- Customers and suppliers (FrmClienti, FrmFornitori, ClsIndirizzi, ClsClienti).
+-- A document keeps its customer or supplier: deleting one that a document uses is refused.
+ALTER TABLE [dbo].[Ordine] ADD CONSTRAINT [FK_Ordine_Cliente] FOREIGN KEY ([idCliente]) REFERENCES [dbo].[Cliente] ([idCliente])
+GO
+ALTER TABLE [dbo].[FatturaAcquisto] ADD CONSTRAINT [FK_FatturaAcquisto_Fornitore] FOREIGN KEY ([idFornitore]) REFERENCES [dbo].[Fornitore] ([idFornitore])
+GO
+-- A few towns for the address combos (Comune.idNazione 1 = Italia).
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Roma', 'RM')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Milano', 'MI')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Napoli', 'NA')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Torino', 'TO')
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Roma', '00184', 'H501', 1, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Fiumicino', '00054', 'M297', 1, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Milano', '20121', 'F205', 2, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Sesto San Giovanni', '20099', 'I690', 2, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Napoli', '80133', 'F839', 3, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Torino', '10121', 'L219', 4, 1, 1)
+GO
+-- One page of the customer list. @varchar and @OrderBY are SQL text the screen builds from its
+-- search box and column headers, over the columns of the inner select.
+CREATE PROCEDURE [dbo].[Sel_ListaClientiPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(200),
+    @varchar nvarchar(4000)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'CodCliente ASC'
+    SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT C.idCliente, C.CodCliente, C.cognome AS Cognome, C.nome AS Nome, C.ragioneSociale AS RagioneSociale, C.piva, C.cf, C.tel, C.cell, L.DesListino AS listino, L.DesListino AS deslistino FROM Cliente C LEFT JOIN Bas_Listini L ON L.IdListino = C.idListino) T'
+    IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaFornitoriPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(200),
+    @varchar nvarchar(4000)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'idFornitore ASC'
+    SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT F.idFornitore, F.cognome AS Cognome, F.nome AS Nome, F.ragioneSociale AS RagioneSociale, F.piva, F.cf, F.tel, F.cell FROM Fornitore F) T'
+    IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_IndirizziCliente]
+    @IdCliente int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT I.idIndirizzoCliente, I.indirizzo AS Indirizzo, C.Nome AS NomeComune, I.idComune AS IdComune, C.CAP AS Cap, I.note AS Note, P.Sigla, I.predefinito, I.Nome, I.Cognome, I.Company, I.indirizzo2 AS Indirizzo2, I.Tel, I.Cel, I.CodFis, I.PIva, I.IdNazione AS idNazione, N.DesNazione
+    FROM IndirizzoCliente I LEFT JOIN Comune C ON C.IDComune = I.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia LEFT JOIN Bas_Nazioni N ON N.IdNazione = I.IdNazione
+    WHERE I.idCliente = @IdCliente
+    ORDER BY I.idIndirizzoCliente
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_IndirizziFornitori]
+    @idFornitore int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT I.idIndirizzoFornitore, I.indirizzo AS Indirizzo, C.Nome AS nome, I.idComune AS IdComune, C.CAP AS Cap, I.note AS Note, P.Sigla, I.predefinito
+    FROM IndirizzoFornitore I LEFT JOIN Comune C ON C.IDComune = I.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
+    WHERE I.idFornitore = @idFornitore
+    ORDER BY I.idIndirizzoFornitore
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ClienteByID]
+    @IdCliente int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT * FROM Cliente WHERE idCliente = @IdCliente
+END
+GO
