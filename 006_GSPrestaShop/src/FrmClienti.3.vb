@@ -27,6 +27,8 @@ Partial Public Class FrmClienti
             ' Without columns, the cells created below would have no slots to fill, so nothing is
             ' loaded until the grid is set up.
             If dgrIndirizzi.Columns.Count = 0 Then Exit Sub
+            ' The grid is read again from the database, so no deletion is pending any more.
+            ListaDelIndirizzi = New List(Of Integer)
 
             dgrIndirizzi.Rows.Clear()
 
@@ -174,6 +176,12 @@ Partial Public Class FrmClienti
                 radFemale.Checked = Not .genere
                 txtRagioneSociale.Text = .ragioneSociale
                 txt_CodiceCliente.Text = .CodCliente
+                txtPiva.Text = .piva
+                txtCodiceFiscale.Text = .cf
+                txtTelefono.Text = .tel
+                txtfax.Text = .fax
+                txtCell.Text = .cell
+                SetDropDownValuePair(cboComuneNascita, TryParse(.IdComuneNasc, 0))
                 ' DateTimePicker throws when the date is outside its MinDate/MaxDate range. The
                 ' error is swallowed so the rest of the record still loads, and the picker keeps
                 ' its previous value.

@@ -60,9 +60,9 @@ Partial Public Class FrmClienti
             Dim idComuneNasc As Integer = TryParse(cboComuneNascita.SelectedValue, 0)
             Dim note As String = txtNote.Text
 
-            ' A nonzero IdNumber means an existing customer is being edited. Zero, which is also
-            ' what Nothing means for a number, means insert.
-            If IdNumber <> Nothing And IdNumber <> 0 Then
+            ' A positive IdNumber means an existing customer is being edited. Zero, or the -1 that
+            ' another screen passes to add a customer, means insert.
+            If IdNumber > 0 Then
 
                 Using db As New GSDataModel
 
@@ -337,7 +337,7 @@ Partial Public Class FrmClienti
 
     End Sub
 
-    Private Sub btnAnnulla_Click(sender As Object, e As EventArgs)
+    Private Sub btnAnnulla_Click(sender As Object, e As EventArgs) Handles btnAnnulla.Click
         ClearIndirizzo()
     End Sub
 

@@ -345,6 +345,7 @@ Public Class FrmFornitori
     Private Sub LoadIndirizzi()
         If dgrIndirizzi.Columns.Count = 0 Then Exit Sub
         dgrIndirizzi.Rows.Clear()
+        ListaDelIndirizzi = New List(Of Integer)
 
         Dim listaind As List(Of ClsIndirizzi) = ClsIndirizzi.GetListaIndirizziFornitori(idNumber)
 

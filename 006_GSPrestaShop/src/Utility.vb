@@ -254,7 +254,8 @@ Public Module Utility
 
     Private Sub SelezionaValore(cbo As ComboBox, value As Object, membro As String)
         For i As Integer = 0 To cbo.Items.Count - 1
-            If CallByName(cbo.Items(i), membro, CallType.Get) = value Then
+            ' Items of another kind (the designer's own strings, before the list is bound) never match.
+            If cbo.Items(i).GetType().GetMember(membro).Length > 0 AndAlso CallByName(cbo.Items(i), membro, CallType.Get) = value Then
                 cbo.SelectedIndex = i
                 Exit Sub
             End If
