@@ -33,6 +33,8 @@ Partial Class Main
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -117,6 +119,18 @@ Partial Class Main
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
         '
+        'ClientiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.ClientiToolStripMenuItem)
+        Me.ClientiToolStripMenuItem.Name = "ClientiToolStripMenuItem"
+        Me.ClientiToolStripMenuItem.Text = "Clienti"
+        '
+        'FornitoriToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.FornitoriToolStripMenuItem)
+        Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
+        Me.FornitoriToolStripMenuItem.Text = "Fornitori"
+        '
         'Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -148,4 +162,6 @@ Partial Class Main
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
