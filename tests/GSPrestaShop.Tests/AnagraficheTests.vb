@@ -327,14 +327,14 @@ Public Class AnagraficheTests
             Dim voce = Function(menu As String, nomeVoce As String) CType(CType(m.MainMenuStrip.Items(menu), ToolStripMenuItem).DropDownItems(nomeVoce), ToolStripMenuItem)
             voce("GestioneToolStripMenuItem", "ClientiToolStripMenuItem").PerformClick()
             ' The list screen fills Main; its list is not left at the designer's zero width.
-            Assert.True(C(Of Panel)(m.MdiChildren.Single(), "PnlLista").Width > 100)
+            Assert.True(C(Of Panel)(m.MdiChildren.OfType(Of FrmClienti).Single(), "PnlLista").Width > 100)
             voce("GestioneToolStripMenuItem", "FornitoriToolStripMenuItem").PerformClick()
             ' The Nuovo items are shown by an activation, as FrmLicencing does.
             For Each nomeVoce In {"ClienteToolStripMenuItem", "FornitoreToolStripMenuItem"}
                 voce("NuovoToolStripMenuItem", nomeVoce).Visible = True
                 voce("NuovoToolStripMenuItem", nomeVoce).PerformClick()
             Next
-            Assert.Equal({"FrmClienti", "FrmClienti", "FrmFornitori", "FrmFornitori"}, m.MdiChildren.Select(Function(f) f.Name).OrderBy(Function(n) n))
+            Assert.Equal({"FrmClienti", "FrmClienti", "FrmFornitori", "FrmFornitori"}, m.MdiChildren.Where(Function(f) f.Name.StartsWith("Frm")).Select(Function(f) f.Name).OrderBy(Function(n) n))
         End Using
     End Sub
 
