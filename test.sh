@@ -3,6 +3,7 @@
 # stand-ins started; prints "N passed, N failed" last.
 set -uo pipefail
 root="$(cd "$(dirname "$0")" && pwd)"
+export FONTCONFIG_FILE="$root/stubs/fonts/fonts.conf"
 cd "$root"
 dotnet build GestionaleSemplice.slnx -v q -nologo || exit 1
 bash stubs/SqlServer/start.sh || exit 1
