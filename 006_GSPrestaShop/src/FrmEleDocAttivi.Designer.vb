@@ -36,7 +36,6 @@ Partial Class FrmEleDocAttivi
         '
         Me.dgLista.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.dgLista.RowTemplate.Height = 20
         Me.dgLista.Location = New System.Drawing.Point(12, 44)
         Me.dgLista.Name = "dgLista"
         Me.dgLista.Size = New System.Drawing.Size(836, 400)

@@ -68,7 +68,6 @@ Partial Class FrmTabelle
         '
         'dgrLista
         '
-        Me.dgrLista.RowTemplate.Height = 20
         Me.dgrLista.Location = New System.Drawing.Point(12, 44)
         Me.dgrLista.Name = "dgrLista"
         Me.dgrLista.Size = New System.Drawing.Size(488, 240)

@@ -31,11 +31,18 @@ Partial Class Main
         Me.GestioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GestioneUtentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MovimentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RepMagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DocumentiAttiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OrdiniClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DocumentiTrasportoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -96,7 +103,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -110,6 +117,16 @@ Partial Class Main
         Me.MovimentiToolStripMenuItem.Name = "MovimentiToolStripMenuItem"
         Me.MovimentiToolStripMenuItem.Text = "Tipi di movimento"
         '
+        'MagazzinoToolStripMenuItem
+        '
+        Me.MagazzinoToolStripMenuItem.Name = "MagazzinoToolStripMenuItem"
+        Me.MagazzinoToolStripMenuItem.Text = "Movimenti di magazzino"
+        '
+        'RepMagazzinoToolStripMenuItem
+        '
+        Me.RepMagazzinoToolStripMenuItem.Name = "RepMagazzinoToolStripMenuItem"
+        Me.RepMagazzinoToolStripMenuItem.Text = "Report magazzino"
+        '
         'StampaRegistriSpeseToolStripMenuItem
         '
         Me.StampaRegistriSpeseToolStripMenuItem.Name = "StampaRegistriSpeseToolStripMenuItem"
@@ -119,6 +136,34 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        '
+        'AzioniToolStripMenuItem
+        '
+        Me.AzioniToolStripMenuItem.Name = "AzioniToolStripMenuItem"
+        Me.AzioniToolStripMenuItem.Text = "Nuova azione"
+        '
+        'ElencoAzioniToolStripMenuItem
+        '
+        Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
+        Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
+        '
+        'ProdottiToolStripMenuItem
+        '
+        Me.ProdottiToolStripMenuItem.Name = "ProdottiToolStripMenuItem"
+        Me.ProdottiToolStripMenuItem.Text = "Prodotti"
+        '
+        'ClientiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.ClientiToolStripMenuItem)
+        Me.ClientiToolStripMenuItem.Name = "ClientiToolStripMenuItem"
+        Me.ClientiToolStripMenuItem.Text = "Clienti"
+        '
+        'FornitoriToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.FornitoriToolStripMenuItem)
+        Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
+        Me.FornitoriToolStripMenuItem.Text = "Fornitori"
         '
         'DocumentiAttiviToolStripMenuItem
         '
@@ -164,9 +209,16 @@ Partial Class Main
     Friend WithEvents GestioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GestioneUtentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MovimentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RepMagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DocumentiAttiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OrdiniClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DocumentiTrasportoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

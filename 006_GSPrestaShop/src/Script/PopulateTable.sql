@@ -298,6 +298,7 @@ CREATE TABLE [dbo].[Dat_LayoutStampa] (
     [IdDatLayout] int NOT NULL IDENTITY(1,1),
     [IdLayout] int NOT NULL,
     [idModulo] int NOT NULL,
+    [ColumnItem] int NULL,
     [Etichetta] varchar(100) NULL,
     [PosX] varchar(10) NULL,
     [PosY] varchar(10) NULL,
@@ -1030,6 +1031,475 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (7, 'Recesso', 0, 0, 0)
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
+GO
+-- Products (issue 10): the combination's description, the product list and search, one product.
+-- dbo.DesCombinazione: the names of a combination's attributes in a language, "Rosso - XL".
+CREATE FUNCTION [dbo].[DesCombinazione] (@id_product_attribute int, @IdLang int)
+RETURNS varchar(500)
+AS
+BEGIN
+    DECLARE @des varchar(500) = ''
+    DECLARE @id int = 0
+    DECLARE @nome varchar(128)
+    WHILE 1 = 1
+    BEGIN
+        SET @nome = NULL
+        SELECT TOP 1 @id = c.id_attribute, @nome = ISNULL(al.name, '') FROM WPS_product_attribute_combination c LEFT JOIN WPS_attribute_lang al ON al.id_attribute = c.id_attribute AND al.id_lang = @IdLang WHERE c.id_product_attribute = @id_product_attribute AND c.id_attribute > @id ORDER BY c.id_attribute
+        IF @nome IS NULL BREAK
+        SET @des = @des + CASE WHEN @des = '' THEN '' ELSE ' - ' END + @nome
+    END
+    RETURN @des
+END
+GO
+-- dbo.Sel_ListaProdottiPaging: one page of products (one row per combination with @AddCombinazioni = 1),
+-- filtered by @varchar (a condition on the aliases p, WPL, WPA) and by the type's FlgMovMagazzino
+-- (-1 all), sorted by @OrderBY (a column of the result); @intPageSize 0 gives every row.
+-- Quantity is the shop's stock (WPS_stock_available); the ii prices add the VAT.
+CREATE PROCEDURE [dbo].[Sel_ListaProdottiPaging]
+    @intPage int, @intPageSize int, @OrderBY nvarchar(200), @varchar nvarchar(max), @IdLang int, @AddCombinazioni smallint, @FlgMovMagazzino smallint, @idShop smallint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT COUNT(*) OVER () AS intTotalHits, X.* FROM (SELECT p.idProdotto, p.tipologia, ISNULL(WPA.id_product_attribute, 0) AS id_product_attribute, ISNULL(WPSA.quantity, 0) AS Quantity, ISNULL(WPL.name, p.nome) AS Nome, CASE WHEN WPA.id_product_attribute IS NULL THEN '''' ELSE dbo.DesCombinazione(WPA.id_product_attribute, @IdLang) END AS Combinazione, ISNULL(WPA.reference, p.riferimento) AS riferimento, ISNULL(WPA.ean13, p.ean) AS ean, p.descrizione AS Descrizione, WCL.name AS categoria, ISNULL(p.CostoAcquisto, 0) AS CostoAcquisto, ISNULL(p.CostoAcquisto, 0) * (100 + ISNULL(IA.tasso, I.tasso)) / 100 AS CostoAcquistoii, ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) AS prezzo, (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0)) * (100 + I.tasso) / 100 AS prezzoii, CASE WHEN ISNULL(p.CostoAcquisto, 0) = 0 THEN 0 ELSE (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) - p.CostoAcquisto) * 100 / p.CostoAcquisto END AS PercRicarico FROM Prodotto p INNER JOIN Iva I ON I.idIva = p.idIva LEFT JOIN Iva IA ON IA.idIva = p.IdIvaAcquisto LEFT JOIN Bas_TipologiaProdotti BTP ON BTP.IdTipoProd = p.tipologia LEFT JOIN WPS_product_lang WPL ON WPL.id_product = p.idProdotto AND WPL.id_lang = @IdLang AND WPL.id_shop = @idShop LEFT JOIN WPS_category_lang WCL ON WCL.id_category = p.idCategoria AND WCL.id_lang = @IdLang AND WCL.id_shop = @idShop LEFT JOIN WPS_product_attribute WPA ON WPA.id_product = p.idProdotto AND @AddCombinazioni = 1 LEFT JOIN WPS_stock_available WPSA ON WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) AND WPSA.id_shop = @idShop WHERE (@FlgMovMagazzino = -1 OR BTP.FlgMovMagazzino = @FlgMovMagazzino)'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N') X ORDER BY ' + @OrderBY + N', idProdotto, id_product_attribute'
+    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql, N'@IdLang int, @idShop smallint, @AddCombinazioni smallint, @FlgMovMagazzino smallint', @IdLang, @idShop, @AddCombinazioni, @FlgMovMagazzino
+END
+GO
+-- dbo.Sel_ProdottoByID: one product with its name in the language and shop, VAT rate, unit, type,
+-- shop stock (Giacenza) and the quantity on customer orders (Impegnati).
+CREATE PROCEDURE [dbo].[Sel_ProdottoByID]
+    @idProdotto int, @IdLang int, @IdShop int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT p.ean AS Ean, ISNULL(WPL.name, p.nome) AS Nome, p.descrizione AS Descrizione, p.riferimento AS Riferimento, p.idCategoria, p.idFornitore, p.idProduttore, p.tipologia, p.idIva, I.tasso, p.idMisura AS idmisura, p.prezzo, p.sconto, p.raee, p.h, p.w, p.l, p.peso,
+        ISNULL((SELECT SUM(WPSA.quantity) FROM WPS_stock_available WPSA WHERE WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = 0 AND WPSA.id_shop = @IdShop), 0) AS Giacenza,
+        ISNULL(M.sigla, p.misura) AS SiglaMisura,
+        ISNULL((SELECT SUM(PO.qta) FROM ProdottoOrdine PO INNER JOIN Ordine O ON O.idOrdine = PO.idOrdine WHERE PO.idProdotto = p.idProdotto AND O.tipologia = 7), 0) AS Impegnati,
+        BTP.FlgMovMagazzino, p.IdIvaAcquisto, p.CostoAcquisto AS costoAcquisto, p.ScortaMinima
+    FROM Prodotto p
+    INNER JOIN Iva I ON I.idIva = p.idIva
+    LEFT JOIN Misura M ON M.IdMisura = p.idMisura
+    LEFT JOIN Bas_TipologiaProdotti BTP ON BTP.IdTipoProd = p.tipologia
+    LEFT JOIN WPS_product_lang WPL ON WPL.id_product = p.idProdotto AND WPL.id_lang = @IdLang AND WPL.id_shop = @IdShop
+    WHERE p.idProdotto = @idProdotto
+END
+GO
+-- Printing from layouts (StampaDocumentiDaLayout): the procedures it reads and one plain layout
+-- per document kind. @IdTipologia 5 (Bolla di reso) is a purchase document (FatturaAcquisto),
+-- every other kind an Ordine. Invoice referenced by a credit note, for its print.
+CREATE FUNCTION [dbo].[GetRifFatturaNC] (@IdOrdine bigint) RETURNS varchar(100)
+AS
+BEGIN
+    DECLARE @rif varchar(100)
+    SELECT @rif = 'Rif. Fattura n. ' + Protocollo + ' del ' + CONVERT(varchar(10), dataOrdine, 103) FROM Ordine WHERE idOrdine = @IdOrdine
+    RETURN @rif
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_DocumentoStampa_byID] @IdTipologia int, @IdOrdine bigint
+AS
+BEGIN
+    IF @IdTipologia = 5
+        SELECT CAST(NULL AS tinyint) AS IdSTFattura, IFo.indirizzo AS indSpedizione, FA.Note AS note, FA.numero AS NumeroFattura, FA.data AS DataFattura,
+            ISNULL('Rif. Fattura n. ' + FR.numero + ' del ' + CONVERT(varchar(10), FR.data, 103), FA.Note) AS FatturaRif, CAST(NULL AS varchar(100)) AS TipoDDT,
+            F.ragioneSociale AS RagSocFatt, F.cognome AS cognomeFatt, F.nome AS nomeFatt, IFo.indirizzo AS IndirizzoFatt, C.CAP AS Cap, C.Nome AS DesComune, P.Sigla, F.cf AS CodFiscFatt, F.piva AS PIvaFatt,
+            F.ragioneSociale AS RagSocSped, F.cognome AS cognomeSped, F.nome AS nomeSped, C.CAP AS CapS, C.Nome AS DesComuneS, P.Sigla AS provS, F.tel AS TelSped, F.cell AS CelSped,
+            FA.imponibile AS TotaleImponibile, FA.imposte AS TotaleIva, FA.totale AS TotaleOrdine,
+            CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(5,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
+            CAST(NULL AS varchar(100)) AS RitenutaDes, CAST(NULL AS decimal(12,2)) AS ImponibileRitenuta, CAST(NULL AS decimal(12,2)) AS TotaleRitenuta, FA.totale AS Dovuto,
+            CAST(NULL AS varchar(100)) AS CausaleTrasporto, CAST(NULL AS varchar(100)) AS AspettoBeni, CAST(NULL AS varchar(100)) AS incaricatoTrasporto, CAST(NULL AS varchar(100)) AS PortoTrasporto,
+            CAST(NULL AS datetime) AS DataOraIniTrasp, CAST(NULL AS int) AS colli, CAST(NULL AS decimal(12,2)) AS peso, CAST(NULL AS decimal(12,2)) AS pesoNetto, CAST(NULL AS varchar(100)) AS Vettore,
+            CAST(NULL AS varchar(500)) AS Annotazioni, CAST(NULL AS tinyint) AS IdRegime, CAST(NULL AS varchar(500)) AS TestoStampa
+        FROM FatturaAcquisto FA INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+            LEFT JOIN FatturaAcquisto FR ON FR.idFatturaAcquisto = FA.IdFattRelativa
+            LEFT JOIN IndirizzoFornitore IFo ON IFo.idFornitore = F.idFornitore AND (IFo.idIndirizzoFornitore = FA.IdIndirizzoSpedizione OR (FA.IdIndirizzoSpedizione IS NULL AND IFo.predefinito = 1))
+            LEFT JOIN Comune C ON C.IDComune = IFo.idComune
+            LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
+        WHERE FA.idFatturaAcquisto = @IdOrdine
+    ELSE
+        SELECT O.IdSTFattura, InS.indirizzo AS indSpedizione, O.note, O.Protocollo AS NumeroFattura, O.dataOrdine AS DataFattura,
+            ISNULL(dbo.GetRifFatturaNC(O.idOrdineRelativo), O.note) AS FatturaRif, TD.DesTipoDdt AS TipoDDT,
+            CL.ragioneSociale AS RagSocFatt, CL.cognome AS cognomeFatt, CL.nome AS nomeFatt, InC.indirizzo AS IndirizzoFatt, IndCom.CAP AS Cap, IndCom.Nome AS DesComune, IndProv.Sigla, CL.cf AS CodFiscFatt, CL.piva AS PIvaFatt,
+            ISNULL(InS.Company, CL.ragioneSociale) AS RagSocSped, ISNULL(InS.Cognome, CL.cognome) AS cognomeSped, ISNULL(InS.Nome, CL.nome) AS nomeSped, IndComS.CAP AS CapS, IndComS.Nome AS DesComuneS, IndProvS.Sigla AS provS, InS.Tel AS TelSped, InS.Cel AS CelSped,
+            O.imponibile AS TotaleImponibile, O.imposta AS TotaleIva, O.totale AS TotaleOrdine,
+            CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(5,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
+            CAST(NULL AS varchar(100)) AS RitenutaDes, CAST(NULL AS decimal(12,2)) AS ImponibileRitenuta, CAST(NULL AS decimal(12,2)) AS TotaleRitenuta, O.totale AS Dovuto,
+            CT.DesCauTras AS CausaleTrasporto, AB.DesAspBeni AS AspettoBeni, IT.DesIncTras AS incaricatoTrasporto, PT.DesPorto AS PortoTrasporto,
+            O.DataOraIniTrasp, O.colli, O.peso, O.pesoNetto, V.nome AS Vettore, O.Annotazioni, O.IdRegime, R.TestoStampa
+        FROM Ordine O LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
+            LEFT JOIN IndirizzoCliente InC ON InC.idIndirizzoCliente = O.idIndirizzoFatturazione
+            LEFT JOIN Comune IndCom ON IndCom.IDComune = InC.idComune
+            LEFT JOIN Provincia IndProv ON IndProv.IDProvincia = IndCom.IDProvincia
+            LEFT JOIN IndirizzoCliente InS ON InS.idIndirizzoCliente = O.idIndirizzoSpedizione
+            LEFT JOIN Comune IndComS ON IndComS.IDComune = InS.idComune
+            LEFT JOIN Provincia IndProvS ON IndProvS.IDProvincia = IndComS.IDProvincia
+            LEFT JOIN Bas_AspettoBeni AB ON AB.IdApsBeni = O.IdApsBeni
+            LEFT JOIN Bas_CausaliTrasporto CT ON CT.IdCauTras = O.IdCauTras
+            LEFT JOIN Bas_IncaricatoTrasporto IT ON IT.IdIncTras = O.IdIncTras
+            LEFT JOIN Bas_PortoTrasporto PT ON PT.IdPorto = O.IdPorto
+            LEFT JOIN Bas_TipoDDT TD ON TD.IdTipoDDT = O.IdTipoDDT
+            LEFT JOIN Vettore V ON V.idVettore = O.idVettore
+            LEFT JOIN Bas_Regimi R ON R.IdRegime = O.IdRegime
+        WHERE O.idOrdine = @IdOrdine
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ProdottiPerStampa] @IdTipologia int, @IdOrdine bigint
+AS
+BEGIN
+    IF @IdTipologia = 5
+    BEGIN
+        SELECT PF.Nome AS nome, P.riferimento, PF.qta, PF.prezzo, CAST(NULL AS decimal(5,2)) AS sconto, CAST(NULL AS decimal(12,4)) AS importosconto, PF.iva AS Iva, PF.qta * PF.prezzo AS Imponibile, CAST(NULL AS varchar(5)) AS misura
+        FROM ProdottoFatturaAcquisto PF LEFT JOIN Prodotto P ON P.idProdotto = PF.idProdotto WHERE PF.idFatturaAcquisto = @IdOrdine ORDER BY PF.IdFAProdotto
+        SELECT PF.iva AS PIva, 0 AS FLGFCI, SUM(PF.qta * PF.prezzo) AS SubImponibile, ROUND(SUM(PF.qta * PF.prezzo) * PF.iva / 100, 2) AS SubImposta, I.descrizione AS Tipologia
+        FROM ProdottoFatturaAcquisto PF LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PF.iva
+        WHERE PF.idFatturaAcquisto = @IdOrdine GROUP BY PF.iva, I.descrizione ORDER BY PF.iva DESC
+        SELECT PF.Nome, PF.qta * PF.prezzo AS lordo FROM ProdottoFatturaAcquisto PF WHERE PF.idFatturaAcquisto = @IdOrdine AND PF.IdTipologiaRow = 2
+    END
+    ELSE
+    BEGIN
+        SELECT PO.nome, PO.riferimento, PO.qta, PO.prezzo, PO.sconto, PO.ImportoSconto AS importosconto, PO.iva AS Iva, PO.Imponibile, PO.SiglaMisura AS misura
+        FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine ORDER BY PO.IdProdOrdine
+        SELECT PO.iva AS PIva, 0 AS FLGFCI, SUM(PO.Imponibile) AS SubImponibile, ROUND(SUM(PO.Imponibile) * PO.iva / 100, 2) AS SubImposta, I.descrizione AS Tipologia
+        FROM ProdottoOrdine PO LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PO.iva
+        WHERE PO.idOrdine = @IdOrdine GROUP BY PO.iva, I.descrizione ORDER BY PO.iva DESC
+        SELECT PO.nome AS Nome, PO.Lordo AS lordo FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine AND PO.IdTipologiaRow = 2
+    END
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_SpesePerStampa] @IdOrdine bigint
+AS
+SELECT BS.DesSpese, O.ImportoSpese * I.tasso / 100 + O.ImportoSpese AS SpeseConIva
+FROM Ordine O INNER JOIN Bas_Spese BS ON BS.IdSpese = O.IdSpese INNER JOIN Iva I ON I.idIva = O.IdIvaSpese
+WHERE O.idOrdine = @IdOrdine AND O.ImportoSpese <> 0
+GO
+CREATE PROCEDURE [dbo].[Sel_PagamentiPerStampa] @IdOrdine bigint
+AS
+SELECT P.data, P.importo, TP.nome, TP.descrizione
+FROM Pagamento P LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE P.idOrdine = @IdOrdine AND P.softdeleted = 0 ORDER BY P.data, P.idPagamento
+GO
+CREATE PROCEDURE [dbo].[Sel_LayoutStampa] @idLayout int, @IdTipologia int, @idTipoFattura int
+AS
+BEGIN
+    IF @idLayout = 0
+        SELECT TOP 1 @idLayout = IdLayout FROM Bas_LayoutStampa
+        WHERE IdTipoDoc = @IdTipologia AND FlgPredefinito = 1 AND (IdTipoFattura IS NULL OR IdTipoFattura = @idTipoFattura)
+        ORDER BY IdTipoFattura DESC
+    SELECT idModulo, ColumnItem, PosX, PosY, Width, Height, Borders, Etichetta, LabelFontName, LabelFontSize, LabelFontStyle, TextAlign,
+        ElementFontName, ElementFontSize, ElementFontStyle, ElementTextAlign, GrigliaTabella, TipoEtichetta, ColonnaDBProdotti, CustomOption
+    FROM Dat_LayoutStampa WHERE IdLayout = @idLayout ORDER BY idModulo, ColumnItem
+END
+GO
+SET IDENTITY_INSERT [dbo].[Bas_LayoutStampa] ON
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (1, 'Fattura', 1, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (2, 'Nota di credito', 2, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (3, 'Preventivo', 3, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (4, 'Bolla di reso', 5, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (5, 'Documento di trasporto', 6, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (6, 'Ordine', 7, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (7, 'Recesso', 8, 1)
+INSERT INTO [dbo].[Bas_LayoutStampa] ([IdLayout], [Nome], [IdTipoDoc], [FlgPredefinito]) VALUES (8, 'Ricevuta fiscale', 10, 1)
+SET IDENTITY_INSERT [dbo].[Bas_LayoutStampa] OFF
+GO
+-- The invoice layout, on A4 in mm: logo, seller, customer, ship-to, type, notes, number, date, page,
+-- tax code, VAT no., the product table (12-15), VAT summary (16-18, 39), totals (19-22),
+-- payments and tax-regime note; fonts and alignment are set once for every row below.
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella]) VALUES
+(1, 1, NULL, NULL, '15mm', '12mm', '30mm', '15mm', NULL, NULL, NULL, NULL, NULL, NULL),
+(1, 2, NULL, NULL, '48mm', '12mm', '62mm', '35mm', NULL, '5mm', NULL, NULL, NULL, NULL),
+(1, 3, NULL, 'Destinatario', '115mm', '12mm', '80mm', '32mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 4, NULL, 'Destinazione', '115mm', '46mm', '80mm', '28mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 5, NULL, NULL, '15mm', '50mm', '95mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 6, NULL, NULL, '15mm', '62mm', '95mm', '12mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 7, NULL, NULL, '15mm', '77mm', '35mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 8, NULL, NULL, '52mm', '77mm', '30mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 9, NULL, NULL, '84mm', '77mm', '26mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 10, NULL, NULL, '115mm', '77mm', '38mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 11, NULL, NULL, '155mm', '77mm', '40mm', '11mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 12, NULL, NULL, '15mm', '92mm', '180mm', '130mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, NULL),
+(1, 13, 1, 'Codice', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'riferimento', 'stringa', NULL),
+(1, 13, 2, 'Descrizione', NULL, NULL, '72mm', NULL, NULL, NULL, NULL, 'nome', 'stringa', NULL),
+(1, 13, 3, 'Q.tà', NULL, NULL, '14mm', NULL, NULL, NULL, NULL, 'qta', 'decimal', NULL),
+(1, 13, 4, 'Prezzo', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'prezzo', 'euro2', NULL),
+(1, 13, 5, 'Sconto', NULL, NULL, '16mm', NULL, NULL, NULL, NULL, 'sconto', 'decimal', NULL),
+(1, 13, 6, 'Iva', NULL, NULL, '12mm', NULL, NULL, NULL, NULL, 'Iva', 'decimal', NULL),
+(1, 13, 7, 'Importo', NULL, NULL, '22mm', NULL, NULL, NULL, NULL, 'Imponibile', 'euro2', NULL),
+(1, 14, NULL, NULL, NULL, NULL, NULL, '6mm', NULL, NULL, NULL, NULL, NULL, NULL),
+(1, 15, NULL, NULL, NULL, NULL, NULL, '5mm', 'Bottom', NULL, NULL, NULL, NULL, NULL),
+(1, 16, NULL, 'Iva %', '15mm', '226mm', '18mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 17, NULL, 'Imponibile', '33mm', '226mm', '30mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 1),
+(1, 18, NULL, 'Imposta', '63mm', '226mm', '27mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 1),
+(1, 39, NULL, 'Aliquota', '90mm', '226mm', '45mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 19, NULL, 'Totale imponibile', '140mm', '226mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 20, NULL, 'Totale Iva', '140mm', '236mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 21, NULL, NULL, '140mm', '246mm', '55mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, 'euro2', 0),
+(1, 22, NULL, NULL, '140mm', '256mm', '55mm', '12mm', 'Top Bottom Left Right', NULL, '4mm', NULL, 'euro2', 0),
+(1, 23, NULL, NULL, '15mm', '248mm', '120mm', '20mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 1),
+(1, 24, NULL, NULL, '15mm', '272mm', '180mm', '10mm', NULL, NULL, NULL, NULL, NULL, NULL)
+GO
+-- Credit note, quote, order, withdrawal and receipt as the invoice; the supplier return without
+-- charges and payments; the transport document without prices and totals, with its own columns
+-- and the transport boxes.
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella])
+SELECT L.IdLayout, D.idModulo, D.ColumnItem, D.Etichetta, D.PosX, D.PosY, D.Width, D.Height, D.Borders, D.LabelFontSize, D.ElementFontSize, D.ColonnaDBProdotti, D.TipoEtichetta, D.GrigliaTabella
+FROM Dat_LayoutStampa D INNER JOIN Bas_LayoutStampa L ON L.IdLayout IN (2, 3, 4, 5, 6, 7, 8)
+WHERE D.IdLayout = 1 AND NOT (L.IdLayout = 4 AND D.idModulo IN (21, 23)) AND NOT (L.IdLayout = 5 AND (D.idModulo = 13 OR D.idModulo BETWEEN 16 AND 24 OR D.idModulo = 39))
+GO
+INSERT INTO [dbo].[Dat_LayoutStampa] ([IdLayout], [idModulo], [ColumnItem], [Etichetta], [PosX], [PosY], [Width], [Height], [Borders], [LabelFontSize], [ElementFontSize], [ColonnaDBProdotti], [TipoEtichetta], [GrigliaTabella]) VALUES
+(5, 13, 1, 'Codice', NULL, NULL, '30mm', NULL, NULL, NULL, NULL, 'riferimento', 'stringa', NULL),
+(5, 13, 2, 'Descrizione', NULL, NULL, '115mm', NULL, NULL, NULL, NULL, 'nome', 'stringa', NULL),
+(5, 13, 3, 'U.M.', NULL, NULL, '15mm', NULL, NULL, NULL, NULL, 'misura', 'stringa', NULL),
+(5, 13, 4, 'Q.tà', NULL, NULL, '20mm', NULL, NULL, NULL, NULL, 'qta', 'decimal', NULL),
+(5, 25, NULL, NULL, '15mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 26, NULL, NULL, '60mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 27, NULL, NULL, '105mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 28, NULL, NULL, '150mm', '226mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 29, NULL, NULL, '15mm', '236mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 30, NULL, NULL, '60mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 31, NULL, NULL, '90mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 32, NULL, NULL, '120mm', '236mm', '30mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 33, NULL, NULL, '150mm', '236mm', '45mm', '10mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 37, NULL, NULL, '15mm', '246mm', '180mm', '12mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 34, NULL, NULL, '15mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 35, NULL, NULL, '75mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0),
+(5, 36, NULL, NULL, '135mm', '260mm', '60mm', '14mm', 'Top Bottom Left Right', NULL, NULL, NULL, NULL, 0)
+GO
+UPDATE [dbo].[Dat_LayoutStampa] SET [LabelFontName] = 'DejaVu Sans', [ElementFontName] = 'DejaVu Sans', [LabelFontSize] = ISNULL([LabelFontSize], '3mm'),
+    [ElementFontSize] = ISNULL([ElementFontSize], '3mm'), [LabelFontStyle] = 'Bold', [TextAlign] = 'Left', [ElementTextAlign] = CASE WHEN [TipoEtichetta] LIKE 'euro%' THEN 'Right' ELSE 'Left' END
+UPDATE [dbo].[Dat_LayoutStampa] SET [TextAlign] = 'Right' WHERE [idModulo] = 13 AND [TipoEtichetta] IN ('decimal', 'euro2')
+UPDATE [dbo].[Dat_LayoutStampa] SET [ElementFontStyle] = 'Bold' WHERE [idModulo] = 22
+UPDATE [dbo].[Dat_LayoutStampa] SET [Etichetta] = 'Recesso' WHERE [IdLayout] = 7 AND [idModulo] = 5
+GO
+
+-- Actions (FrmAzioni, FrmCercaTestiAzioni, FrmEleAzioni through BLLAzioni.ListaAzioniPaging).
+-- The SMS gateway the scheduler's Sms job sends to: the stand-in of this machine (stubs/SmsGateway).
+INSERT INTO [dbo].[Impostazioni] ([chiave], [valore]) VALUES ('SMSGATEWAY', 'http://127.0.0.1:8090/sms')
+GO
+-- An action's recipient: a customer as surname, name and company name, a supplier by company name.
+CREATE PROCEDURE [dbo].[Sel_Dat_AzioneByID] @idazione bigint
+AS
+SELECT a.IdTipoAzione AS idTipoAzione, a.DataAzione, a.NomeAzione,
+    CASE WHEN a.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(RTRIM(ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') + ' ' + ISNULL(c.ragioneSociale, ''))) END AS Destinatario,
+    a.OggettoAzione, a.TestoAzione, a.DesEsitoAzione, a.DataEvasione, a.IdCliente AS idCliente, a.IdFornitore AS idFornitore,
+    a.Cellulare, a.Email, a.DataPreCarico AS dataPreCarico
+FROM [dbo].[Dat_Azioni] a
+LEFT JOIN [dbo].[Cliente] c ON c.idCliente = a.IdCliente
+LEFT JOIN [dbo].[Fornitore] f ON f.idFornitore = a.IdFornitore
+WHERE a.IdAzione = @idazione
+GO
+CREATE PROCEDURE [dbo].[Sel_Lista_AllegatiAzione] @idAzione bigint
+AS
+SELECT IdAllegato, IdAzione AS idAzione, Percorso AS percorso, DataCaricamento AS datacaricamento
+FROM [dbo].[Dat_AllegatiAzione]
+WHERE IdAzione = @idAzione
+ORDER BY IdAllegato
+GO
+-- The other actions that hold the same attachment file: the file is deleted only when none does.
+CREATE PROCEDURE [dbo].[Sel_Azioni_ByPercorsoAllegato] @idazione bigint, @percorso varchar(500)
+AS
+SELECT IdAzione
+FROM [dbo].[Dat_AllegatiAzione]
+WHERE Percorso = @percorso AND IdAzione <> @idazione
+GO
+-- The texts already sent to customers (@selCLiFor 0) or suppliers (1), each once with its last date.
+CREATE PROCEDURE [dbo].[Sel_TestoAzioniPaging] @intPage int, @intPageSize int, @OrderBY varchar(100), @DataDal datetime, @DataAl datetime, @selCLiFor smallint
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT TestoAzione, MAX(DataAzione) AS DataAzione, COUNT(*) OVER () AS intTotalHits FROM [dbo].[Dat_Azioni] WHERE '
+    + CASE WHEN @selCLiFor = 1 THEN N'IdFornitore' ELSE N'IdCliente' END
+    + N' IS NOT NULL AND (@DataDal IS NULL OR CAST(DataAzione AS date) >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR CAST(DataAzione AS date) <= CAST(@DataAl AS date))'
+    + N' GROUP BY TestoAzione ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @DataDal datetime, @DataAl datetime', @intPage, @intPageSize, @DataDal, @DataAl
+GO
+-- One page of actions. @varchar: a condition on the columns of o (Dat_Azioni), or empty; @Evase: -1 all, 0 to do, 1 done.
+CREATE PROCEDURE [dbo].[Sel_ListaAzioniPaging] @intPage int, @intPageSize int, @OrderBY varchar(100), @varchar varchar(1000), @DataDal datetime, @DataAl datetime, @Evase int, @idTipoAzione int
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT o.IdAzione, o.IdTipoAzione, o.TestoAzione, o.NomeAzione, o.OggettoAzione, o.DataAzione, o.Cellulare, o.Email, o.DataEvasione, o.DataPreCarico, o.DesEsitoAzione,'
+    + N' o.IdCliente, o.IdFornitore, o.IdOrdine, t.DesTipoAzione, CASE WHEN o.IdCliente IS NOT NULL THEN ''Cliente'' WHEN o.IdFornitore IS NOT NULL THEN ''Fornitore'' END AS TipoDestinatario,'
+    + N' CASE WHEN o.IdCliente IS NULL THEN f.ragioneSociale ELSE LTRIM(RTRIM(ISNULL(c.cognome, '''') + '' '' + ISNULL(c.nome, '''') + '' '' + ISNULL(c.ragioneSociale, ''''))) END AS Destinatario,'
+    + N' CAST(COUNT(*) OVER () AS int) AS TotalHits'
+    + N' FROM [dbo].[Dat_Azioni] o INNER JOIN [dbo].[Bas_TipoAzioni] t ON t.IdTipoAzione = o.IdTipoAzione'
+    + N' LEFT JOIN [dbo].[Cliente] c ON c.idCliente = o.IdCliente LEFT JOIN [dbo].[Fornitore] f ON f.idFornitore = o.IdFornitore'
+    + N' WHERE (@idTipoAzione IS NULL OR o.IdTipoAzione = @idTipoAzione) AND (@DataDal IS NULL OR o.DataAzione >= @DataDal) AND (@DataAl IS NULL OR o.DataAzione <= @DataAl)'
+    + N' AND (@Evase = -1 OR (@Evase = 1 AND o.DataEvasione IS NOT NULL) OR (@Evase = 0 AND o.DataEvasione IS NULL))'
+    + CASE WHEN ISNULL(@varchar, '') = '' THEN N'' ELSE N' AND ' + @varchar END
+    + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @DataDal datetime, @DataAl datetime, @Evase int, @idTipoAzione int', @intPage, @intPageSize, @DataDal, @DataAl, @Evase, @idTipoAzione
+GO
+-- Stock (FrmMagazzino, ClsMagazzino, FrmRepMagazzino, StampaGiacenze): movements paged and one by id,
+-- the stock report and the stock at a date. A load (segno 1) adds, an unload takes away; the stock of
+-- the report is the shop's last imported stock plus the log rows not yet sent to the shop.
+CREATE PROCEDURE [dbo].[Sel_ListaMovimentiPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(100),
+    @varchar nvarchar(1000),
+    @IdShop tinyint
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT mm.idMovimento, mm.idProdotto, mm.DesMovimento AS Nome, mm.segno, '
+        + N'CASE WHEN o.idOrdine IS NOT NULL THEN td.DesTipoDoc + '' n. '' + CAST(o.numero AS nvarchar(20)) + ISNULL(nd.NameNumDoc, '''') '
+        + N'WHEN fa.idFatturaAcquisto IS NOT NULL THEN ''Fattura di acquisto n. '' + ISNULL(fa.numero, '''') ELSE '''' END AS NumDocumento, '
+        + N'mm.data, mm.qta, mm.causale, mm.Id_Product_Attribute, COUNT(*) OVER () AS intTotalHits '
+        + N'FROM MovimentoMagazzino mm '
+        + N'LEFT JOIN Ordine o ON o.idOrdine = mm.idDocumentoVendita '
+        + N'LEFT JOIN Bas_TipologiaDocumento td ON td.IdTipoDoc = o.tipologia '
+        + N'LEFT JOIN Bas_NumerazioneDocumenti nd ON nd.IdNumDoc = o.IdNumDoc '
+        + N'LEFT JOIN FatturaAcquisto fa ON fa.idFatturaAcquisto = mm.idFatturaAcquisto '
+        + N'WHERE mm.id_shop = @IdShop'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N', mm.idMovimento OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @IdShop tinyint', @intPage, @intPageSize, @IdShop
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_MovimentoMagazzinoByID]
+    @id bigint
+AS
+BEGIN
+    SELECT idMovimento, idProdotto, idTipoMovimento, data, qta, lotto, scadenza, causale, segno, idCliente, idFornitore,
+        idFatturaAcquisto, idDocumentoVendita, prezzoAcquisto, prezzoVendita
+    FROM MovimentoMagazzino WHERE idMovimento = @id
+END
+GO
+-- One row a product, or a row for each of its combinations with @AddCombinazioni 1; @FlgMovMagazzino -1
+-- takes every product type. The name is the shop's in that language, else the product's own.
+CREATE PROCEDURE [dbo].[Sel_ReportGiacenzaMagazzinoPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(100),
+    @varchar nvarchar(1000),
+    @IdLang int,
+    @AddCombinazioni int,
+    @FlgMovMagazzino int,
+    @IdShop tinyint
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @sql = N'SELECT p.idProdotto, WPL.name AS Nome, '
+        + N'CASE WHEN WPA.id_product_attribute IS NULL THEN '''' ELSE dbo.DesCombinazione(WPA.id_product_attribute, @IdLang) END AS Combinazione, '
+        + N'ISNULL(WPSA.quantity, 0) + ISNULL(lm.qta, 0) AS quantity, '
+        + N'ISNULL(NULLIF(WPA.reference, ''''), p.riferimento) AS riferimento, ISNULL(NULLIF(WPA.ean13, ''''), p.ean) AS ean, WS.name AS DesShop, '
+        + N'ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0) AS prezzo, (ISNULL(p.prezzo, 0) + ISNULL(WPA.price, 0)) * (100 + ISNULL(i.tasso, 0)) / 100 AS prezzoii, '
+        + N'ISNULL(p.CostoAcquisto, 0) AS CostoAcquisto, ISNULL(p.CostoAcquisto, 0) * (100 + ISNULL(ia.tasso, 0)) / 100 AS CostoAcquistoii, '
+        + N'ISNULL(acq.CostoTotaleAcq, 0) AS CostoTotaleAcq, ISNULL(acq.QtaAcquistate, 0) AS QtaAcquistate, '
+        + N'ISNULL(acq.CostoTotaleAcq / NULLIF(acq.QtaAcquistate, 0), 0) AS CostoMedioAcq, COUNT(*) OVER () AS intTotalHits '
+        + N'FROM Prodotto p '
+        + N'JOIN Bas_TipologiaProdotti tp ON tp.IdTipoProd = p.tipologia '
+        + N'JOIN (SELECT pr.idProdotto AS id_product, ISNULL(pl.name, pr.nome) AS name FROM Prodotto pr LEFT JOIN WPS_product_lang pl ON pl.id_product = pr.idProdotto AND pl.id_lang = @IdLang AND pl.id_shop = @IdShop) WPL ON WPL.id_product = p.idProdotto '
+        + N'LEFT JOIN WPS_product_attribute WPA ON WPA.id_product = p.idProdotto AND @AddCombinazioni = 1 '
+        + N'LEFT JOIN WPS_stock_available WPSA ON WPSA.id_product = p.idProdotto AND WPSA.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) AND WPSA.id_shop = @IdShop '
+        + N'LEFT JOIN (SELECT id_product, id_product_attribute, SUM(CASE WHEN segno = 1 THEN quantity ELSE -quantity END) AS qta FROM Log_MovimentiMagazzino WHERE id_shop = @IdShop GROUP BY id_product, id_product_attribute) lm '
+        + N'ON lm.id_product = p.idProdotto AND lm.id_product_attribute = ISNULL(WPA.id_product_attribute, 0) '
+        + N'LEFT JOIN (SELECT idProdotto, Id_Product_Attribute, SUM(qta * ISNULL(prezzoAcquisto, 0)) AS CostoTotaleAcq, SUM(qta) AS QtaAcquistate FROM MovimentoMagazzino WHERE segno = 1 AND id_shop = @IdShop GROUP BY idProdotto, Id_Product_Attribute) acq '
+        + N'ON acq.idProdotto = p.idProdotto AND acq.Id_Product_Attribute = ISNULL(WPA.id_product_attribute, 0) '
+        + N'LEFT JOIN WPS_shop WS ON WS.id_shop = @IdShop '
+        + N'LEFT JOIN Iva i ON i.idIva = p.idIva '
+        + N'LEFT JOIN Iva ia ON ia.idIva = ISNULL(p.IdIvaAcquisto, p.idIva) '
+        + N'WHERE (@FlgMovMagazzino = -1 OR tp.FlgMovMagazzino = @FlgMovMagazzino)'
+    IF @varchar <> '' SET @sql = @sql + N' AND ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N', p.idProdotto, WPA.id_product_attribute OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @IdLang int, @AddCombinazioni int, @FlgMovMagazzino int, @IdShop tinyint',
+        @intPage, @intPageSize, @IdLang, @AddCombinazioni, @FlgMovMagazzino, @IdShop
+END
+GO
+-- Stock of each moved product on a date (end of day given by the caller), valued at its purchase cost.
+CREATE PROCEDURE [dbo].[joinGiacenze]
+    @fine datetime
+AS
+BEGIN
+    SELECT p.nome, p.riferimento, g.giacenza, ISNULL(mi.sigla, p.misura) AS sigla, g.giacenza * ISNULL(p.CostoAcquisto, 0) AS Valore
+    FROM (SELECT idProdotto, SUM(CASE WHEN segno = 1 THEN qta ELSE -qta END) AS giacenza FROM MovimentoMagazzino WHERE data <= @fine GROUP BY idProdotto) g
+    JOIN Prodotto p ON p.idProdotto = g.idProdotto
+    LEFT JOIN Misura mi ON mi.IdMisura = p.idMisura
+    ORDER BY p.nome
+END
+GO
+-- Customers and suppliers (FrmClienti, FrmFornitori, ClsIndirizzi, ClsClienti).
+-- A document keeps its customer or supplier: deleting one that a document uses is refused.
+ALTER TABLE [dbo].[Ordine] ADD CONSTRAINT [FK_Ordine_Cliente] FOREIGN KEY ([idCliente]) REFERENCES [dbo].[Cliente] ([idCliente])
+GO
+ALTER TABLE [dbo].[FatturaAcquisto] ADD CONSTRAINT [FK_FatturaAcquisto_Fornitore] FOREIGN KEY ([idFornitore]) REFERENCES [dbo].[Fornitore] ([idFornitore])
+GO
+-- A few towns for the address combos (Comune.idNazione 1 = Italia).
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Roma', 'RM')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Milano', 'MI')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Napoli', 'NA')
+INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Torino', 'TO')
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Roma', '00184', 'H501', 1, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Fiumicino', '00054', 'M297', 1, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Milano', '20121', 'F205', 2, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Sesto San Giovanni', '20099', 'I690', 2, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Napoli', '80133', 'F839', 3, 1, 1)
+INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Torino', '10121', 'L219', 4, 1, 1)
+GO
+-- One page of the customer list. @varchar and @OrderBY are SQL text the screen builds from its
+-- search box and column headers, over the columns of the inner select.
+CREATE PROCEDURE [dbo].[Sel_ListaClientiPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(200),
+    @varchar nvarchar(4000)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'CodCliente ASC'
+    SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT C.idCliente, C.CodCliente, C.cognome AS Cognome, C.nome AS Nome, C.ragioneSociale AS RagioneSociale, C.piva, C.cf, C.tel, C.cell, L.DesListino AS listino, L.DesListino AS deslistino FROM Cliente C LEFT JOIN Bas_Listini L ON L.IdListino = C.idListino) T'
+    IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaFornitoriPaging]
+    @intPage int,
+    @intPageSize int,
+    @OrderBY nvarchar(200),
+    @varchar nvarchar(4000)
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'idFornitore ASC'
+    SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT F.idFornitore, F.cognome AS Cognome, F.nome AS Nome, F.ragioneSociale AS RagioneSociale, F.piva, F.cf, F.tel, F.cell FROM Fornitore F) T'
+    IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_IndirizziCliente]
+    @IdCliente int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT I.idIndirizzoCliente, I.indirizzo AS Indirizzo, C.Nome AS NomeComune, I.idComune AS IdComune, C.CAP AS Cap, I.note AS Note, P.Sigla, I.predefinito, I.Nome, I.Cognome, I.Company, I.indirizzo2 AS Indirizzo2, I.Tel, I.Cel, I.CodFis, I.PIva, I.IdNazione AS idNazione, N.DesNazione
+    FROM IndirizzoCliente I LEFT JOIN Comune C ON C.IDComune = I.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia LEFT JOIN Bas_Nazioni N ON N.IdNazione = I.IdNazione
+    WHERE I.idCliente = @IdCliente
+    ORDER BY I.idIndirizzoCliente
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_IndirizziFornitori]
+    @idFornitore int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT I.idIndirizzoFornitore, I.indirizzo AS Indirizzo, C.Nome AS nome, I.idComune AS IdComune, C.CAP AS Cap, I.note AS Note, P.Sigla, I.predefinito
+    FROM IndirizzoFornitore I LEFT JOIN Comune C ON C.IDComune = I.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
+    WHERE I.idFornitore = @idFornitore
+    ORDER BY I.idIndirizzoFornitore
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ClienteByID]
+    @IdCliente int
+AS
+BEGIN
+    SET NOCOUNT ON
+    SELECT * FROM Cliente WHERE idCliente = @IdCliente
+END
 GO
 -- Sales documents (Fattura): a document's lines, its header, and the customer's addresses for the document's pickers.
 -- Sel_DettaglioFatture: the lines in their order; ExistsCollegato = 1 when a line of another document refers to this one.
