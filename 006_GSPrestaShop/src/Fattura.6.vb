@@ -659,6 +659,25 @@ Partial Public Class Fattura
         End Try
     End Sub
 
+    ''' <summary>The card of the chosen customer, or a new customer; the list is reloaded after it.</summary>
+    Private Sub picCliente_Click(sender As Object, e As EventArgs) Handles picCliente.Click
+        Dim idCliente As Integer = Utility.TryParse(cboCliente.SelectedValue, 0)
+        Dim FC As New FrmClienti(If(idCliente > 0, idCliente, -1))
+        FC.ShowDialog()
+        LoadClienti()
+        Utility.SetDropDownTuple(cboCliente, idCliente)
+    End Sub
+
+    ''' <summary>A typed name that matches no customer offers to add the customer.</summary>
+    Private Sub cboCliente_Validating(sender As Object, e As CancelEventArgs) Handles cboCliente.Validating
+        If cboCliente.SelectedIndex <= 0 AndAlso cboCliente.Text <> "" Then
+            If MessageBox.Show("Cliente non presente, lo si vuole inserire?", Utility.projectName, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.No Then Exit Sub
+            Dim FC As New FrmClienti(-1)
+            FC.ShowDialog()
+            LoadClienti()
+        End If
+    End Sub
+
     ''' <summary>The address as printed, its stored "char(10)" turned into line breaks.</summary>
     Private Function TestoIndirizzo(cbo As ComboBox, fatturazione As Boolean) As String
         Dim id As Long = Utility.TryParse(cbo.SelectedValue, 0L)
