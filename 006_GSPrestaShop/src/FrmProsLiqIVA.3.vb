@@ -6,6 +6,52 @@ Partial Public Class FrmProsLiqIVA
     Private Sub btnChiudi_Click(sender As Object, e As EventArgs)
         Me.Dispose()
     End Sub
+
+    Private Sub FrmProsLiqIVA_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            InitListe()
+            LoadDropDown()
+            ' The dates apply only with "Seleziona Date" checked, as its CheckedChanged sets them.
+            pnlDate.Visible = ckbSelezionaDate.Checked
+            NumeraSeparatamenteNCF = Utility.TryParse(New Setting("FLGNUMNOTECREDITO").getValore(), False)
+            ' The Zucchetti export is offered only when its plug-in is there, as in Opzioni.
+            ptrPlugin = LoadAssembly.LoadAssemblyExportFatture()
+            TSM_ExportFattureZucchetti.Visible = ptrPlugin IsNot Nothing
+            txt_Ultimoexport.Text = UltimoExport()
+            ControlloSeAbilitiareFiltroNumDoc()
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The documents of the chosen period (partition and year, or the dates) with the amount filter:
+    ''' table 0 the sales of the checked types (and of the chosen numbering), table 1 the purchases.
+    ''' </summary>
+    Private Function ExecureDataset() As DataSet
+        Dim ds As New DataSet
+        Dim da As New SqlClient.SqlDataAdapter("dbo.Sel_Lista_Documenti_LiquidazioneIva", CurrentSession.DbConnection)
+        da.SelectCommand.CommandType = CommandType.StoredProcedure
+        With da.SelectCommand.Parameters
+            .AddWithValue("@Partizione", Utility.TryParse(cboPartizione.SelectedValue, 0))
+            .AddWithValue("@Anno", Utility.TryParse(cboAnno.SelectedValue, 0))
+            .AddWithValue("@Segno", Utility.TryParse(cboSegnoImporto.Text, ""))
+            .AddWithValue("@Importo", Utility.tryparseDecimal(Utility.EuroIn(txt_Importo.Text), 0))
+            If pnlDate.Visible Then
+                .AddWithValue("@datdal", dtpDataDal.Value.Date)
+                .AddWithValue("@datal", dtpDataAl.Value.Date)
+            Else
+                .AddWithValue("@datdal", DBNull.Value)
+                .AddWithValue("@datal", DBNull.Value)
+            End If
+            .AddWithValue("@Fatture", Utility.BoolToInt(chkFatture.Checked))
+            .AddWithValue("@NoteCredito", Utility.BoolToInt(chkNote.Checked))
+            .AddWithValue("@RicevuteFiscali", Utility.BoolToInt(chk_RicFisc.Checked))
+            .AddWithValue("@IdNumDoc", If(cboNumerazione.Visible, Utility.TryParse(cboNumerazione.SelectedValue, 0), 0))
+        End With
+        da.Fill(ds)
+        Return ds
+    End Function
     Public Sub LoadDropDown()
         Try
             ' Popolamento combo Partizioni

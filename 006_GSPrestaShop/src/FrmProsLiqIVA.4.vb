@@ -10,7 +10,7 @@ Partial Public Class FrmProsLiqIVA
         Dim partizione As Integer = Utility.TryParse(cboPartizione.SelectedValue, 0)
 
         Dim segno As String = Utility.TryParse(CObj(cboSegnoImporto.Text), "")
-        Dim importo As Decimal = Utility.EuroIn(Utility.tryparseDecimal(txt_Importo.Text, Decimal.Zero), 0)
+        Dim importo As Decimal = Utility.tryparseDecimal(Utility.EuroIn(txt_Importo.Text), Decimal.Zero)
 
 
         Dim DataAl As Date
@@ -105,7 +105,7 @@ Partial Public Class FrmProsLiqIVA
         ' nowhere. The match is on formatted text, so the rate must be formatted exactly like the
         ' rate strings built above.
         If tblAliquoteVendite.IndexOf("22,00") >= 0 Then
-            tblImpostaSubVend(tblAliquoteVendite.IndexOf("22,00")) += sumimpostaSubVend
+            tblImpostaSubVend(tblAliquoteVendite.IndexOf("22,00")) = Utility.EuroOut(Utility.tryparseDecimal(tblImpostaSubVend(tblAliquoteVendite.IndexOf("22,00")), Decimal.Zero) + sumimpostaSubVend, "2")
         End If
 
         'ACQUISTI	
@@ -141,7 +141,7 @@ Partial Public Class FrmProsLiqIVA
             sumimpostaSubAcq = sumimpostaSubAcq - Utility.tryparseDecimal(tblimpostaSubAcq(i), Decimal.Zero)
         Next
         If tblAliquoteVendite.IndexOf("22,00") >= 0 Then
-            tblimpostaSubAcq(tblAliquoteVendite.IndexOf("22,00")) += sumimpostaSubAcq
+            tblimpostaSubAcq(tblAliquoteVendite.IndexOf("22,00")) = Utility.EuroOut(Utility.tryparseDecimal(tblimpostaSubAcq(tblAliquoteVendite.IndexOf("22,00")), Decimal.Zero) + sumimpostaSubAcq, "2")
         End If
 
         Dim strliste As String = "", strlista2 As String = "", strlista3 As String = ""
@@ -401,5 +401,55 @@ Partial Public Class FrmProsLiqIVA
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Same flow as the pro rata link, stored under the code "MAG": the surcharge in percent on the
+    ''' VAT owed (1% for those who settle quarterly).
+    ''' </summary>
+    Private Sub lnk_Magg_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnk_Magg.LinkClicked
+        Dim valore As Decimal
+        If Not ChiediDatoLiquidazione("Inserire percentuale maggiorazione", "MAG", valore) Then Return
+        lnk_Magg.Text = "Maggiorazione ( " & valore & "%)"
+        PercMaggiorazione = valore
+        AggiornaTotali()
+    End Sub
+
+    ''' <summary>
+    ''' Same flow, stored under "SALPR": a positive balance is a credit carried over, which lowers the
+    ''' VAT owed; a negative one is a debt, which raises it.
+    ''' </summary>
+    Private Sub lnkSaldoPrecedente_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkSaldoPrecedente.LinkClicked
+        Dim valore As Decimal
+        If Not ChiediDatoLiquidazione("Inserire saldo precedente (negativo se a debito)", "SALPR", valore) Then Return
+        SaldoPrecedente = valore
+        lblSaldoPrec.Text = Utility.EuroOut(Math.Abs(valore), 2)
+        AggiornaTotali()
+    End Sub
+
+    ''' <summary>
+    ''' Asks for a value and stores it under the code for the selected year and partition. False when
+    ''' either is not selected, on an empty answer (Cancel) or on a value that is not a number.
+    ''' </summary>
+    Private Function ChiediDatoLiquidazione(domanda As String, codice As String, ByRef valore As Decimal) As Boolean
+        Dim anno As Integer = Utility.TryParse(cboAnno.SelectedValue, 0)
+        Dim partizione As Integer = Utility.TryParse(cboPartizione.SelectedValue, 0)
+        If anno = 0 OrElse partizione = 0 Then Return False
+
+        Dim testo As String = InputBox(domanda, Utility.projectName)
+        If testo = "" Then Return False
+        If Not Decimal.TryParse(testo, valore) Then
+            MessageBox.Show("Valore non corretto", Utility.projectName, MessageBoxButtons.OK)
+            Return False
+        End If
+        Using db As New GSDataModel
+            Dim Liq = (From g In db.Dat_LiquidazioneIVA Where g.CodicePartLiqIva = codice AndAlso g.AnnoPartLiqIva = anno AndAlso g.IdPartLiqIva = partizione).FirstOrDefault()
+            If Liq Is Nothing Then
+                Liq = New Dat_LiquidazioneIVA With {.AnnoPartLiqIva = anno, .IdPartLiqIva = partizione, .CodicePartLiqIva = codice} : db.Dat_LiquidazioneIVA.Add(Liq)
+            End If
+            Liq.Importo = valore
+            db.SaveChanges()
+        End Using
+        Return True
+    End Function
 
 End Class

@@ -102,6 +102,70 @@ Partial Public Class FrmProsLiqIVA
 
     End Sub
 
+    Private Sub ProspettoLiquidazioneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProspettoLiquidazioneToolStripMenuItem.Click
+        Try
+            Dim file As String = ChiediFilePdf("Prospetto Liquidazione IVA ")
+            If file = "" Then Exit Sub
+            ' Each row is "label|amount"; the balance and the total say in which column they go.
+            Dim debito As Boolean = IvaTotale > 0
+            Dim proRata As Decimal = Utility.tryparseDecimal(lblproRata.Text, 0)
+            Dim acconto As Decimal = Utility.tryparseDecimal(lblAcconto.Text, 0)
+            Call New StampaProsLiqIVA().StampaProspetto("Tot. Iva Vendite|" & Utility.tryparseDecimal(lblTotIVAdebito.Text, 0),
+                                                        "Tot. Iva Acquisti|" & Utility.tryparseDecimal(lblTotIVAcredito.Text, 0),
+                                                        If(proRata = 0, "", lnkProrata.Text & "|" & proRata),
+                                                        If(acconto = 0, "", lnkAcconto.Text & "|" & acconto),
+                                                        If(SaldoPrecedente = 0, "", lnkSaldoPrecedente.Text & "|" & Math.Abs(SaldoPrecedente) & If(SaldoPrecedente < 0, "|deb", "|cred")),
+                                                        lblDesTotIVA.Text & "|" & Math.Abs(IvaTotale) & If(debito, "|deb", "|cred"),
+                                                        If(debito AndAlso PercMaggiorazione <> 0, lnk_Magg.Text & "|" & Utility.tryparseDecimal(lblMaggio.Text, 0), ""),
+                                                        If(debito, lbldesimpdaversare.Text & "|" & Utility.tryparseDecimal(lblimpdaversare.Text, 0), ""),
+                                                        file, Periodo(), 1)
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    ''' <summary>Analitico lists every invoice (tiporiepilogo 1), Sintetico only the rate summary.</summary>
+    Private Sub RegistroIvaAcquisti_Click(sender As Object, e As EventArgs) Handles RegistroIvaAnaliticoToolStripMenuItem.Click, SinteticoToolStripMenuItem.Click
+        Try
+            Dim file As String = ChiediFilePdf("Registro IVA Acquisti ")
+            If file = "" Then Exit Sub
+            Dim dal, al As Date
+            If pnlDate.Visible Then dal = dtpDataDal.Value.Date : al = dtpDataAl.Value.Date
+            Call New StampaRegIvaAcq().StampaRegistro(Utility.tryparseDecimal(lblTotIVAcredito.Text, 0), dal, al, Utility.TryParse(cboPartizione.SelectedValue, 0), Utility.TryParse(cboAnno.SelectedValue, 0),
+                                                      Utility.TryParse(cboSegnoImporto.Text, ""), Utility.tryparseDecimal(Utility.EuroIn(txt_Importo.Text), 0), If(sender Is RegistroIvaAnaliticoToolStripMenuItem, 1, 2), Periodo(), file)
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    Private Sub RegistroIvaVendite_Click(sender As Object, e As EventArgs) Handles RegistroIvaVenditeAnaliticoToolStripMenuItem.Click, RegistroIvaVenditeSinteticoToolStripMenuItem.Click
+        Try
+            Dim file As String = ChiediFilePdf("Registro IVA Vendite ")
+            If file = "" Then Exit Sub
+            Dim dal, al As Date
+            If pnlDate.Visible Then dal = dtpDataDal.Value.Date : al = dtpDataAl.Value.Date
+            Call New StampaRegIvaVendite().StampaRegistro(Utility.tryparseDecimal(lblTotIVAdebito.Text, 0), dal, al, Utility.TryParse(cboPartizione.SelectedValue, 0), Utility.TryParse(cboAnno.SelectedValue, 0),
+                                                          Utility.TryParse(cboSegnoImporto.Text, ""), Utility.tryparseDecimal(Utility.EuroIn(txt_Importo.Text), 0), "", If(sender Is RegistroIvaVenditeAnaliticoToolStripMenuItem, 1, 2), Periodo(), file)
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    ''' <summary>The period as the prints head it: "partition|year", or "dal .. al ..|year" for dates.</summary>
+    Private Function Periodo() As String
+        If ckbSelezionaDate.Checked Then Return "dal " & Utility.DateOutput(dtpDataDal.Value) & " al " & Utility.DateOutput(dtpDataAl.Value) & "|" & dtpDataDal.Value.Year
+        Return cboPartizione.Text & "|" & Utility.TryParse(cboAnno.SelectedValue, 0)
+    End Function
+
+    ''' <summary>The PDF file chosen in the company's folder of PDFs; "" when the dialog is cancelled.</summary>
+    Private Function ChiediFilePdf(nome As String) As String
+        Dim percorso As String = ClsCurrent.CurrentPathFilePdf
+        If Not IO.Directory.Exists(percorso) Then IO.Directory.CreateDirectory(percorso)
+        Using dlg As New SaveFileDialog With {.InitialDirectory = percorso, .Filter = "pdf files (*.pdf)|*.pdf", .AddExtension = True, .DefaultExt = "pdf", .FileName = nome & Periodo().Replace("|", " ") & ".pdf"}
+            Return If(dlg.ShowDialog() = DialogResult.OK, dlg.FileName, "")
+        End Using
+    End Function
+
 #End Region
 
 #Region "Raggruppa Dati"
@@ -158,7 +222,7 @@ Partial Public Class FrmProsLiqIVA
             'IMPOSTAZIONE PERCORSO CARTELLA DI EXPORT FILE ZUCCHETTI
             'Controlla se nella tabella settings é stato impostata una cartella di destinazione per l'export delle fatture.
             'Ogni database avrà una cartella di destinazione propria.
-            DirExport = Utility.TryParse(ImpostDirExport.getValore() & ClsCurrent.CurrentDBAliasName & "\", Application.StartupPath & "\ExpZucchetti\" & ClsCurrent.CurrentDBAliasName & "\")
+            DirExport = Utility.TryParseDefault(ImpostDirExport.getValore(), Application.StartupPath & "\ExpZucchetti\") & ClsCurrent.CurrentDBAliasName & "\"
 
             dsDatiZucchetti = New DataSet
 
@@ -206,9 +270,9 @@ Partial Public Class FrmProsLiqIVA
                     'Se arrivo qui, posso fare l'export
                     '=====================================================================
                     '(la variabile DirExport viene restituita correttamente valorizzata dalla funziona export.)
-                    DirExport = ptrPlugin.Export(dsDatiZucchetti, Utility.TryParse(ImpostDirExport.getValore() & ClsCurrent.CurrentDBAliasName & "\", Application.StartupPath & "\ExpZucchetti\" & ClsCurrent.CurrentDBAliasName & "\"), Progressivo, Utility.TryParse(codditta.getValore(), 0), SoloFattureErrore, NomeCartella)
+                    DirExport = ptrPlugin.Export(dsDatiZucchetti, DirExport, Progressivo, Utility.TryParse(codditta.getValore(), 0), SoloFattureErrore, NomeCartella)
                     If SoloFattureErrore = True Then
-                        MessageBox.Show("Export non riuscito." & vbCrLf & "Bonificare gli errori mostrati nel file: " & Utility.TryParse(ImpostDirExport.getValore() & ClsCurrent.CurrentDBAliasName, Application.StartupPath & "\ExpZUCC\" & ClsCurrent.CurrentDBAliasName) & "\" & Microsoft.VisualBasic.Left(NomeCartella, 8) & "\ErrLog_" & NomeCartella & ".txt, quindi riprovare.", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Export non riuscito." & vbCrLf & "Bonificare gli errori mostrati nel file: " & Utility.TryParseDefault(ImpostDirExport.getValore(), Application.StartupPath & "\ExpZucchetti\") & ClsCurrent.CurrentDBAliasName & "\" & Microsoft.VisualBasic.Left(NomeCartella, 8) & "\ErrLog_" & NomeCartella & ".txt, quindi riprovare.", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         'Cancello la cartella di export se presente.
                         IO.Directory.Delete(Microsoft.VisualBasic.Left(DirExport, InStr(DirExport, "\IM000000.D")), True)
                     Else
@@ -256,8 +320,8 @@ Partial Public Class FrmProsLiqIVA
             pnlDate.Visible = True
             ' Choosing a date range clears and locks partition and year. Both dates start at
             ' today, which is a one-day range.
-            cboPartizione.SelectedValue = 0
-            cboAnno.SelectedValue = 0
+            cboPartizione.SelectedValue = 0L
+            cboAnno.SelectedValue = 0L
             cboPartizione.Enabled = False
             cboAnno.Enabled = False
             dtpDataDal.Value = New Date(Now.Year, Now.Month, Now.Day)
@@ -395,7 +459,7 @@ Partial Public Class FrmProsLiqIVA
 
     End Sub
 
-    Private Sub btn_cerca_Click(sender As Object, e As EventArgs)
+    Private Sub btn_cerca_Click(sender As Object, e As EventArgs) Handles btn_cerca.Click
         Try
             Load_Lsw()
         Catch ex As Exception
@@ -403,15 +467,15 @@ Partial Public Class FrmProsLiqIVA
         End Try
     End Sub
 
-    Private Sub chkFatture_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkFatture_CheckedChanged(sender As Object, e As EventArgs) Handles chkFatture.CheckedChanged
         ControlloSeAbilitiareFiltroNumDoc()
     End Sub
 
-    Private Sub chkNote_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkNote_CheckedChanged(sender As Object, e As EventArgs) Handles chkNote.CheckedChanged
         ControlloSeAbilitiareFiltroNumDoc()
     End Sub
 
-    Private Sub chk_RicFisc_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chk_RicFisc_CheckedChanged(sender As Object, e As EventArgs) Handles chk_RicFisc.CheckedChanged
         ControlloSeAbilitiareFiltroNumDoc()
     End Sub
 
@@ -426,14 +490,14 @@ Partial Public Class FrmProsLiqIVA
 
             If chkFatture.Checked Then
                 nrCk += 1
-                TipoDoc = PrivateModels.Enum.TipologiaDocumenti.Fattura
+                TipoDoc = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
             End If
             If chkNote.Checked Then
                 If NumeraSeparatamenteNCF Then
-                    TipoDoc = PrivateModels.Enum.TipologiaDocumenti.NotaCredito
+                    TipoDoc = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito
                     nrCk += 1
                 Else
-                    TipoDoc = PrivateModels.Enum.TipologiaDocumenti.Fattura
+                    TipoDoc = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
                     nrCk = 1
                 End If
 

@@ -53,6 +53,9 @@ Partial Class FrmProsLiqIVA
         Me.RegistroIVAAcquistiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RegistroIvaAnaliticoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SinteticoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RegistroIVAVenditeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RegistroIvaVenditeAnaliticoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RegistroIvaVenditeSinteticoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.TSM_ExportFattureZucchetti = New System.Windows.Forms.ToolStripMenuItem()
         Me.cboSegnoImporto = New System.Windows.Forms.ComboBox()
         Me.txt_Importo = New System.Windows.Forms.TextBox()
@@ -184,7 +187,7 @@ Partial Class FrmProsLiqIVA
         Me.lblimpdaversare.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblimpdaversare.Location = New System.Drawing.Point(128, 42)
         Me.lblimpdaversare.Name = "lblimpdaversare"
-        Me.lblimpdaversare.Size = New System.Drawing.Size(70, 12)
+        Me.lblimpdaversare.Size = New System.Drawing.Size(70, 14)
         Me.lblimpdaversare.TabIndex = 144
         Me.lblimpdaversare.Text = "-"
         Me.lblimpdaversare.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -194,7 +197,7 @@ Partial Class FrmProsLiqIVA
         Me.lblMaggio.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblMaggio.Location = New System.Drawing.Point(128, 28)
         Me.lblMaggio.Name = "lblMaggio"
-        Me.lblMaggio.Size = New System.Drawing.Size(70, 12)
+        Me.lblMaggio.Size = New System.Drawing.Size(70, 14)
         Me.lblMaggio.TabIndex = 143
         Me.lblMaggio.Text = "-"
         Me.lblMaggio.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -204,7 +207,7 @@ Partial Class FrmProsLiqIVA
         Me.lblTotIVA.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblTotIVA.Location = New System.Drawing.Point(128, 14)
         Me.lblTotIVA.Name = "lblTotIVA"
-        Me.lblTotIVA.Size = New System.Drawing.Size(70, 12)
+        Me.lblTotIVA.Size = New System.Drawing.Size(70, 14)
         Me.lblTotIVA.TabIndex = 142
         Me.lblTotIVA.Text = "-"
         Me.lblTotIVA.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -266,7 +269,7 @@ Partial Class FrmProsLiqIVA
         Me.lblSaldoPrec.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblSaldoPrec.Location = New System.Drawing.Point(226, 95)
         Me.lblSaldoPrec.Name = "lblSaldoPrec"
-        Me.lblSaldoPrec.Size = New System.Drawing.Size(70, 12)
+        Me.lblSaldoPrec.Size = New System.Drawing.Size(70, 14)
         Me.lblSaldoPrec.TabIndex = 144
         Me.lblSaldoPrec.Text = "-"
         Me.lblSaldoPrec.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -276,7 +279,7 @@ Partial Class FrmProsLiqIVA
         Me.lblAcconto.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblAcconto.Location = New System.Drawing.Point(226, 81)
         Me.lblAcconto.Name = "lblAcconto"
-        Me.lblAcconto.Size = New System.Drawing.Size(70, 12)
+        Me.lblAcconto.Size = New System.Drawing.Size(70, 14)
         Me.lblAcconto.TabIndex = 143
         Me.lblAcconto.Text = "-"
         Me.lblAcconto.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -286,7 +289,7 @@ Partial Class FrmProsLiqIVA
         Me.lblproRata.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblproRata.Location = New System.Drawing.Point(226, 65)
         Me.lblproRata.Name = "lblproRata"
-        Me.lblproRata.Size = New System.Drawing.Size(70, 12)
+        Me.lblproRata.Size = New System.Drawing.Size(70, 14)
         Me.lblproRata.TabIndex = 142
         Me.lblproRata.Text = "-"
         Me.lblproRata.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -369,7 +372,7 @@ Partial Class FrmProsLiqIVA
         Me.lblTotIVAcredito.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblTotIVAcredito.Location = New System.Drawing.Point(226, 49)
         Me.lblTotIVAcredito.Name = "lblTotIVAcredito"
-        Me.lblTotIVAcredito.Size = New System.Drawing.Size(70, 12)
+        Me.lblTotIVAcredito.Size = New System.Drawing.Size(70, 14)
         Me.lblTotIVAcredito.TabIndex = 138
         Me.lblTotIVAcredito.Text = "-"
         Me.lblTotIVAcredito.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -389,7 +392,7 @@ Partial Class FrmProsLiqIVA
         Me.lblTotIVAdebito.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblTotIVAdebito.Location = New System.Drawing.Point(128, 32)
         Me.lblTotIVAdebito.Name = "lblTotIVAdebito"
-        Me.lblTotIVAdebito.Size = New System.Drawing.Size(70, 12)
+        Me.lblTotIVAdebito.Size = New System.Drawing.Size(70, 14)
         Me.lblTotIVAdebito.TabIndex = 136
         Me.lblTotIVAdebito.Text = "-"
         Me.lblTotIVAdebito.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -445,7 +448,7 @@ Partial Class FrmProsLiqIVA
         '
         'StampaToolStripMenuItem
         '
-        Me.StampaToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DocumentiPerCommercialistaToolStripMenuItem, Me.ProspettoLiquidazioneToolStripMenuItem, Me.RegistroIVAAcquistiToolStripMenuItem})
+        Me.StampaToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DocumentiPerCommercialistaToolStripMenuItem, Me.ProspettoLiquidazioneToolStripMenuItem, Me.RegistroIVAAcquistiToolStripMenuItem, Me.RegistroIVAVenditeToolStripMenuItem})
         Me.StampaToolStripMenuItem.Name = "StampaToolStripMenuItem"
         Me.StampaToolStripMenuItem.Size = New System.Drawing.Size(59, 20)
         Me.StampaToolStripMenuItem.Text = "Stampa"
@@ -480,6 +483,25 @@ Partial Class FrmProsLiqIVA
         Me.SinteticoToolStripMenuItem.Name = "SinteticoToolStripMenuItem"
         Me.SinteticoToolStripMenuItem.Size = New System.Drawing.Size(121, 22)
         Me.SinteticoToolStripMenuItem.Text = "Sintetico"
+        '
+        'RegistroIVAVenditeToolStripMenuItem
+        '
+        Me.RegistroIVAVenditeToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RegistroIvaVenditeAnaliticoToolStripMenuItem, Me.RegistroIvaVenditeSinteticoToolStripMenuItem})
+        Me.RegistroIVAVenditeToolStripMenuItem.Name = "RegistroIVAVenditeToolStripMenuItem"
+        Me.RegistroIVAVenditeToolStripMenuItem.Size = New System.Drawing.Size(239, 22)
+        Me.RegistroIVAVenditeToolStripMenuItem.Text = "Registro IVA Vendite"
+        '
+        'RegistroIvaVenditeAnaliticoToolStripMenuItem
+        '
+        Me.RegistroIvaVenditeAnaliticoToolStripMenuItem.Name = "RegistroIvaVenditeAnaliticoToolStripMenuItem"
+        Me.RegistroIvaVenditeAnaliticoToolStripMenuItem.Size = New System.Drawing.Size(121, 22)
+        Me.RegistroIvaVenditeAnaliticoToolStripMenuItem.Text = "Analitico"
+        '
+        'RegistroIvaVenditeSinteticoToolStripMenuItem
+        '
+        Me.RegistroIvaVenditeSinteticoToolStripMenuItem.Name = "RegistroIvaVenditeSinteticoToolStripMenuItem"
+        Me.RegistroIvaVenditeSinteticoToolStripMenuItem.Size = New System.Drawing.Size(121, 22)
+        Me.RegistroIvaVenditeSinteticoToolStripMenuItem.Text = "Sintetico"
         '
         'TSM_ExportFattureZucchetti
         '

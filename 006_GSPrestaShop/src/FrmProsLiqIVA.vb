@@ -74,6 +74,9 @@ Partial Public Class FrmProsLiqIVA
     Friend WithEvents RegistroIVAAcquistiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RegistroIvaAnaliticoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SinteticoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RegistroIVAVenditeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RegistroIvaVenditeAnaliticoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RegistroIvaVenditeSinteticoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DocumentiPerCommercialistaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cboSegnoImporto As System.Windows.Forms.ComboBox
     Friend WithEvents txt_Importo As System.Windows.Forms.TextBox

@@ -34,6 +34,7 @@ Partial Class Main
         Me.MagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RepMagazzinoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LiquidazioneIvaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -126,6 +127,12 @@ Partial Class Main
         '
         Me.StampaRegistriSpeseToolStripMenuItem.Name = "StampaRegistriSpeseToolStripMenuItem"
         Me.StampaRegistriSpeseToolStripMenuItem.Text = "Stampa riepilogo spese"
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.LiquidazioneIvaToolStripMenuItem)
+        '
+        'LiquidazioneIvaToolStripMenuItem
+        '
+        Me.LiquidazioneIvaToolStripMenuItem.Name = "LiquidazioneIvaToolStripMenuItem"
+        Me.LiquidazioneIvaToolStripMenuItem.Text = "Registri e liquidazione IVA"
         '
         'OpzioniToolStripMenuItem
         '
@@ -184,4 +191,5 @@ Partial Class Main
     Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

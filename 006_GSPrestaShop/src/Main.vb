@@ -48,6 +48,10 @@ Public Class Main
         Apri(New FrmStampaRegistriSpese)
     End Sub
 
+    Private Sub LiquidazioneIvaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LiquidazioneIvaToolStripMenuItem.Click
+        Apri(New FrmProsLiqIVA)
+    End Sub
+
     Private Sub AttivaProdottoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AttivaProdottoToolStripMenuItem.Click
         Apri(New FrmLicencing)
     End Sub

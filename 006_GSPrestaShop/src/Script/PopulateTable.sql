@@ -1419,3 +1419,162 @@ BEGIN
     ORDER BY p.nome
 END
 GO
+-- VAT settlement and registers (issue 18): the settlement periods (partitions), the documents of a
+-- period for FrmProsLiqIVA, the sales and purchase VAT registers, the expense register and the
+-- Zucchetti export. A partition gives its first and last day as dd/MM, for any year; the last day
+-- is taken as the end of its month. Credit notes count with negative amounts.
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (1, 'Gennaio', '01/01', '31/01')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (2, 'Febbraio', '01/02', '28/02')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (3, 'Marzo', '01/03', '31/03')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (4, 'Aprile', '01/04', '30/04')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (5, 'Maggio', '01/05', '31/05')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (6, 'Giugno', '01/06', '30/06')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (7, 'Luglio', '01/07', '31/07')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (8, 'Agosto', '01/08', '31/08')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (9, 'Settembre', '01/09', '30/09')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (10, 'Ottobre', '01/10', '31/10')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (11, 'Novembre', '01/11', '30/11')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (12, 'Dicembre', '01/12', '31/12')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (13, '1° Trimestre', '01/01', '31/03')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (14, '2° Trimestre', '01/04', '30/06')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (15, '3° Trimestre', '01/07', '30/09')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (16, '4° Trimestre', '01/10', '31/12')
+INSERT INTO [dbo].[Bas_PartizioneLiquidazioneIVA] ([IdPartLiqIva], [DesPartLiqIva], [IniPeriodo], [FinePeriodo]) VALUES (17, 'Anno', '01/01', '31/12')
+GO
+-- 1 when the amount passes the filter of FrmProsLiqIVA (a comparison sign and an amount); no sign passes all.
+CREATE FUNCTION [dbo].[ImportoNelFiltro] (@Valore decimal(14,2), @Segno varchar(2), @Importo decimal(14,2)) RETURNS bit
+AS
+BEGIN
+    RETURN CASE WHEN ISNULL(@Segno, '') = '' THEN 1 WHEN @Segno = '>' AND @Valore > @Importo THEN 1 WHEN @Segno = '>=' AND @Valore >= @Importo THEN 1
+        WHEN @Segno = '=' AND @Valore = @Importo THEN 1 WHEN @Segno = '<' AND @Valore < @Importo THEN 1 WHEN @Segno = '<=' AND @Valore <= @Importo THEN 1 ELSE 0 END
+END
+GO
+-- FrmProsLiqIVA's two grids: the sales of the checked types (invoices 1, credit notes 2, receipts 10)
+-- and numbering (0 all), then the purchase invoices; each row carries the period's total tax.
+CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_LiquidazioneIva] @Partizione int, @Anno int, @Segno varchar(2), @Importo decimal(14,2), @datdal date, @datal date,
+    @Fatture int, @NoteCredito int, @RicevuteFiscali int, @IdNumDoc int
+AS
+BEGIN
+    IF @datdal IS NULL
+        SELECT @datdal = DATEFROMPARTS(@Anno, CAST(RIGHT(IniPeriodo, 2) AS int), CAST(LEFT(IniPeriodo, 2) AS int)), @datal = EOMONTH(DATEFROMPARTS(@Anno, CAST(RIGHT(FinePeriodo, 2) AS int), 1))
+        FROM Bas_PartizioneLiquidazioneIVA WHERE IdPartLiqIva = @Partizione
+    SELECT O.dataOrdine AS data, O.Protocollo, TD.DesTipoDoc AS Tipo, COALESCE(NULLIF(CL.ragioneSociale, ''), LTRIM(ISNULL(CL.cognome, '') + ' ' + ISNULL(CL.nome, ''))) AS Controparte,
+        CASE WHEN O.tipologia = 2 THEN -O.totale ELSE O.totale END AS totale, CASE WHEN O.tipologia = 2 THEN -O.imposta ELSE O.imposta END AS Imposta,
+        SUM(CASE WHEN O.tipologia = 2 THEN -O.imposta ELSE O.imposta END) OVER () AS ImpostaTotale, O.idOrdine, O.tipologia AS idTipologia
+    FROM Ordine O INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
+    WHERE O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal)
+        AND ((O.tipologia = 1 AND @Fatture = 1) OR (O.tipologia = 2 AND @NoteCredito = 1) OR (O.tipologia = 10 AND @RicevuteFiscali = 1))
+        AND (@IdNumDoc = 0 OR O.IdNumDoc = @IdNumDoc) AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
+    ORDER BY O.dataOrdine, O.numero
+    SELECT FA.data, FA.numero AS Numero, TD.DesTipoDoc AS Tipo, COALESCE(NULLIF(F.ragioneSociale, ''), LTRIM(ISNULL(F.cognome, '') + ' ' + ISNULL(F.nome, ''))) AS Controparte,
+        FA.totale, FA.imposte AS Imposta, SUM(FA.imposte) OVER () AS ImpostaTotale, FA.idFatturaAcquisto
+    FROM FatturaAcquisto FA INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = FA.Tipologia INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+    WHERE FA.Tipologia = 4 AND FA.data BETWEEN @datdal AND @datal AND dbo.ImportoNelFiltro(FA.totale, @Segno, @Importo) = 1
+    ORDER BY FA.data, FA.Progressivo
+END
+GO
+-- Sales VAT register (invoices and credit notes; @Descr, when given, one document type by its name):
+-- the documents, their taxable and tax per rate (lines and charges), their totals, and the totals per rate
+-- with the grand totals (ImpTot, IvaTot) on each row.
+CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_RegistroIvaVendite] @Partizione int, @Anno int, @Descr varchar(100), @Segno varchar(2), @Importo decimal(14,2), @datdal date, @datal date
+AS
+BEGIN
+    IF @datdal IS NULL
+        SELECT @datdal = DATEFROMPARTS(@Anno, CAST(RIGHT(IniPeriodo, 2) AS int), CAST(LEFT(IniPeriodo, 2) AS int)), @datal = EOMONTH(DATEFROMPARTS(@Anno, CAST(RIGHT(FinePeriodo, 2) AS int), 1))
+        FROM Bas_PartizioneLiquidazioneIVA WHERE IdPartLiqIva = @Partizione
+    SELECT O.idOrdine, O.tipologia AS idTipologia, O.Protocollo AS numerof, O.dataOrdine AS dataf, O.numero, TD.DesTipoDoc AS tipof,
+        COALESCE(NULLIF(CL.ragioneSociale, ''), LTRIM(ISNULL(CL.cognome, '') + ' ' + ISNULL(CL.nome, ''))) AS contropartef,
+        CASE WHEN O.tipologia = 2 THEN -1 ELSE 1 END AS segno, CASE WHEN O.tipologia = 2 THEN -O.totale ELSE O.totale END AS totalef, CASE WHEN O.tipologia = 2 THEN -O.imposta ELSE O.imposta END AS impostaf
+    INTO #Doc
+    FROM Ordine O INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
+    WHERE O.tipologia IN (1, 2) AND O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal) AND (ISNULL(@Descr, '') = '' OR TD.DesTipoDoc = @Descr)
+        AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
+    SELECT R.idOrdine, R.iva, SUM(R.imponibile) * D.segno AS imponibile, ROUND(SUM(R.imponibile) * R.iva / 100, 2) * D.segno AS imposta
+    INTO #Aliquote
+    FROM (SELECT idOrdine, iva, Imponibile AS imponibile FROM ProdottoOrdine UNION ALL SELECT O.idOrdine, I.tasso, O.ImportoSpese FROM Ordine O INNER JOIN Iva I ON I.idIva = O.IdIvaSpese WHERE O.ImportoSpese <> 0) R
+        INNER JOIN #Doc D ON D.idOrdine = R.idOrdine
+    WHERE R.iva IS NOT NULL GROUP BY R.idOrdine, R.iva, D.segno
+    SELECT idOrdine, idTipologia, numerof, dataf, tipof, contropartef, totalef, impostaf FROM #Doc ORDER BY dataf, numero
+    SELECT idOrdine, iva, imponibile + imposta AS importo, imponibile, imposta FROM #Aliquote ORDER BY idOrdine, iva DESC
+    SELECT D.idOrdine, ISNULL(SUM(A.imponibile + A.imposta), 0) AS importotot, ISNULL(SUM(A.imponibile), 0) AS imponibiletot, ISNULL(SUM(A.imposta), 0) AS impostatot
+    FROM #Doc D LEFT JOIN #Aliquote A ON A.idOrdine = D.idOrdine GROUP BY D.idOrdine
+    SELECT A.iva, I.nome, SUM(A.imponibile) AS imponibilesub, SUM(A.imposta) AS impostasub, SUM(SUM(A.imponibile)) OVER () AS ImpTot, SUM(SUM(A.imposta)) OVER () AS IvaTot
+    FROM #Aliquote A LEFT JOIN (SELECT tasso, MIN(nome) AS nome FROM Iva GROUP BY tasso) I ON I.tasso = A.iva GROUP BY A.iva, I.nome ORDER BY A.iva DESC
+END
+GO
+-- Purchase VAT register, in the same four parts, keyed by IdFatturaAcquisto.
+CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_RegistroIvaAcq] @Partizione int, @Anno int, @Segno varchar(2), @Importo decimal(14,2), @datdal date, @datal date
+AS
+BEGIN
+    IF @datdal IS NULL
+        SELECT @datdal = DATEFROMPARTS(@Anno, CAST(RIGHT(IniPeriodo, 2) AS int), CAST(LEFT(IniPeriodo, 2) AS int)), @datal = EOMONTH(DATEFROMPARTS(@Anno, CAST(RIGHT(FinePeriodo, 2) AS int), 1))
+        FROM Bas_PartizioneLiquidazioneIVA WHERE IdPartLiqIva = @Partizione
+    SELECT FA.idFatturaAcquisto AS IdFatturaAcquisto, ISNULL(NULLIF(FA.protocollo, ''), FA.numero) AS numerof, FA.data AS dataf, FA.Progressivo, TD.DesTipoDoc AS tipof,
+        COALESCE(NULLIF(F.ragioneSociale, ''), LTRIM(ISNULL(F.cognome, '') + ' ' + ISNULL(F.nome, ''))) AS contropartef, FA.totale AS totalef, FA.imposte AS impostaf
+    INTO #Doc
+    FROM FatturaAcquisto FA INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = FA.Tipologia INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+    WHERE FA.Tipologia = 4 AND FA.data BETWEEN @datdal AND @datal AND dbo.ImportoNelFiltro(FA.totale, @Segno, @Importo) = 1
+    SELECT PF.idFatturaAcquisto AS IdFatturaAcquisto, PF.iva, SUM(PF.qta * PF.prezzo) AS imponibile, ROUND(SUM(PF.qta * PF.prezzo) * PF.iva / 100, 2) AS imposta
+    INTO #Aliquote
+    FROM ProdottoFatturaAcquisto PF INNER JOIN #Doc D ON D.IdFatturaAcquisto = PF.idFatturaAcquisto
+    WHERE PF.iva IS NOT NULL GROUP BY PF.idFatturaAcquisto, PF.iva
+    SELECT IdFatturaAcquisto, numerof, dataf, tipof, contropartef, totalef, impostaf FROM #Doc ORDER BY dataf, Progressivo
+    SELECT IdFatturaAcquisto, iva, imponibile + imposta AS importo, imponibile, imposta FROM #Aliquote ORDER BY IdFatturaAcquisto, iva DESC
+    SELECT D.IdFatturaAcquisto, ISNULL(SUM(A.imponibile + A.imposta), 0) AS importotot, ISNULL(SUM(A.imponibile), 0) AS imponibiletot, ISNULL(SUM(A.imposta), 0) AS impostatot
+    FROM #Doc D LEFT JOIN #Aliquote A ON A.IdFatturaAcquisto = D.IdFatturaAcquisto GROUP BY D.IdFatturaAcquisto
+    SELECT A.iva, I.nome, SUM(A.imponibile) AS imponibilesub, SUM(A.imposta) AS impostasub, SUM(SUM(A.imponibile)) OVER () AS ImpTot, SUM(SUM(A.imposta)) OVER () AS IvaTot
+    FROM #Aliquote A LEFT JOIN (SELECT tasso, MIN(nome) AS nome FROM Iva GROUP BY tasso) I ON I.tasso = A.iva GROUP BY A.iva, I.nome ORDER BY A.iva DESC
+END
+GO
+-- Expense register (FrmStampaRegistriSpese) of the purchase invoices dated between the two days: the
+-- invoices with the period's taxable total, their taxable per cost account (0 = none), and per account.
+CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_RegistroIvaAcq_PerConto] @dataDal date, @dataAl date
+AS
+BEGIN
+    SELECT FA.idFatturaAcquisto AS IdFatturaAcquisto, ISNULL(NULLIF(FA.protocollo, ''), FA.numero) AS numerof, FA.data AS dataf, FA.Progressivo, TD.DesTipoDoc AS tipof,
+        COALESCE(NULLIF(F.ragioneSociale, ''), LTRIM(ISNULL(F.cognome, '') + ' ' + ISNULL(F.nome, ''))) AS contropartef, FA.totale AS totalef, FA.imposte AS impostaf,
+        SUM(FA.totale - FA.imposte) OVER () AS ImponibileTotalef
+    INTO #Doc
+    FROM FatturaAcquisto FA INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = FA.Tipologia INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+    WHERE FA.Tipologia = 4 AND FA.data BETWEEN @dataDal AND @dataAl
+    SELECT D.IdFatturaAcquisto, ISNULL(PF.IdContoSpese, 0) AS idContoSpese, CS.DesContoSpese AS contospese, SUM(PF.qta * PF.prezzo) AS imponibile, D.tipof, D.numerof, D.dataf, D.contropartef AS controparte
+    INTO #Conti
+    FROM #Doc D INNER JOIN ProdottoFatturaAcquisto PF ON PF.idFatturaAcquisto = D.IdFatturaAcquisto LEFT JOIN Bas_ContoSpese CS ON CS.IdContoSpese = PF.IdContoSpese
+    GROUP BY D.IdFatturaAcquisto, PF.IdContoSpese, CS.DesContoSpese, D.tipof, D.numerof, D.dataf, D.contropartef
+    SELECT IdFatturaAcquisto, numerof, dataf, tipof, contropartef, totalef, impostaf, ImponibileTotalef FROM #Doc ORDER BY dataf, Progressivo
+    SELECT IdFatturaAcquisto, idContoSpese, contospese, imponibile, tipof, numerof, dataf, controparte FROM #Conti ORDER BY dataf, IdFatturaAcquisto, contospese
+    SELECT idContoSpese, contospese AS ContoSpese, SUM(imponibile) AS imponibiletot FROM #Conti GROUP BY idContoSpese, contospese ORDER BY contospese
+END
+GO
+-- The Zucchetti export of the period's invoices and credit notes not exported yet (all with
+-- @flgriesporta 1): their customers, the documents with the billing address, their taxable and tax per rate.
+CREATE PROCEDURE [dbo].[Sel_ExportZucchetti] @Partizione int, @Anno int, @datdal date, @datal date, @flgriesporta int
+AS
+BEGIN
+    IF @datdal IS NULL
+        SELECT @datdal = DATEFROMPARTS(@Anno, CAST(RIGHT(IniPeriodo, 2) AS int), CAST(LEFT(IniPeriodo, 2) AS int)), @datal = EOMONTH(DATEFROMPARTS(@Anno, CAST(RIGHT(FinePeriodo, 2) AS int), 1))
+        FROM Bas_PartizioneLiquidazioneIVA WHERE IdPartLiqIva = @Partizione
+    SELECT O.idOrdine AS idordine, O.tipologia, O.Protocollo, O.numero, O.dataOrdine, O.idCliente, O.idIndirizzoFatturazione, O.imponibile, O.imposta, O.totale
+    INTO #Doc
+    FROM Ordine O
+    WHERE O.tipologia IN (1, 2) AND O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal) AND (@flgriesporta = 1 OR O.DatExportZucchetti IS NULL)
+    SELECT CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, CL.piva, CL.cf FROM Cliente CL WHERE CL.idCliente IN (SELECT idCliente FROM #Doc) ORDER BY CL.idCliente
+    SELECT D.idordine, D.tipologia, D.Protocollo, D.numero, D.dataOrdine, D.idCliente, D.imponibile, D.imposta, D.totale, IC.indirizzo, C.CAP AS cap, C.Nome AS comune, P.Sigla AS provincia
+    FROM #Doc D LEFT JOIN IndirizzoCliente IC ON IC.idIndirizzoCliente = D.idIndirizzoFatturazione LEFT JOIN Comune C ON C.IDComune = IC.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
+    ORDER BY D.dataOrdine, D.numero
+    SELECT R.idOrdine AS idordine, R.iva, SUM(R.imponibile) AS imponibile, ROUND(SUM(R.imponibile) * R.iva / 100, 2) AS imposta
+    FROM (SELECT idOrdine, iva, Imponibile AS imponibile FROM ProdottoOrdine UNION ALL SELECT O.idOrdine, I.tasso, O.ImportoSpese FROM Ordine O INNER JOIN Iva I ON I.idIva = O.IdIvaSpese WHERE O.ImportoSpese <> 0) R
+        INNER JOIN #Doc D ON D.idordine = R.idOrdine
+    WHERE R.iva IS NOT NULL GROUP BY R.idOrdine, R.iva ORDER BY R.idOrdine, R.iva DESC
+END
+GO
+-- Marks the exported documents (@gruppo: their ids, "12,15,20") with the export's folder name.
+CREATE PROCEDURE [dbo].[Update_FattureEsportateZucchetti] @gruppo varchar(8000), @dataprog varchar(10)
+AS
+UPDATE Ordine SET DatExportZucchetti = @dataprog WHERE CHARINDEX(',' + CAST(idOrdine AS varchar(20)) + ',', ',' + @gruppo + ',') > 0
+GO
+-- The last export, as its folder name: the day (yyyyMMdd) and the two-digit progressive.
+CREATE PROCEDURE [dbo].[Sel_DatExportZucchetti]
+AS
+SELECT TOP 1 DatExportZucchetti FROM Ordine WHERE DatExportZucchetti IS NOT NULL ORDER BY DatExportZucchetti DESC
+GO
