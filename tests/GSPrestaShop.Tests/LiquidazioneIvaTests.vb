@@ -21,10 +21,10 @@ Public Class LiquidazioneIvaTests
         GSPrestaShop.Program.PreparaDatabase(Db, CurrentSession.DbConnection)
         Using cn As New SqlConnection(CurrentSession.DbConnection), cmd As New SqlCommand(
             "INSERT INTO Provincia (Nome, Sigla) VALUES ('Firenze', 'FI');" &
-            "INSERT INTO Comune (Nome, CAP, IDProvincia, Attivo) VALUES ('Firenze', '50123', 1, 1);" &
+            "INSERT INTO Comune (Nome, CAP, IDProvincia, Attivo) SELECT 'Firenze', '50123', IDProvincia, 1 FROM Provincia WHERE Sigla = 'FI';" &
             "INSERT INTO Cliente (ragioneSociale, piva, cf, FEFlgViaPec, attivo) VALUES ('Bianchi Arredamenti srl', '01234567890', '01234567890', 0, 1);" &
             "INSERT INTO Cliente (cognome, nome, cf, FEFlgViaPec, attivo) VALUES ('Verdi', 'Mario', 'VRDMRA80A01H501U', 0, 1);" &
-            "INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, predefinito, attivo) VALUES ('Via Roma 12', 1, 1, 1, 1);" &
+            "INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, predefinito, attivo) SELECT 'Via Roma 12', 1, IDComune, 1, 1 FROM Comune WHERE CAP = '50123';" &
             "INSERT INTO Fornitore (ragioneSociale, piva, attivo) VALUES ('Pelletterie Toscane spa', '11122233344', 1);" &
             "INSERT INTO Bas_ContoSpese (DesContoSpese) VALUES ('Merci c/acquisti');" &
             "INSERT INTO Bas_ContoSpese (DesContoSpese) VALUES ('Spese di trasporto');" &

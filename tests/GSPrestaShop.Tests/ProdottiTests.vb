@@ -7,6 +7,8 @@ Public Class ProdottiDatabase
     Public Const Nome As String = "GSPTestProdotti"
 
     Public Sub New()
+        ' As the program's start does: Main's welcome screen reads through the BLL's maps.
+        GSBLL.AutoMapperInitialize.Initialize()
         File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", Nome & ".mdf"))
         CurrentSession.CurrentDBName = Nome
         GSPrestaShop.Program.PreparaDatabase(Nome, CurrentSession.DbConnection)
