@@ -131,6 +131,90 @@ Partial Public Class Fattura
         End If
     End Sub
 
+    ''' <summary>
+    ''' Emetti: a stored order or transport document becomes a new invoice with its lines, as the
+    ''' credit note does from an invoice. Each line keeps the line it comes from
+    ''' (IdProdOrdineCollegato), which locks that line; a transport document is billed by a
+    ''' deferred invoice whose lines keep the document (IdDDT). The payments are the invoice's own.
+    ''' </summary>
+    Private Sub btnEmettiFattura_Click(sender As Object, e As EventArgs) Handles btnEmettiFattura.Click
+        Try
+            For Each row As DataGridViewRow In dgrProdotti.Rows
+                row.Cells(IndexProdOrdineAttuale).Value = row.Cells(0).Value
+                If tipologia = 6 Then row.Cells(IndexColDDT).Value = idOrdine
+            Next
+            IdSottoTipoFattura = If(tipologia = 6, 3, 1)
+            Me.Text = If(tipologia = 6, "Fattura differita", "Fattura immediata")
+            lblTotaleFattura.Text = "Totale " & Me.Text
+            YearFattura = 0
+            idOrdineRelativo = idOrdine
+            idOrdine = 0
+            tipologia = 1
+            loading = True
+            LoadNumerazione()
+            loading = False
+            GeneraNumeroFattura()
+
+            IBSpedizione = False
+            tabExtras.TabPages.Remove(tabSpedizione)
+            Pnl_StatoOrdine.Visible = False
+            pnlDataConsegna.Visible = False
+            tabExtras.TabPages.Item(1).Text = "Pagamenti"
+            chkSaldato.Visible = True
+            dgrPagamenti.Rows.Clear()
+            TotaleSaldato = 0
+            RefreshTotali()
+            btnEmettiFattura.Visible = False
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
+    ''' <summary>As in FrmRecesso: the document is saved, then printed from a layout in FrmStampa.</summary>
+    Private Sub cmdPrint_Click(sender As Object, e As EventArgs) Handles cmdPrint.Click
+        Try
+            Cursor = Cursors.WaitCursor
+            If Not SalvaModifiche(True) Then Exit Sub
+            Dim data As New Date(dtpData.Value.Year, dtpData.Value.Month, dtpData.Value.Day, Date.Now.Hour, Date.Now.Minute, Date.Now.Second)
+            Dim numero As Integer = Convert.ToInt32(txtNumeroFattura.Text)
+            Dim numerazione As String = Utility.TryParse(cboNumerazione.Text, "")
+            Dim nomefile As String = Me.Text & " " & numero & Utility.SostituisciCarattereSpeciale(numerazione) & " del " & Utility.DateOutput(data) & ".pdf"
+            Cursor = Cursors.Default
+            If salvato Then
+                Dim frmNew As New FrmStampa
+                frmNew.idOrdine = idOrdine
+                frmNew.tipologia = tipologia
+                frmNew.IdSottoTipoFattura = IdSottoTipoFattura
+                frmNew.numero = numero
+                frmNew.numerazione = numerazione
+                frmNew.nomeFile = nomefile
+                frmNew.ShowDialog()
+                frmNew.Dispose()
+            End If
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        Finally
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+
+    ''' <summary>The e-mail, or the SMS, of the order's stored state is queued again for the customer.</summary>
+    Private Sub BtnRimandaEmail_Click(sender As Object, e As EventArgs) Handles BtnRimandaEmail.Click
+        RimandaAvviso(GSModel.Enum.TipoAzione.Email)
+    End Sub
+
+    Private Sub BtnRimandaSms_Click(sender As Object, e As EventArgs) Handles BtnRimandaSms.Click
+        RimandaAvviso(GSModel.Enum.TipoAzione.Sms)
+    End Sub
+
+    Private Sub RimandaAvviso(IdTipoAzione As Byte)
+        Try
+            SalvaAzionePerCambioStato(_IdStatoOrdineCorrente, Utility.TryParse(cboCliente.SelectedValue, 0), Utility.TryParse(cboIndirizzoDestinazione.SelectedValue, 0), IdTipoAzione)
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
+    End Sub
+
     Private Sub LoadDettagliPagamenti(ByVal Id_Ordine As Integer, Optional ByVal ForzaNuoviInserimento As Boolean = False)
 
         ' With no columns yet there are no cells to fill.

@@ -129,9 +129,11 @@ Partial Public Class Fattura
             loading = False
             If idOrdine = 0 Then GeneraNumeroFattura()
 
-            ' A stored invoice can be credited, a stored quote confirmed as an order.
+            ' A stored invoice can be credited, a stored quote confirmed as an order, a stored order
+            ' or transport document billed.
             btnNotaCredito.Visible = tipologia = 1 AndAlso idOrdine > 0
             btnEmettiOrdine.Visible = tipologia = 3 AndAlso idOrdine > 0
+            btnEmettiFattura.Visible = (tipologia = 6 OrElse tipologia = 7) AndAlso idOrdine > 0
             ClearIndirizzo()
             RefreshTotali()
             ClearPagamento()
