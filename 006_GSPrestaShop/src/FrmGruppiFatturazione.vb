@@ -102,6 +102,8 @@ Public Class FrmGruppiFatturazione
             ' IdGruppoSel must be set before LoadListaDettagliGruppo, which filters the detail
             ' rows by it. The totals are computed only after the rows are loaded.
             IdGruppoSel = Utility.TryParse(dgrListaGruppi.Rows(rowindex).Cells(0).Value, 0)
+            ' The lines queued for deletion belong to the group on screen only.
+            ListaDelProdotti.Clear()
             txtNomeGruppo.Text = Utility.TryParse(dgrListaGruppi.Rows(rowindex).Cells(3).Value, "")
             cmdSave.Text = "Modifica"
             LoadListaDettagliGruppo()
@@ -114,6 +116,7 @@ Public Class FrmGruppiFatturazione
     Private Sub ClearForm()
         ' For a Short, Nothing is 0, which cmdSave_Click treats as a new group.
         IdGruppoSel = Nothing
+        ListaDelProdotti.Clear()
         txtNomeGruppo.Text = ""
         ClearIndirizzo()
         dgrListaProdotti.Rows.Clear()

@@ -185,8 +185,8 @@ Public Class FrmSpese
       res &= vbCrLf & " - Importo"
     End If
 
-    ' Fails when no VAT rate is selected.
-    If TryParse(cboIva.SelectedValue, -1) = -1 Then
+    ' Fails when no VAT rate is selected: the blank item of ListaIvaID has the key 0.
+    If TryParse(cboIva.SelectedValue, 0) = 0 Then
       res &= vbCrLf & " - Selezionare Iva"
     End If
 

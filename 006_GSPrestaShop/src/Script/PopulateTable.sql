@@ -1707,3 +1707,10 @@ WHERE i.attivo = 1 AND (@idCliente = 0 OR i.idCliente = @idCliente) AND (@idIndi
 ORDER BY i.predefinito DESC, i.idIndirizzoCliente
 END
 GO
+-- Extra charges (FrmSpese): every charge, active or not, with the name of its VAT rate.
+CREATE PROCEDURE [dbo].[Sel_ListaSpese] AS
+SELECT s.IdSpese AS idspese, s.DesSpese, s.Importo, i.nome AS NomeIVA, s.FlgAttivo, s.IdIva AS idIva
+FROM Bas_Spese s
+LEFT JOIN Iva i ON i.idIva = s.IdIva
+ORDER BY s.DesSpese
+GO
