@@ -43,6 +43,12 @@ Partial Public Class FatturaAcquisto
         LoadNumerazione()
         LoadContoSpese()
         InitGrigliaProdotti()
+        ' The hidden columns of the lines, in the order InitGrigliaProdotti adds them.
+        IndexProdotto = 1
+        IndexNome = 4
+        IndexColIdConto = 11
+        IndexProdottoAttributo = 12
+        IndexColTipoRow = 13
         InitGrigliaPagamenti()
         ' Saved payments and document data are loaded only for an existing document.
         If IdFattura > 0 Then

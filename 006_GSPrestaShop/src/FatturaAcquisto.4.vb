@@ -106,9 +106,9 @@ Partial Public Class FatturaAcquisto
                             Dim IdProdottoAttributo As Integer = Utility.TryParse(row.Cells(Me.IndexProdottoAttributo).Value, 0)
                             Dim IdColTipoRow As Short = Utility.TryParse(row.Cells(IndexColTipoRow).Value, 0)
 
-                            ' An existing line is matched by product id, and the first match is
+                            ' An existing line is matched by its key (cell 0, 0 for a new line) and
                             ' updated in place.
-                            Dim nuovoprodottofatturaacquisto As ProdottoFatturaAcquisto = (From c In FatturaToRet.ProdottoFatturaAcquisto Where c.idProdotto = idProdotto). _
+                            Dim nuovoprodottofatturaacquisto As ProdottoFatturaAcquisto = (From c In FatturaToRet.ProdottoFatturaAcquisto Where c.IdFAProdotto = NewidProdotto). _
                                                                                                                                                                             FirstOrDefault
 
                             If nuovoprodottofatturaacquisto Is Nothing Then
@@ -136,7 +136,7 @@ Partial Public Class FatturaAcquisto
                             Else
                                 With nuovoprodottofatturaacquisto
                                     .idFatturaAcquisto = IdFattura
-
+                                    .Nome = NomeProdotto
                                     .iva = IIf(VarIva = "", Nothing, IvaProdotto)
                                     .qta = IIf(VarQta = "", Nothing, PezziProdotto)
                                     .prezzo = IIf(PrezzoUnitario = "", Nothing, PrezzoAcquistoProdotto)
@@ -162,7 +162,7 @@ Partial Public Class FatturaAcquisto
 
                                 If prodotto.FlgMovMagazzino = 1 Then
                                     Dim movimentoprodottofatturaacquisto As MovimentoMagazzino = (From c In FatturaToRet.MovimentoMagazzino Where _
-                                                                                                                                  c.idProdotto = NewidProdotto).FirstOrDefault
+                                                                                                                                  c.IdFAProdotto = NewidProdotto).FirstOrDefault
 
                                     If movimentoprodottofatturaacquisto Is Nothing Then
                                         Dim movimento As New MovimentoMagazzino With {

@@ -64,9 +64,9 @@ Partial Public Class FatturaAcquisto
                             .ImportoDaSaldare = daSaldare
                             .ImportoSaldato = saldato
                             .IdFattRelativa = IIf(IdFatturaRelativa = Nothing, Nothing, IdFatturaRelativa)
-                            ' Only purchase invoices record a delivery address. Returns leave it
+                            ' Only returns record a delivery address. Purchase invoices leave it
                             ' unset.
-                            If Idtipologia = TipoFattura.FatturaAcquisto Then
+                            If Idtipologia = TipoFattura.BollaReso Then
                                 .IdIndirizzoSpedizione = Utility.TryParse(cboIndirizzoDestinazione.SelectedValue, 0)
                             End If
                         End With
@@ -81,14 +81,15 @@ Partial Public Class FatturaAcquisto
                         Dim TipoMovimento As Integer = -1
                         Dim segno As Boolean
                         causale = ""
-                        ' Purchase invoice and supplier return differ only in segno (False vs
-                        ' True). Any other type keeps segno False and TipoMovimento -1.
+                        ' Purchase invoice and supplier return differ only in segno (True loads
+                        ' stock, False unloads it). Any other type keeps segno False and
+                        ' TipoMovimento -1.
                         Select Case Idtipologia
                             Case TipoFattura.FatturaAcquisto
-                                segno = 0
+                                segno = 1
                                 TipoMovimento = 1
                             Case TipoFattura.BollaReso
-                                segno = 1
+                                segno = 0
                                 TipoMovimento = 1
                         End Select
                         Dim LogListaMovimenti As New List(Of Log_MovimentiMagazzino)
@@ -212,17 +213,18 @@ Partial Public Class FatturaAcquisto
 
 
             ' When saving for printing, the detail lists are reloaded from the database instead of
-            ' showing a confirmation.
+            ' showing a confirmation. Me. names the form's queue of deleted payments (a return keeps
+            ' those of its invoice), not the local list of new ones.
             If IbStampa Then
                 LoadDettaglioProdotti()
                 LoadDettagliPagamenti()
 
-                ListaDelPagamenti.Clear()
+                Me.ListaDelPagamenti.Clear()
                 ListaDelProdotti.Clear()
 
             Else
 
-                If Idtipologia = TipoFattura.BollaReso Then
+                If Idtipologia = TipoFattura.FatturaAcquisto Then
                     MessageBox.Show("Fattura registrata con successo!", projectName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 Else
                     MessageBox.Show("Bolla di reso registrata con successo!", projectName, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)

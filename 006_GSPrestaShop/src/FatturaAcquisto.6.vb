@@ -94,8 +94,9 @@ Partial Public Class FatturaAcquisto
         End If
         Dim iva As Decimal = Utility.tryparseDecimal(cboIva.SelectedValue, -1)
         Dim qta As Decimal = Utility.tryparseDecimal(txtQta.Text, 1)
-        ' A quantity of 0 makes this division throw, and this handler has no Try.
-        Dim imponibile As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0) / (1 + (iva / 100))
+        ' A quantity of 0 makes this division throw, and this handler has no Try. No VAT chosen
+        ' (-1) counts as 0.
+        Dim imponibile As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(iva, 0) / 100))
         txt_Imponibile.Text = Utility.EuroOut(imponibile, "4")
         txtPrezzo.Text = Utility.EuroOut(imponibile / qta, "4")
     End Sub

@@ -172,6 +172,16 @@ Partial Class Main
         Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
         Me.FornitoriToolStripMenuItem.Text = "Fornitori"
         '
+        'DocumentiPassiviToolStripMenuItem, PagamentiToolStripMenuItem
+        '
+        Me.DocumentiPassiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PagamentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DocumentiPassiviToolStripMenuItem, Me.PagamentiToolStripMenuItem})
+        Me.DocumentiPassiviToolStripMenuItem.Name = "DocumentiPassiviToolStripMenuItem"
+        Me.DocumentiPassiviToolStripMenuItem.Text = "Documenti passivi"
+        Me.PagamentiToolStripMenuItem.Name = "PagamentiToolStripMenuItem"
+        Me.PagamentiToolStripMenuItem.Text = "Pagamenti"
+        '
         'DocumentiAttiviToolStripMenuItem
         '
         Me.DocumentiAttiviToolStripMenuItem.Name = "DocumentiAttiviToolStripMenuItem"
@@ -229,4 +239,6 @@ Partial Class Main
     Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiPassiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagamentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -76,6 +76,15 @@ Public Class Main
         Apri(FrmEleDocTrasporto)
     End Sub
 
+    Private Sub DocumentiPassiviToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DocumentiPassiviToolStripMenuItem.Click
+        Apri(New FrmEleDocPassivi)
+    End Sub
+
+    ''' <summary>The default instance, which Fattura and FatturaAcquisto reload after a save.</summary>
+    Private Sub PagamentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PagamentiToolStripMenuItem.Click
+        Apri(FrmElePagamenti)
+    End Sub
+
     ''' <summary>A new document of the item's kind: an invoice (immediate), a quote, a customer order.</summary>
     Private Sub NuovoDocumento(tipologia As Integer, IdSottoTipoFattura As Byte)
         Dim frm As New Fattura

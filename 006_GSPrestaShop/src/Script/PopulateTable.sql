@@ -1707,3 +1707,67 @@ WHERE i.attivo = 1 AND (@idCliente = 0 OR i.idCliente = @idCliente) AND (@idIndi
 ORDER BY i.predefinito DESC, i.idIndirizzoCliente
 END
 GO
+-- Purchase invoices and payments (issue 12): FatturaAcquisto's header and lines, the payments list
+-- (FrmElePagamenti) and the expense accounts a purchase line can be booked to.
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Acquisto merci')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Spese di trasporto')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Utenze')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Consulenze')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Cancelleria')
+GO
+-- The header of one purchase document; a return gives the invoice it comes from as RifFattura.
+CREATE PROCEDURE [dbo].[Sel_FatturaAcquistoByID] @idFattura bigint AS
+BEGIN
+SET NOCOUNT ON
+SELECT FA.idFornitore, FA.IdNumDoc, 'Riferimento fattura ' + FR.numero + ' del ' + CONVERT(varchar(10), FR.data, 103) AS RifFattura,
+FA.data, FA.numero AS Numero, FA.Progressivo, FA.Note, FA.totale, FA.imposte, FA.imponibile, FA.IdIndirizzoSpedizione
+FROM FatturaAcquisto FA LEFT JOIN FatturaAcquisto FR ON FR.idFatturaAcquisto = FA.IdFattRelativa
+WHERE FA.idFatturaAcquisto = @idFattura
+END
+GO
+-- The lines of one purchase document in the order they were entered, with their expense account.
+CREATE PROCEDURE [dbo].[Sel_ProdottiFatturaAcquisto] @idFattura bigint AS
+BEGIN
+SET NOCOUNT ON
+SELECT PF.IdFAProdotto, PF.idProdotto AS IdProdotto, PF.Nome, PF.qta, PF.prezzo AS Prezzo, PF.iva, PF.IdContoSpese, CS.DesContoSpese, PF.Id_Product_Attribute, PF.IdTipologiaRow
+FROM ProdottoFatturaAcquisto PF LEFT JOIN Bas_ContoSpese CS ON CS.IdContoSpese = PF.IdContoSpese
+WHERE PF.idFatturaAcquisto = @idFattura
+ORDER BY PF.IdFAProdotto
+END
+GO
+-- One page of the payments of invoices, credit notes and receipts (Entrata, a credit note's as Uscita) and of
+-- purchase invoices (Uscita, a supplier return's as Entrata), with the sums of the whole selection.
+-- Cells read by position: 1 idOrdine, 2 idFatturaAcquisto, 3 tipologia, 12 IdSottoTipoFattura.
+-- @varchar: text of the customer or supplier, its quotes doubled by the screen; @ChkEntrata, @ChkUscita: 1 lists
+-- that side; @Saldato -1 all, 0 open, 1 settled; @DataDal, @DataAl NULL leave the range open; @intPageSize 0 every row.
+CREATE PROCEDURE [dbo].[Sel_ListaPagamentiPaging]
+    @intPage int, @intPageSize int, @OrderBY nvarchar(200), @varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    SET @varchar = REPLACE(@varchar, '''''', '''')
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'data DESC'
+    SET @sql = N'SELECT T.*, SUM(T.Entrata) OVER () AS SommaEntrate, SUM(T.Uscita) OVER () AS SommaUscite, COUNT(*) OVER () AS intTotalHits FROM (
+SELECT P.idPagamento, P.idOrdine, CAST(0 AS bigint) AS idFatturaAcquisto, CAST(O.tipologia AS int) AS tipologia, P.data, TD.DesTipoDoc + '' '' + ISNULL(O.Protocollo, '''') AS NumDocumento,
+LTRIM(RTRIM(ISNULL(C.ragioneSociale, '''') + '' '' + ISNULL(C.cognome, '''') + '' '' + ISNULL(C.nome, ''''))) AS Destinatario, TP.nome AS TipoPagamento,
+CASE WHEN O.tipologia <> 2 THEN P.importo END AS Entrata, CASE WHEN O.tipologia = 2 THEN P.importo END AS Uscita,
+CAST(ISNULL(P.saldato, 0) AS bit) AS saldato, P.note, ISNULL(O.IdSTFattura, 0) AS IdSottoTipoFattura
+FROM Pagamento P INNER JOIN Ordine O ON O.idOrdine = P.idOrdine INNER JOIN Cliente C ON C.idCliente = O.idCliente
+LEFT JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE O.tipologia IN (1, 2, 10) AND P.softdeleted = 0 AND P.id_shop = @idShop
+UNION ALL
+SELECT P.idPagamento, CAST(0 AS bigint), FA.idFatturaAcquisto, CAST(FA.Tipologia AS int), P.data, TD.DesTipoDoc + '' '' + ISNULL(FA.numero, ''''),
+LTRIM(RTRIM(ISNULL(F.ragioneSociale, '''') + '' '' + ISNULL(F.cognome, '''') + '' '' + ISNULL(F.nome, ''''))), TP.nome,
+CASE WHEN FA.Tipologia = 5 THEN P.importo END, CASE WHEN FA.Tipologia <> 5 THEN P.importo END,
+CAST(ISNULL(P.saldato, 0) AS bit), P.note, 0
+FROM Pagamento P INNER JOIN FatturaAcquisto FA ON FA.idFatturaAcquisto = P.idFatturaAcquisto INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+LEFT JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = FA.Tipologia LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE P.softdeleted = 0 AND P.id_shop = @idShop) T
+WHERE T.Destinatario LIKE ''%'' + @varchar + ''%'' AND ((@ChkEntrata = 1 AND T.Entrata IS NOT NULL) OR (@ChkUscita = 1 AND T.Uscita IS NOT NULL))
+AND (@Saldato = -1 OR T.saldato = @Saldato) AND (@DataDal IS NULL OR T.data >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR T.data <= CAST(@DataAl AS date))
+ORDER BY ' + @OrderBY + N', idPagamento'
+    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql, N'@varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint', @varchar, @ChkEntrata, @ChkUscita, @Saldato, @DataDal, @DataAl, @idShop
+END
+GO
