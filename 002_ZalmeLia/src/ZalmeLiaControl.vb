@@ -175,7 +175,7 @@ Public Class ZalmeLia
                 AggiungiColonna("idFatturaAcquisto", "idFatturaAcquisto", False)
                 AggiungiColonna("tipologia", "tipologia", False)
                 AggiungiColonna("data", "Data", stile:="dd/MM/yyyy")
-                AggiungiColonna("NumDocumento", "Documento")
+                AggiungiColonna("NumDocumento", "Documento", larghezza:=180)
                 AggiungiColonna("Destinatario", "Cliente / Fornitore", larghezza:=250)
                 AggiungiColonna("TipoPagamento", "Tipo Pagamento", larghezza:=150)
                 AggiungiColonna("Entrata", "Entrate", stile:="#,##0.00")

@@ -1709,7 +1709,7 @@ END
 GO
 -- Purchase invoices and payments (issue 12): FatturaAcquisto's header and lines, the payments list
 -- (FrmElePagamenti) and the expense accounts a purchase line can be booked to.
-INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Acquisto merci')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Merci c/acquisti')
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Spese di trasporto')
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Utenze')
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Consulenze')
