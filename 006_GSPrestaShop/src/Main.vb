@@ -17,6 +17,9 @@ Public Class Main
     ''' Opens a screen as a child of Main.
     ''' </summary>
     Private Sub Apri(frm As Form)
+        ' A screen without borders has no close button of its own: it fills Main, whose menu strip
+        ' then carries the buttons of the maximized child.
+        If frm.FormBorderStyle = FormBorderStyle.None Then frm.WindowState = FormWindowState.Maximized
         ' Mono lays out the anchored controls of an AutoSize form against its designer size, so a
         ' maximized list screen would keep its list at zero width; maximized, the size is Main's.
         If frm.WindowState = FormWindowState.Maximized Then frm.AutoSize = False
