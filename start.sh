@@ -8,6 +8,7 @@ out="$root/006_GSPrestaShop/src/bin/Debug/net48"
 bash "$root/stubs/SqlServer/start.sh"
 bash "$root/mailserver.sh"
 bash "$root/stubs/SmsGateway/start.sh"
+bash "$root/stubs/Shop/start.sh"
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { rm -f /tmp/.X99-lock; Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }

@@ -8,6 +8,7 @@ dotnet build GestionaleSemplice.slnx -v q -nologo || exit 1
 bash stubs/SqlServer/start.sh || exit 1
 bash mailserver.sh || exit 1
 bash stubs/SmsGateway/start.sh || exit 1
+bash stubs/Shop/start.sh || exit 1
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { rm -f /tmp/.X99-lock; Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }
