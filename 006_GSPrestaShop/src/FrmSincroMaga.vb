@@ -305,10 +305,6 @@ Public Class FrmSincroMaga
     Public Sub LoadGriglia()
 
         Try
-            ' Returns without reloading while the worker is running. An automatic run therefore
-            ' processes only the rows already in the grid.
-            If bwVikRental.IsBusy Then Exit Sub
-
             ' Called before InitGriglia, there are no columns, so nothing is loaded.
             If Me.dgLista.Columns.Count = 0 Then Exit Sub
 

@@ -1747,14 +1747,13 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Produttori);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
                         s.ImportaProduttori("", ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Produttori, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Produttori, Math.Min(ncorso, s.RecordTotali).ToString());
                         if (_StopElaborazione)
                             return;
                     }
@@ -1765,14 +1764,13 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Category);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
                         s.Importa_category("", ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Category, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Category, Math.Min(ncorso, s.RecordTotali).ToString());
                         if (_StopElaborazione)
                             return;
                     }
@@ -1783,14 +1781,13 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Category_group);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
                         s.Importa_category_group(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Category_group, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Category_group, Math.Min(ncorso, s.RecordTotali).ToString());
                         if (_StopElaborazione)
                             return;
                     }
@@ -1801,14 +1798,13 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Category_shop);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
                         s.Importa_category_shop(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Category_shop, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Category_shop, Math.Min(ncorso, s.RecordTotali).ToString());
                         if (_StopElaborazione)
                             return;
                     }
@@ -1819,14 +1815,13 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Category_lang);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
                         s.Importa_category_lang(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Category_lang, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Category_lang, Math.Min(ncorso, s.RecordTotali).ToString());
                         if (_StopElaborazione)
                             return;
                     }
@@ -1837,7 +1832,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Attribute_group);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1846,7 +1840,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute_group(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute_group, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute_group, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
 
                     s.CountOccorrenze(Enum.IndiceLista.Attribute_group_lang);
@@ -1855,7 +1849,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Attribute_group_lang);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1864,7 +1857,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute_group_lang(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute_group_lang, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute_group_lang, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
 
                     s.CountOccorrenze(Enum.IndiceLista.Attribute_group_shop);
@@ -1873,7 +1866,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Attribute_group_shop);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1882,7 +1874,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute_group_shop(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute_group_shop, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute_group_shop, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Attribute);
                     ncorso = 0;
@@ -1890,7 +1882,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Attribute);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1899,7 +1890,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Attribute_lang);
                     ncorso = 0;
@@ -1907,7 +1898,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Attribute_lang);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1916,15 +1906,14 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute_lang(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute_lang, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute_lang, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Attribute_shop);
                     ncorso = 0;
                     s.cindex = 0;
                     if (solonuovi)
                     {
-                        ncorso = s.GetLimit(Enum.IndiceLista.Attribute_group);
-                        s.RecordTotali = s.RecordTotali - ncorso;
+                        ncorso = s.GetLimit(Enum.IndiceLista.Attribute_shop);
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1933,7 +1922,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_Attribute_shop(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Attribute_group_shop, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Attribute_shop, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Product);
                     ncorso = 0;
@@ -1941,7 +1930,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Product);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1951,7 +1939,7 @@ namespace PlugingImportPrestaShop
                         s.ImportaProduct("", ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Product, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Product, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Product_lang);
                     ncorso = 0;
@@ -1959,7 +1947,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Product_lang);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1968,7 +1955,7 @@ namespace PlugingImportPrestaShop
                         s.ImportaProduct_lang(ncorso, "");
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Product_lang, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Product_lang, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Product_attribute);
                     ncorso = 0;
@@ -1976,7 +1963,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Product_attribute);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -1985,7 +1971,7 @@ namespace PlugingImportPrestaShop
                         s.ImportaProduct_attribute("", ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Product_attribute, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Product_attribute, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
 
                     s.CountOccorrenze(Enum.IndiceLista.Product_attribute_combination);
@@ -1994,7 +1980,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Product_attribute_combination);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -2003,7 +1988,7 @@ namespace PlugingImportPrestaShop
                         s.ImportaProduct_attribute_combination(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Product_attribute_combination, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Product_attribute_combination, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
 
                     // Local stock is reset before the stock pages are imported.
@@ -2014,7 +1999,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Stock_available);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -2023,7 +2007,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_stock_available(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Stock_available, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Stock_available, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     s.CountOccorrenze(Enum.IndiceLista.Category_product);
                     ncorso = 0;
@@ -2031,7 +2015,6 @@ namespace PlugingImportPrestaShop
                     if (solonuovi)
                     {
                         ncorso = s.GetLimit(Enum.IndiceLista.Category_product);
-                        s.RecordTotali = s.RecordTotali - ncorso;
                     }
                     while (ncorso < s.RecordTotali)
                     {
@@ -2040,7 +2023,7 @@ namespace PlugingImportPrestaShop
                         s.Importa_category_product(ncorso);
                         ncorso += s.RecordPerPagina;
                         if (solonuovi)
-                            s.SetLimit(Enum.IndiceLista.Category_product, ncorso.ToString());
+                            s.SetLimit(Enum.IndiceLista.Category_product, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
                     return;
                 } 

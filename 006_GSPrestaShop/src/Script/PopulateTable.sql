@@ -1419,3 +1419,25 @@ BEGIN
     ORDER BY p.nome
 END
 GO
+-- Shop plug-in (FrmSincroMaga, PluginImport): the web orders of the language get the numbering the
+-- catalogue sync gives a new language ("/WEB-" and its code), and the stock movements not yet sent to
+-- the shop, with the shop's ids of product, combination and shop (only products the shop has).
+INSERT INTO [dbo].[Bas_NumerazioneDocumenti] ([NameNumDoc], [IdTipoDoc], [FlgAttivo]) VALUES ('/WEB-IT', 7, 1)
+UPDATE [dbo].[Bas_Lang] SET [IdNumDoc] = (SELECT [IdNumDoc] FROM [dbo].[Bas_NumerazioneDocumenti] WHERE [NameNumDoc] = '/WEB-IT' AND [IdTipoDoc] = 7) WHERE [Id_lang] = 1
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaMovimentiDaSincronizzare]
+    @IdLang int
+AS
+BEGIN
+    SELECT lm.IdMovimento, lm.DataMov, lm.segno, lm.quantity, WS.name AS nomeShop, ISNULL(pl.name, p.nome) AS nomeProdotto,
+        CASE WHEN lm.id_product_attribute = 0 THEN '' ELSE dbo.DesCombinazione(lm.id_product_attribute, @IdLang) END AS Combinazione,
+        p.WPS_id_product AS id_product, ISNULL(pa.WPS_id_product_attribute, 0) AS id_product_attribute, WS.WPS_id_shop AS id_shop, lm.id_shop_group
+    FROM Log_MovimentiMagazzino lm
+    JOIN Prodotto p ON p.idProdotto = lm.id_product
+    JOIN WPS_shop WS ON WS.id_shop = lm.id_shop
+    LEFT JOIN WPS_product_attribute pa ON pa.id_product_attribute = lm.id_product_attribute
+    LEFT JOIN WPS_product_lang pl ON pl.id_product = lm.id_product AND pl.id_lang = @IdLang AND pl.id_shop = lm.id_shop
+    WHERE p.WPS_id_product IS NOT NULL
+    ORDER BY lm.IdMovimento
+END
+GO
