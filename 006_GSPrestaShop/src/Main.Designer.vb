@@ -38,6 +38,8 @@ Partial Class Main
         Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -148,6 +150,18 @@ Partial Class Main
         Me.ProdottiToolStripMenuItem.Name = "ProdottiToolStripMenuItem"
         Me.ProdottiToolStripMenuItem.Text = "Prodotti"
         '
+        'ClientiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.ClientiToolStripMenuItem)
+        Me.ClientiToolStripMenuItem.Name = "ClientiToolStripMenuItem"
+        Me.ClientiToolStripMenuItem.Text = "Clienti"
+        '
+        'FornitoriToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.FornitoriToolStripMenuItem)
+        Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
+        Me.FornitoriToolStripMenuItem.Text = "Fornitori"
+        '
         'Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -184,4 +198,6 @@ Partial Class Main
     Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
