@@ -36,6 +36,9 @@ Partial Class Main
         Me.StampaRegistriSpeseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.LiquidazioneIvaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DocumentiAttiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OrdiniClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DocumentiTrasportoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -101,7 +104,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -169,6 +172,21 @@ Partial Class Main
         Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
         Me.FornitoriToolStripMenuItem.Text = "Fornitori"
         '
+        'DocumentiAttiviToolStripMenuItem
+        '
+        Me.DocumentiAttiviToolStripMenuItem.Name = "DocumentiAttiviToolStripMenuItem"
+        Me.DocumentiAttiviToolStripMenuItem.Text = "Documenti attivi"
+        '
+        'OrdiniClientiToolStripMenuItem
+        '
+        Me.OrdiniClientiToolStripMenuItem.Name = "OrdiniClientiToolStripMenuItem"
+        Me.OrdiniClientiToolStripMenuItem.Text = "Ordini clienti"
+        '
+        'DocumentiTrasportoToolStripMenuItem
+        '
+        Me.DocumentiTrasportoToolStripMenuItem.Name = "DocumentiTrasportoToolStripMenuItem"
+        Me.DocumentiTrasportoToolStripMenuItem.Text = "Documenti di trasporto"
+        '
         'Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -202,6 +220,9 @@ Partial Class Main
     Friend WithEvents RepMagazzinoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StampaRegistriSpeseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiAttiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrdiniClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiTrasportoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
