@@ -113,6 +113,8 @@ Partial Public Class Fattura
                 tabExtras.TabPages.Item(1).Text = "Scadenze"
                 chkSaldato.Visible = False
                 LoadStatoOrdine()
+                ' The shop's plug-in, as FrmSincroMaga loads it: the save sends an online order's state to the shop.
+                _plgPresta = LoadAssembly.LoadAssemblyImportPrestaShop
             End If
 
             loading = True

@@ -144,6 +144,13 @@ Partial Class Main
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
         Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        Me.SincroMagaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.SincroMagaToolStripMenuItem)
+        '
+        'SincroMagaToolStripMenuItem
+        '
+        Me.SincroMagaToolStripMenuItem.Name = "SincroMagaToolStripMenuItem"
+        Me.SincroMagaToolStripMenuItem.Text = "Sincronizza magazzino"
         '
         'AzioniToolStripMenuItem
         '
@@ -229,4 +236,5 @@ Partial Class Main
     Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SincroMagaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

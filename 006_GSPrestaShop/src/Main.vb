@@ -133,4 +133,8 @@ Public Class Main
         Apri(New FrmFornitori(True))
     End Sub
 
+    Private Sub SincroMagaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SincroMagaToolStripMenuItem.Click
+        Apri(New FrmSincroMaga)
+    End Sub
+
 End Class
