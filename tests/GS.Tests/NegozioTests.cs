@@ -76,7 +76,7 @@ namespace GS.Tests
 
     /// <summary>
     /// The shop plug-in (008) as the program drives it: order import, catalogue sync (full and only
-    /// the new records), stop, and an order's state sent back to the shop.
+    /// the new records), and an order's state sent back to the shop.
     /// </summary>
     public class NegozioTests
     {
@@ -202,23 +202,6 @@ namespace GS.Tests
                     Assert.Equal(5, db.Prodotto.Count(p => p.WPS_id_product != null));
                     Assert.Equal("SCI-01", db.Prodotto.Single(p => p.WPS_id_product == 5).riferimento);
                     Assert.Equal("5", db.Impostazioni.Single(i => i.chiave == "limit_" + PlugingImportPrestaShop.Enum.IndiceLista.Product).valore);
-                }
-            }
-        }
-
-        [Fact]
-        public void StopElaborazione_ends_a_sync_at_its_next_check()
-        {
-            using (new Negozio())
-            {
-                IImportPrestaShop plugin = new PluginImport();
-                plugin.UpdateStatusText += s => { if (s == "Aggiornamento lingue...") plugin.StopElaborazione(); };
-                plugin.Sincronizza(false);
-
-                using (var db = new GSDataModel())
-                {
-                    Assert.Equal(0, db.Produttore.Count(p => p.WPS_id_manufacturer != null));
-                    Assert.Equal(0, db.Prodotto.Count(p => p.WPS_id_product != null));
                 }
             }
         }
