@@ -31,7 +31,9 @@ Public Class FrmEleOrdini
             For Each titolo In {"Data import", "Ordine", "Data ordine", "Esito"}
                 dgStorico.Columns.Add(titolo, titolo)
             Next
+            dgStorico.Columns(0).Width = 130
             dgStorico.Columns(1).Width = 80
+            dgStorico.Columns(2).Width = 130
             dgStorico.Columns(3).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             ptrPlugin = LoadAssembly.LoadAssemblyImportPrestaShop
             If ptrPlugin IsNot Nothing Then
