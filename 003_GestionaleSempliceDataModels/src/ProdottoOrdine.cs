@@ -67,6 +67,12 @@ namespace GestionaleSempliceDataModels
         public Nullable<System.DateTime> DataSca { get; set; }
         [Column(TypeName = "date")]
         public Nullable<System.DateTime> DataRit { get; set; }
+        [Column(TypeName = "date")]
+        public Nullable<System.DateTime> DataEva { get; set; }
+        [Column(TypeName = "date")]
+        public Nullable<System.DateTime> DataCon { get; set; }
+        [Column(TypeName = "date")]
+        public Nullable<System.DateTime> DataDis { get; set; }
     
         public virtual Ordine Ordine { get; set; }
         public virtual Ordine Ordine1 { get; set; }

@@ -346,7 +346,7 @@ Public Class FrmEleEvasione
             End If
 
             Dim ds As New DataSet()
-            Dim sc As SqlConnection = CurrentSession.DbConnection
+            Dim sc As String = CurrentSession.DbConnection
             Dim cmd As String = ("dbo.Sel_ListaEvasioneProdottiPaging")
             Dim da As New SqlDataAdapter(cmd, sc)
             da.SelectCommand.CommandType = CommandType.StoredProcedure
@@ -405,10 +405,8 @@ Public Class FrmEleEvasione
 
                     index += 1
 
-                    'ckb
-                    Dim ckb As New DataGridViewCheckBoxCell
-
-                    newRow.Cells(index) = ckb
+                    'ckb: CreateCells already made the checkbox column's cell (under Mono, Cells(i) = cell
+                    ' inserts one more cell and shifts the row)
 
                     index += 1
 
@@ -551,7 +549,7 @@ Public Class FrmEleEvasione
         LoadGriglia()
     End Sub
 
-    Private Sub cboEva_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboEva.SelectedIndexChanged
+    Private Sub cboEva_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboEva.SelectedIndexChanged, cboCon.SelectedIndexChanged
         If ControlloDate() Then
             Txt_NPage.Text = "1"
             LoadGriglia()
@@ -677,6 +675,7 @@ Public Class FrmEleEvasione
             Next
         End With
         If SelMade Then
+            ListaMailEvasione = SelProd
             Dim edit As New FrmEvasioneMail
             edit.Selezione = True
             edit.ShowDialog()

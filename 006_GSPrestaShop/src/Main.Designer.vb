@@ -38,6 +38,7 @@ Partial Class Main
         Me.ProdottiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -142,6 +143,12 @@ Partial Class Main
         '
         Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
         Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.EvasioneToolStripMenuItem)
+        '
+        'EvasioneToolStripMenuItem
+        '
+        Me.EvasioneToolStripMenuItem.Name = "EvasioneToolStripMenuItem"
+        Me.EvasioneToolStripMenuItem.Text = "Evasione prodotti vs fornitore"
         '
         'ProdottiToolStripMenuItem
         '
@@ -184,4 +191,5 @@ Partial Class Main
     Friend WithEvents ProdottiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ElencoAzioniToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EvasioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

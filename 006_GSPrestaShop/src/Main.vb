@@ -75,4 +75,12 @@ Public Class Main
         Apri(FrmEleAzioni)
     End Sub
 
+    ''' <summary>
+    ''' The default instance, which FrmProdottiEvasione reloads after a save and whose ticked lines
+    ''' FrmEvasioneMail sends.
+    ''' </summary>
+    Private Sub EvasioneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EvasioneToolStripMenuItem.Click
+        Apri(FrmEleEvasione)
+    End Sub
+
 End Class

@@ -1419,3 +1419,37 @@ BEGIN
     ORDER BY p.nome
 END
 GO
+-- Supplier fulfilment (issue 20): FrmEleEvasione, FrmProdottiEvasione, FrmEvasioneMail.
+-- The fulfilment dates of a customer order line: sent to the supplier (DataEva, set by FrmEvasioneMail),
+-- confirmed by the supplier (DataCon) and available (DataDis), beside its own DataSca and DataRit.
+ALTER TABLE [dbo].[ProdottoOrdine] ADD [DataEva] date NULL, [DataCon] date NULL, [DataDis] date NULL
+GO
+-- One page of the customer order lines (tipologia 7) whose product has a supplier. PO is the line with its
+-- product's idFornitore and idProduttore; @varchar: a condition on it starting with AND, or empty.
+-- @ckEva/@ckCon/@ckDis/@ckRit: 0 all, 1 with the date, 2 without; @DataDal/@DataAl bound DataEva;
+-- @dataSca: due by that day; @NumOrd, @Cliente: the start of the order number and of the customer's surname.
+CREATE PROCEDURE [dbo].[Sel_ListaEvasioneProdottiPaging] @intPage int, @intPageSize int, @OrderBY varchar(300), @varchar varchar(1000), @ckEva int, @ckCon int, @ckDis int, @ckRit int,
+    @DataDal datetime, @DataAl datetime, @NumOrd varchar(30), @dataSca date, @CodRifForn varchar(100), @Cliente varchar(100)
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT PO.IdProdOrdine AS idProdOrdine, O.Protocollo, O.dataOrdine, LTRIM(RTRIM(ISNULL(C.cognome, '''') + '' '' + ISNULL(C.nome, '''') + '' '' + ISNULL(C.ragioneSociale, ''''))) AS Cliente,'
+    + N' PO.nome AS Nome, PO.riferimento, PO.CodRifFornitore, LTRIM(RTRIM(ISNULL(F.cognome, '''') + '' '' + ISNULL(F.nome, '''') + '' '' + ISNULL(F.ragioneSociale, ''''))) AS Fornitore,'
+    + N' PO.DataSca AS dataSca, PO.DataEva AS dataEva, PO.DataCon AS dataCon, PO.DataDis AS dataDis, PO.DataRit AS dataRit, PO.CodProdFornitore, PO.Note, C.cognome AS CognomeCliente, PO.qta,'
+    + N' PR.name AS Produttore, CAST(COUNT(*) OVER () AS int) AS intTotalHits'
+    + N' FROM (SELECT x.IdProdOrdine, x.idOrdine, x.nome, x.riferimento, x.CodRifFornitore, x.CodProdFornitore, x.Note, x.qta, x.DataSca, x.DataEva, x.DataCon, x.DataDis, x.DataRit,'
+    + N' p.idFornitore, p.idProduttore FROM [dbo].[ProdottoOrdine] x INNER JOIN [dbo].[Prodotto] p ON p.idProdotto = x.idProdotto) PO'
+    + N' INNER JOIN [dbo].[Ordine] O ON O.idOrdine = PO.idOrdine INNER JOIN [dbo].[Fornitore] F ON F.idFornitore = PO.idFornitore'
+    + N' LEFT JOIN [dbo].[Cliente] C ON C.idCliente = O.idCliente LEFT JOIN [dbo].[Produttore] PR ON PR.idProduttore = PO.idProduttore'
+    + N' WHERE O.tipologia = 7'
+    + N' AND (@ckEva = 0 OR (@ckEva = 1 AND PO.DataEva IS NOT NULL) OR (@ckEva = 2 AND PO.DataEva IS NULL))'
+    + N' AND (@ckCon = 0 OR (@ckCon = 1 AND PO.DataCon IS NOT NULL) OR (@ckCon = 2 AND PO.DataCon IS NULL))'
+    + N' AND (@ckDis = 0 OR (@ckDis = 1 AND PO.DataDis IS NOT NULL) OR (@ckDis = 2 AND PO.DataDis IS NULL))'
+    + N' AND (@ckRit = 0 OR (@ckRit = 1 AND PO.DataRit IS NOT NULL) OR (@ckRit = 2 AND PO.DataRit IS NULL))'
+    + N' AND (@DataDal IS NULL OR PO.DataEva >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR PO.DataEva <= CAST(@DataAl AS date))'
+    + N' AND (@dataSca IS NULL OR PO.DataSca <= @dataSca) AND ISNULL(O.Protocollo, '''') LIKE @NumOrd + ''%'''
+    + N' AND ISNULL(PO.CodRifFornitore, '''') LIKE ''%'' + @CodRifForn + ''%'' AND ISNULL(C.cognome, '''') LIKE @Cliente + ''%'''
+    + ISNULL(@varchar, '')
+    + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @ckEva int, @ckCon int, @ckDis int, @ckRit int, @DataDal datetime, @DataAl datetime, @NumOrd varchar(30), @dataSca date, @CodRifForn varchar(100), @Cliente varchar(100)',
+    @intPage, @intPageSize, @ckEva, @ckCon, @ckDis, @ckRit, @DataDal, @DataAl, @NumOrd, @dataSca, @CodRifForn, @Cliente
+GO
