@@ -44,6 +44,7 @@ Partial Class Main
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -161,6 +162,12 @@ Partial Class Main
         '
         Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
         Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.EvasioneToolStripMenuItem)
+        '
+        'EvasioneToolStripMenuItem
+        '
+        Me.EvasioneToolStripMenuItem.Name = "EvasioneToolStripMenuItem"
+        Me.EvasioneToolStripMenuItem.Text = "Evasione prodotti vs fornitore"
         '
         'ProdottiToolStripMenuItem
         '
@@ -237,4 +244,5 @@ Partial Class Main
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SincroMagaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EvasioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class
