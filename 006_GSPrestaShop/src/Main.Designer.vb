@@ -44,6 +44,7 @@ Partial Class Main
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -144,6 +145,13 @@ Partial Class Main
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
         Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        Me.SincroMagaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.SincroMagaToolStripMenuItem)
+        '
+        'SincroMagaToolStripMenuItem
+        '
+        Me.SincroMagaToolStripMenuItem.Name = "SincroMagaToolStripMenuItem"
+        Me.SincroMagaToolStripMenuItem.Text = "Sincronizza magazzino"
         '
         'AzioniToolStripMenuItem
         '
@@ -154,6 +162,12 @@ Partial Class Main
         '
         Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
         Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.EvasioneToolStripMenuItem)
+        '
+        'EvasioneToolStripMenuItem
+        '
+        Me.EvasioneToolStripMenuItem.Name = "EvasioneToolStripMenuItem"
+        Me.EvasioneToolStripMenuItem.Text = "Evasione prodotti vs fornitore"
         '
         'ProdottiToolStripMenuItem
         '
@@ -239,6 +253,8 @@ Partial Class Main
     Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SincroMagaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EvasioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DocumentiPassiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PagamentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

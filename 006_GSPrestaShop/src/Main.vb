@@ -17,6 +17,9 @@ Public Class Main
     ''' Opens a screen as a child of Main.
     ''' </summary>
     Private Sub Apri(frm As Form)
+        ' A screen without borders has no close button of its own: it fills Main, whose menu strip
+        ' then carries the buttons of the maximized child.
+        If frm.FormBorderStyle = FormBorderStyle.None Then frm.WindowState = FormWindowState.Maximized
         ' Mono lays out the anchored controls of an AutoSize form against its designer size, so a
         ' maximized list screen would keep its list at zero width; maximized, the size is Main's.
         If frm.WindowState = FormWindowState.Maximized Then frm.AutoSize = False
@@ -140,6 +143,18 @@ Public Class Main
     ''' <summary>A new supplier: the supplier screen already in insert mode (as FatturaAcquisto opens it).</summary>
     Private Sub FornitoreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FornitoreToolStripMenuItem.Click
         Apri(New FrmFornitori(True))
+    End Sub
+
+    Private Sub SincroMagaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SincroMagaToolStripMenuItem.Click
+        Apri(New FrmSincroMaga)
+    End Sub
+
+    ''' <summary>
+    ''' The default instance, which FrmProdottiEvasione reloads after a save and whose ticked lines
+    ''' FrmEvasioneMail sends.
+    ''' </summary>
+    Private Sub EvasioneToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EvasioneToolStripMenuItem.Click
+        Apri(FrmEleEvasione)
     End Sub
 
 End Class
