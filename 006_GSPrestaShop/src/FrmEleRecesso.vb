@@ -289,7 +289,6 @@ Public Class FrmEleRecesso
                         Dim temp = CType(Collegati, String).Split("|")
                         If temp.Length = 1 Then
                             c9.Value = temp(0)
-                            c9.Tag = temp(1)
                             riga.Cells(idriga) = c9
                         Else
                             c9.Value = temp(0)
@@ -599,6 +598,7 @@ Public Class FrmEleRecesso
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim NuovoRecesso As New FrmRecesso
+            NuovoRecesso.tipologia = PrivateModels.Enum.TipologiaDocumenti.Recesso
             NuovoRecesso.ShowDialog()
             NuovoRecesso.Dispose()
 

@@ -340,7 +340,7 @@ Partial Public Class FrmRecesso
                                         If intIdCausale <> 0 Then
                                             listamovimenti.Add(New MovimentoMagazzino With {.IdProdOrdine = idmovimento, .idProdotto = idProdotto, .idTipoMovimento = intIdCausale, .data = DataOra, .qta = qta _
                                                                                            , .scadenza = scadenza, .causale = vstrCausale, .segno = blnSegno, .idCliente = idCliente, .idDocumentoVendita = idOrdine _
-                                                                                           , .prezzoVendita = prezzo, .Id_Product_Attribute = idCombinazione})
+                                                                                           , .prezzoVendita = prezzo, .Id_Product_Attribute = idCombinazione, .id_shop = Utility.ShopdiRiferimento})
                                         End If
                                     Else
                                         ' Clearing the causale deletes the existing movement of a
@@ -444,10 +444,10 @@ Partial Public Class FrmRecesso
                                     '"ID,idOrdine,Nome,Percorso,DataInserimentoAllegato"
                                     Dim idallegato As Integer = Utility.TryParse(r.Cells(0).Value, 0)
                                     Dim datainseallega As Date = Utility.TryParse(r.Cells(4).Value, New Date(1900, 1, 1))
-                                    ' The stored path is the attachments base path, "Recessi\",
+                                    ' The stored path is the attachments base path, "Recessi",
                                     ' the order id and the file name from cell 3. For order 57 and
-                                    ' "foto.jpg" this gives base & "Recessi\57\foto.jpg".
-                                    Dim percorsoallegato As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & idOrdine.ToString & "\" & Utility.TryParse(r.Cells(3).Value, "")
+                                    ' "foto.jpg" this gives base, Recessi, 57, foto.jpg.
+                                    Dim percorsoallegato As String = Path.Combine(ClsCurrent.CurrentAllegatiFilePath(), "Recessi", idOrdine.ToString, Utility.TryParse(r.Cells(3).Value, ""))
 
                                     Dim ALL As Dat_AllegatiOrdine = ordine.Dat_AllegatiOrdine.Where(Function(c) c.IdAllegato = idallegato).FirstOrDefault
                                     If ALL Is Nothing Then
@@ -474,15 +474,15 @@ Partial Public Class FrmRecesso
                                 ' the temporary file is left where it is.
                                 For Each f As String In ListaInsAllegati
                                     If System.IO.File.Exists(foldertemp & f) Then
-                                        Dim dirpathall As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & idOrdine.ToString & "\"
-                                        If Not System.IO.File.Exists(dirpathall & f) Then
+                                        Dim dirpathall As String = Path.Combine(ClsCurrent.CurrentAllegatiFilePath(), "Recessi", idOrdine.ToString)
+                                        If Not System.IO.File.Exists(Path.Combine(dirpathall, f)) Then
                                             If Not System.IO.Directory.Exists(dirpathall) Then
                                                 Directory.CreateDirectory(dirpathall)
                                             End If
                                             ' File moves are not part of the database transaction,
                                             ' so a later Rollback leaves moved files in the order
                                             ' folder.
-                                            File.Move(foldertemp & f, dirpathall & f)
+                                            File.Move(foldertemp & f, Path.Combine(dirpathall, f))
                                         End If
                                     End If
                                 Next
@@ -533,11 +533,10 @@ Partial Public Class FrmRecesso
                             t.Commit()
 
                         Catch ex As Exception
-                            ' Unlike the insert branch, the error is not rethrown after Rollback
-                            ' here, so execution continues after the If block.
-                            MsgBox(ex.InnerException.Message)
+                            ' As in the insert branch, the error is passed to the caller after the
+                            ' Rollback.
                             t.Rollback()
-
+                            Throw
                         End Try
                     End Using
                 End Using
@@ -576,6 +575,7 @@ Partial Public Class FrmRecesso
                             ordine.IdSpese = IIf(Sp = 0, Nothing, Sp)
                             ordine.ImportoDaSaldare = DaPagare
                             ordine.ImportoSaldato = Salda
+                            ordine.id_shop = Utility.ShopdiRiferimento
 
                             With ordine
                                 .idListino = IIf(Listino = 0, Nothing, Listino)
@@ -665,7 +665,7 @@ Partial Public Class FrmRecesso
                                     listamovimenti.Add(New MovimentoMagazzino With {.IdProdOrdine = ProdOrd.IdProdOrdine, .idProdotto = idProdotto _
                                                                                     , .idTipoMovimento = intIdCausale, .data = DataOra, .qta = qta, .lotto = lotto _
                                                                                     , .scadenza = scadenza, .causale = vstrCausale, .segno = blnSegno, .Id_Product_Attribute = idCombinazione _
-                                                                                    , .idCliente = idCliente, .idDocumentoVendita = idOrdine, .prezzoVendita = prezzo})
+                                                                                    , .idCliente = idCliente, .idDocumentoVendita = idOrdine, .prezzoVendita = prezzo, .id_shop = Utility.ShopdiRiferimento})
                                 End If
 
                                 ' In this branch every non-deposit row gets a DDT link, because
@@ -722,8 +722,9 @@ Partial Public Class FrmRecesso
                                     Dim idallegato As Long = Utility.TryParse(r.Cells(0).Value, 0)
                                     Dim datainseallega As Date = Utility.TryParse(r.Cells(4).Value, New Date(1900, 1, 1))
                                     ' ordine.idOrdine equals idOrdine here, so both branches build
-                                    ' the same folder path.
-                                    Dim percorsoallegato As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & ordine.idOrdine.ToString & "\" & Utility.TryParse(r.Cells(3).Value, "")
+                                    ' the same folder path. An attachment of the case a credit note
+                                    ' comes from (id > 0) keeps its file where it is.
+                                    Dim percorsoallegato As String = If(idallegato > 0, Utility.TryParse(r.Cells(5).Value, ""), Path.Combine(ClsCurrent.CurrentAllegatiFilePath(), "Recessi", ordine.idOrdine.ToString, Utility.TryParse(r.Cells(3).Value, "")))
 
                                     Dim ALL As New Dat_AllegatiOrdine With {.IdOrdine = idOrdine _
                                                                , .Percorso = percorsoallegato, .DataCaricamento = datainseallega}
@@ -737,12 +738,12 @@ Partial Public Class FrmRecesso
 
                                 For Each f As String In ListaInsAllegati
                                     If System.IO.File.Exists(foldertemp & f) Then
-                                        Dim dirpathall As String = ClsCurrent.CurrentAllegatiFilePath() & "Recessi\" & idOrdine.ToString & "\"
-                                        If Not System.IO.File.Exists(dirpathall & f) Then
+                                        Dim dirpathall As String = Path.Combine(ClsCurrent.CurrentAllegatiFilePath(), "Recessi", idOrdine.ToString)
+                                        If Not System.IO.File.Exists(Path.Combine(dirpathall, f)) Then
                                             If Not System.IO.Directory.Exists(dirpathall) Then
                                                 Directory.CreateDirectory(dirpathall)
                                             End If
-                                            File.Move(foldertemp & f, dirpathall & f)
+                                            File.Move(foldertemp & f, Path.Combine(dirpathall, f))
                                         End If
 
                                     End If
@@ -774,8 +775,7 @@ Partial Public Class FrmRecesso
                 LoadDettagliRecesso()
 
             End If
-            ' Reached after a successful insert, and also after an update whose error was caught
-            ' inside its branch.
+            ' Reached only after a committed insert or update.
             salvato = True
 
             ' The pending add and delete lists are cleared so the next save does not apply them a

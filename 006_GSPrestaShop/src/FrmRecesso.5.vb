@@ -7,7 +7,7 @@ Imports DevComponents.DotNetBar
 Partial Public Class FrmRecesso
     Inherits DevComponents.DotNetBar.Office2007Form
 
-    Private Sub cmdSave_Click()
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             If (SalvaModifiche(False)) Then
                 Dim emailAttivo As Boolean

@@ -198,8 +198,11 @@ Partial Class FrmRecesso
             ' changing these offsets as well as the literal indices below.
             Dim IndexCell As Integer = 1
 
-            row.Cells(IndexCell).Value = idProdottoSel
-            row.Cells(IndexProdottoAttributo).Value = idProdottoAttributoSel
+            ' The product of a line being edited stays: the search is off then (fillProdotti).
+            If btnCercaProdotti.Enabled Then
+                row.Cells(IndexCell).Value = idProdottoSel
+                row.Cells(IndexProdottoAttributo).Value = idProdottoAttributoSel
+            End If
             IndexCell = IndexCell + 1
             row.Cells(IndexCell).Value = ""
 
@@ -473,8 +476,10 @@ Partial Class FrmRecesso
         Try
             If e.RowIndex = -1 Then Exit Sub
             If e.ColumnIndex = 4 Then
-                ' If the delete icon in this cell has Flags 2, the row cannot be deleted.
-                If TryCast(dgrProdotti.Rows(e.RowIndex).Cells(4).Value, Bitmap).Flags = 2 Then
+                ' A row whose delete icon was replaced by an image with Flags 2 cannot be deleted;
+                ' the other rows show the column's icon and hold no image.
+                Dim icona As Bitmap = TryCast(dgrProdotti.Rows(e.RowIndex).Cells(4).Value, Bitmap)
+                If icona IsNot Nothing AndAlso icona.Flags = 2 Then
                     Exit Sub
                 End If
 
@@ -571,14 +576,14 @@ Partial Class FrmRecesso
                 txt_Imponibile.Text = txtLordo.Text
             End If
         Else
-            ' Quantity falls back to 1 only when the text is unparsable.
+            ' Quantity falls back to 1 only when the text is unparsable; no VAT chosen counts as 0.
             Dim Qta As Decimal = tryparseDecimal(txtQta.Text, 1)
-            Dim Imponibile As Decimal = ((tryparseDecimal(txtLordo.Text, 0) / (1 + (Aliquota / 100))) * (1 - (tryparseDecimal(txtSconto.Text, 0) / 100)))
+            Dim Imponibile As Decimal = tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(Aliquota, 0) / 100))
             txt_Imponibile.Text = EuroOut(Imponibile)
 
-            ' Unit price is recovered from the discounted net. For example, gross 244.00 at 22
-            ' with no discount and quantity 2 gives net 200.00 and price 100.00.
-            txtPrezzo.Text = EuroOut(Imponibile / Qta)
+            ' Unit price is recovered from the net before the discount. For example, gross 244.00
+            ' at 22 with a 20% discount and quantity 2 gives net 200.00 and price 125.00.
+            txtPrezzo.Text = EuroOut(Imponibile / (Qta * (1 - (tryparseDecimal(txtSconto.Text, 0) / 100))))
         End If
 
     End Sub

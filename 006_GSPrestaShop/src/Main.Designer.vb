@@ -44,6 +44,7 @@ Partial Class Main
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RecessiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -187,6 +188,12 @@ Partial Class Main
         Me.DocumentiTrasportoToolStripMenuItem.Name = "DocumentiTrasportoToolStripMenuItem"
         Me.DocumentiTrasportoToolStripMenuItem.Text = "Documenti di trasporto"
         '
+        'RecessiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.RecessiToolStripMenuItem)
+        Me.RecessiToolStripMenuItem.Name = "RecessiToolStripMenuItem"
+        Me.RecessiToolStripMenuItem.Text = "Pratiche di recesso"
+        '
         'Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -229,4 +236,5 @@ Partial Class Main
     Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecessiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -76,6 +76,12 @@ Public Class Main
         Apri(FrmEleDocTrasporto)
     End Sub
 
+    ''' <summary>The default instance, which FrmRecesso reloads after each save.</summary>
+    Private Sub RecessiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RecessiToolStripMenuItem.Click
+        FrmEleRecesso.WindowState = FormWindowState.Maximized
+        Apri(FrmEleRecesso)
+    End Sub
+
     ''' <summary>A new document of the item's kind: an invoice (immediate), a quote, a customer order.</summary>
     Private Sub NuovoDocumento(tipologia As Integer, IdSottoTipoFattura As Byte)
         Dim frm As New Fattura

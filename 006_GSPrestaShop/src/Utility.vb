@@ -192,6 +192,21 @@ Public Module Utility
         End Using
         Return dt
     End Function
+
+    ''' <summary>
+    ''' Queues the e-mail of the withdrawal instructions (FrmRecesso) as an action (Dat_Azioni) that
+    ''' the scheduler sends through account 7 (Recesso), whose subject leads the one given and whose
+    ''' text is the body.
+    ''' </summary>
+    Public Sub AggiungiEmailRecesso(mail As String, cliente As GSModel.Clienti.DTOCliente, oggetto As String, strDoc As String)
+        Using db As New GSDataModel
+            Dim account = db.Bas_AccountEmail.Where(Function(c) c.IdAccount = 7).First
+            db.Dat_Azioni.Add(New Dat_Azioni With {.NomeAzione = "Recesso " & strDoc, .IdTipoAzione = 2,
+                .OggettoAzione = (TryParse(account.Oggetto, "") & " " & oggetto).Trim, .TestoAzione = TryParse(account.Testo, ""),
+                .DataAzione = Date.Now, .DataIns = Date.Now, .Email = mail, .IdCliente = cliente.idCliente, .IdAccountEmail = 7S})
+            db.SaveChanges()
+        End Using
+    End Sub
 #End Region
 
 #Region "Trial limits"

@@ -10,6 +10,24 @@ Partial Public Class FrmRecesso
 
         'Indirizzi
         AddHandler cboIndirizzoDestinazione.SelectedIndexChanged, AddressOf cboIndirizzoDestinazione_SelectedIndexChanged
+        AddHandler cboIndirizzoFatturazione.SelectedIndexChanged, AddressOf cboIndirizzoFatturazione_SelectedIndexChanged
+        AddHandler cboCliente.SelectedIndexChanged, AddressOf cboCliente_SelectedIndexChanged
+        AddHandler cboCliente.Validating, AddressOf cboCliente_Validating
+        AddHandler dtpData.ValueChanged, AddressOf dtpData_ValueChanged
+        AddHandler cboNumerazione.SelectedIndexChanged, AddressOf cboNumerazione_SelectedIndexChanged
+        AddHandler picgestnumerazione.Click, AddressOf picAddProduttore_Click
+        AddHandler txtQta.TextChanged, AddressOf txtQta_TextChanged
+        AddHandler txtSconto.TextChanged, AddressOf txtSconto_TextChanged
+        AddHandler txt_importoSpese.TextChanged, AddressOf txt_importoSpese_TextChanged
+        AddHandler AddSpese.Click, AddressOf AddSpese_Click
+        AddHandler tabExtras.SelectedIndexChanged, AddressOf tabExtras_SelectedIndexChanged
+        AddHandler cmdSaveProdotti.Click, AddressOf cmdSaveIndirizzi_Click
+        AddHandler dgrProdotti.CellClick, AddressOf dgrIndirizzi_CellClick
+        AddHandler dgrProdotti.CellDoubleClick, AddressOf dgrIndirizzi_CellDoubleClick
+        AddHandler cmdSave.Click, AddressOf cmdSave_Click
+        AddHandler cmdPrint.Click, AddressOf cmdPrint_Click
+        AddHandler btnNotaCredito.Click, AddressOf btnNotaCredito_Click
+        AddHandler btnChiudi.Click, AddressOf btnChiudi_Click
     End Sub
 
 
@@ -79,6 +97,8 @@ Partial Public Class FrmRecesso
                     MsgBox("Si è verificato un errore durante il caricamento")
                 End Try
             Else
+                ' A new case takes its number now: GeneraNumeroDocumento does nothing while loading.
+                loading = False
                 GeneraNumeroDocumento()
                 CboDocCliente.Enabled = False
             End If
@@ -407,7 +427,7 @@ Partial Public Class FrmRecesso
                     SetDropDownValuePair(cboIndirizzoDestinazione, TryParse(dr("IdIndirizzoSpedizione"), 0))
                     cboIndirizzoDestinazione_SelectedIndexChanged(Nothing, Nothing)
                     SetDropDownValuePair(cboIndirizzoFatturazione, TryParse(dr("IdIndirizzoFatturazione"), 0))
-                    cboIndirizzoDestinazione_SelectedIndexChanged(Nothing, Nothing)
+                    cboIndirizzoFatturazione_SelectedIndexChanged(Nothing, Nothing)
                 End If
                 ' These are read only after the customer handler has run. That handler and
                 ' LoadDocumentiCliente therefore used the values held before this record was read.

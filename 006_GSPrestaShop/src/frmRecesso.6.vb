@@ -48,9 +48,9 @@ Partial Public Class FrmRecesso
                 ind += 1
                 dgRow.Cells(ind).Value = ""
                 ' A transparent bitmap in the delete image column hides the delete icon for this
-                ' row. The icon stays visible only when the subtype is 3 and the row type is
-                ' neither 4 nor 6.
-                If (IdSottoTipoFattura <> 3 OrElse cTipoRiga = 6) OrElse cTipoRiga = 4 Then
+                ' row: for subtype 3 and on rows of type 4, as when the lines are imported, and on
+                ' the heading rows (type 6) of the documents taken.
+                If (IdSottoTipoFattura = 3 OrElse cTipoRiga = 6) OrElse cTipoRiga = 4 Then
                     dgRow.Cells(4).Value = New Bitmap(My.Resources.trasparente22)
                 Else
                 End If

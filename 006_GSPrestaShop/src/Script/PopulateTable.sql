@@ -1707,3 +1707,84 @@ WHERE i.attivo = 1 AND (@idCliente = 0 OR i.idCliente = @idCliente) AND (@idIndi
 ORDER BY i.predefinito DESC, i.idIndirizzoCliente
 END
 GO
+-- Withdrawals (recesso, issue 16): the list of the cases, a case's attachments and messages and its
+-- delete; the customer's documents a new document may take lines from (FrmRecesso, Fattura) and
+-- the lines a case takes from one of them.
+-- One page of the cases (tipologia 8). @varchar: text searched in the customer's names (the screen
+-- doubles its quotes); @NumDoc: the start of the protocol; @OrderBY: the ORDER BY of the column tags.
+-- DesDocCollegatiPost: the credit notes issued from the case, "text|id" for one, "N documenti|desc!id?desc!id?" for more.
+CREATE PROCEDURE [dbo].[Sel_ListaRecessoPaging] @intPage int, @intPageSize int, @OrderBY varchar(500), @varchar varchar(200), @Saldato int, @DataDal datetime, @DataAl datetime, @NumDoc varchar(30)
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @varchar = REPLACE(ISNULL(@varchar, ''), '''''', '''')
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'dataOrdine DESC'
+    SELECT o.idOrdine AS IdRecesso,
+        (SELECT COUNT(*) FROM Ordine n WHERE n.idOrdineRelativo = o.idOrdine AND n.tipologia = 2) AS Notacredito,
+        (SELECT STRING_AGG(po.nome, ', ') FROM ProdottoOrdine po WHERE po.idOrdine = o.idOrdine AND po.idProdotto IS NOT NULL AND ISNULL(po.ConformitaRecesso, '') = '') AS prodottisenzaconformita,
+        (SELECT STRING_AGG(BT.DesTipoDoc + ' ' + ISNULL(n.Protocollo, '') + '!' + CAST(n.idOrdine AS varchar(20)) + '?', '') FROM Ordine n INNER JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = n.tipologia WHERE n.idOrdineRelativo = o.idOrdine AND n.tipologia = 2) AS Collegati
+    INTO #Recessi
+    FROM Ordine o LEFT JOIN Cliente c ON c.idCliente = o.idCliente
+    WHERE o.tipologia = 8
+        AND (@DataDal IS NULL OR CAST(o.dataOrdine AS date) >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR CAST(o.dataOrdine AS date) <= CAST(@DataAl AS date))
+        AND (ISNULL(@NumDoc, '') = '' OR o.Protocollo LIKE @NumDoc + '%')
+        AND (@varchar = '' OR ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') LIKE '%' + @varchar + '%' OR ISNULL(c.nome, '') + ' ' + ISNULL(c.cognome, '') LIKE '%' + @varchar + '%' OR c.ragioneSociale LIKE '%' + @varchar + '%')
+    SET @sql = N'SELECT o.idOrdine, o.tipologia AS Tipologia, o.dataOrdine, LTRIM(ISNULL(Cliente.cognome, '''') + '' '' + ISNULL(Cliente.nome, '''') + '' '' + ISNULL(Cliente.ragioneSociale, '''')) AS Destinatario,'
+        + N' o.Protocollo AS protocollo, CASE WHEN r.Notacredito = 1 THEN REPLACE(REPLACE(r.Collegati, ''?'', ''''), ''!'', ''|'') WHEN r.Notacredito > 1 THEN CAST(r.Notacredito AS varchar(10)) + '' documenti|'' + r.Collegati END AS DesDocCollegatiPost,'
+        + N' o.DatSendMail, o.EmailCliente, o.EsitoRecesso, o.note AS Note, o.IdIncTras, o.DataOraIniTrasp, o.DataArrivo, r.prodottisenzaconformita, r.Notacredito, COUNT(*) OVER () AS intTotalHits'
+        + N' FROM #Recessi r INNER JOIN Ordine o ON o.idOrdine = r.IdRecesso LEFT JOIN Cliente ON Cliente.idCliente = o.idCliente'
+        + N' LEFT JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = o.tipologia LEFT JOIN Bas_SottoTipoFattura BST ON BST.IdSTFattura = o.IdSTFattura'
+        + N' ORDER BY ' + @OrderBY + N', o.idOrdine OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int', @intPage, @intPageSize
+    DROP TABLE #Recessi
+END
+GO
+-- A case's messages and attachments go with it; its lines, payments, links and stock movements
+-- are deleted with the document.
+CREATE PROCEDURE [dbo].[Del_Recesso] @IdOrdine bigint, @IdTipoDoc int
+AS
+BEGIN
+    DELETE FROM Dat_MessaggiRecesso WHERE IdOrdine = @IdOrdine
+    DELETE FROM Dat_AllegatiOrdine WHERE IdOrdine = @IdOrdine
+    DELETE FROM Ordine WHERE idOrdine = @IdOrdine AND tipologia = @IdTipoDoc
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaAllegati] @idOrdine bigint
+AS
+SELECT IdAllegato, IdOrdine AS idOrdine, Percorso AS percorso, DataCaricamento AS datacaricamento FROM Dat_AllegatiOrdine WHERE IdOrdine = @idOrdine ORDER BY IdAllegato
+GO
+-- DirezioneMess: 0 received from the customer, 1 sent.
+CREATE PROCEDURE [dbo].[Sel_ListaMessaggiRecesso] @idOrdine bigint
+AS
+SELECT IdMessaggio, IdOrdine AS idOrdine, TestoMessaggio, DataMessaggio, DirezioneMess, Email FROM Dat_MessaggiRecesso WHERE IdOrdine = @idOrdine ORDER BY DataMessaggio, IdMessaggio
+GO
+-- The customer's documents offered for a new document, Key "row type|id|number|date|referenced invoice":
+-- a case (8) takes the lines of an invoice; an advance invoice (1, sub-type 4) the advance paid on an
+-- order; another invoice deducts (row type 4) an advance invoice not deducted yet.
+CREATE PROCEDURE [dbo].[Sel_ListaDocumentiClientePerNuovaFattura] @idCliente int, @IdTipoFattura int, @IdTipoDocumento int
+AS
+BEGIN
+    SELECT CASE WHEN @IdTipoDocumento = 1 AND @IdTipoFattura <> 4 THEN '4' ELSE '6' END + '|' + CAST(o.idOrdine AS varchar(20)) + '|' + ISNULL(o.Protocollo, '') + '|' + CONVERT(varchar(10), o.dataOrdine, 103)
+            + '|' + CASE WHEN o.tipologia = 1 THEN CAST(o.idOrdine AS varchar(20)) ELSE '0' END AS [Key],
+        BT.DesTipoDoc + ' n. ' + ISNULL(o.Protocollo, '') + ' del ' + CONVERT(varchar(10), o.dataOrdine, 103) AS [Value]
+    FROM Ordine o INNER JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = o.tipologia
+    WHERE o.idCliente = @idCliente
+        AND ((@IdTipoDocumento = 8 AND o.tipologia = 1)
+        OR (@IdTipoDocumento = 1 AND @IdTipoFattura = 4 AND o.tipologia = 7 AND EXISTS (SELECT 1 FROM Pagamento p WHERE p.idOrdine = o.idOrdine AND p.FlgAcconto = 1))
+        OR (@IdTipoDocumento = 1 AND @IdTipoFattura <> 4 AND o.tipologia = 1 AND o.IdSTFattura = 4 AND NOT EXISTS (SELECT 1 FROM ProdottoOrdine d WHERE d.IdDDT = o.idOrdine AND d.IdTipologiaRow = 4)))
+    ORDER BY o.dataOrdine DESC, o.idOrdine DESC
+END
+GO
+-- The product lines of a customer's document that a case may take back, with the stock flag of
+-- their product type; then its carrier and addresses.
+CREATE PROCEDURE [dbo].[Sel_DettaglioDocumentoClienteDaInserireRecesso] @idOrdine bigint, @idTipoDoc int
+AS
+BEGIN
+    SELECT ISNULL(po.IdTipologiaRow, 1) AS IdTipologiaRow, po.IdFatturaDacconto AS idOrdine, po.prezzo, po.sconto, po.iva, po.qta, po.idProdotto, po.nome,
+        po.Imponibile, po.Lordo, tp.FlgMovMagazzino, po.IdProdOrdine, po.SiglaMisura AS Siglamisura, po.riferimento AS Riferimento
+    FROM ProdottoOrdine po LEFT JOIN Prodotto p ON p.idProdotto = po.idProdotto LEFT JOIN Bas_TipologiaProdotti tp ON tp.IdTipoProd = p.tipologia
+    WHERE po.idOrdine = @idOrdine AND po.idProdotto IS NOT NULL AND ISNULL(po.IdTipologiaRow, 1) = 1
+    ORDER BY po.IdProdOrdine
+    SELECT idVettore, idIndirizzoFatturazione, idIndirizzoSpedizione FROM Ordine WHERE idOrdine = @idOrdine
+END
+GO
