@@ -1,0 +1,227 @@
+Imports System.IO
+Imports System.Reflection
+Imports GestionaleSempliceDataModels
+
+''' <summary>
+''' The test company of the withdrawals, made anew from the scripts for each run: a customer with an
+''' address and an invoice of two pens (a product that moves stock), the attachments folder.
+''' </summary>
+Public Class RecessoDatabase
+    Public Const Azienda As String = "GSPTestRecesso"
+    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "GSPTestRecesso")
+    Public IdCliente, IdIndirizzo, IdPenna As Integer
+    Public IdFattura As Long
+
+    Public Sub New()
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database", Azienda & ".mdf"))
+        CurrentSession.CurrentDBName = Azienda
+        GSPrestaShop.Program.PreparaDatabase(Azienda, CurrentSession.DbConnection)
+        GSBLL.AutoMapperInitialize.Initialize()
+        If Directory.Exists(Cartella) Then Directory.Delete(Cartella, True)
+        ClsCurrent.CurrentDBAliasName = "recesso"
+        ClsCurrent.CurrentPathAllTmp = Path.Combine(Cartella, "tmp") & Path.DirectorySeparatorChar
+        ClsCurrent.CurrentPathFilePdf = Path.Combine(Cartella, "pdf") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(ClsCurrent.CurrentPathFilePdf)
+        Call New Setting("AllegatiFilePath", Cartella).save()
+        Using db As New GSDataModel
+            Dim cliente = db.Cliente.Add(New Cliente With {.cognome = "Neri", .nome = "Anna", .CodCliente = "R1", .email = "neri@clienti.example", .attivo = True})
+            db.SaveChanges()
+            Dim indirizzo = db.IndirizzoCliente.Add(New IndirizzoCliente With {.idCliente = cliente.idCliente, .indirizzo = "Via Po 3", .predefinito = True, .attivo = True})
+            Dim iva22 As Integer = db.Iva.Single(Function(i) i.tasso = 22).idIva
+            Dim penna = db.Prodotto.Add(New Prodotto With {.nome = "Penna blu", .tipologia = 0, .prezzo = 2.5D, .idIva = iva22, .attivo = True})
+            db.SaveChanges()
+            Dim fattura = db.Ordine.Add(New Ordine With {.tipologia = 1, .IdSTFattura = 1, .numero = 7, .Protocollo = "7/2026/A", .dataOrdine = New Date(2026, 3, 2),
+                .idCliente = cliente.idCliente, .idIndirizzoFatturazione = indirizzo.idIndirizzoCliente, .idIndirizzoSpedizione = indirizzo.idIndirizzoCliente,
+                .imponibile = 5D, .imposta = 1.1D, .totale = 6.1D, .id_shop = 1})
+            db.SaveChanges()
+            db.ProdottoOrdine.Add(New ProdottoOrdine With {.idOrdine = fattura.idOrdine, .idProdotto = penna.idProdotto, .nome = "Penna blu", .qta = 2D, .prezzo = 2.5D,
+                .sconto = 0D, .iva = 22D, .Imponibile = 5D, .Lordo = 6.1D, .IdTipologiaRow = 1})
+            db.SaveChanges()
+            IdCliente = cliente.idCliente
+            IdIndirizzo = indirizzo.idIndirizzoCliente
+            IdPenna = CInt(penna.idProdotto)
+            IdFattura = fattura.idOrdine
+        End Using
+    End Sub
+End Class
+
+''' <summary>
+''' The withdrawals: FrmRecesso (a case from a customer's invoice, its messages and attachments,
+''' saved behind the licence gate by the test's own call, reopened, credited) and its list
+''' FrmEleRecesso, opened from Main.
+''' </summary>
+Public Class RecessoTests
+    Implements IClassFixture(Of RecessoDatabase), IDisposable
+
+    Private ReadOnly dati As RecessoDatabase
+    Private ReadOnly messaggi As New List(Of String)
+
+    Public Sub New(fixture As RecessoDatabase)
+        dati = fixture
+        CurrentSession.CurrentDBName = RecessoDatabase.Azienda
+        ClsCurrent.CurrentDBAliasName = "recesso"
+        ClsCurrent.CurrentPathAllTmp = Path.Combine(dati.Cartella, "tmp") & Path.DirectorySeparatorChar
+        ClsCurrent.CurrentPathFilePdf = Path.Combine(dati.Cartella, "pdf") & Path.DirectorySeparatorChar
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x Is FrmRecesso OrElse TypeOf x Is Main).ToList
+            f.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>Closes each message box as a user pressing its first button, keeping its text; other forms go to altro.</summary>
+    Private Function ChiudiMessaggi(Optional altro As Action(Of Form) = Nothing) As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name = "MessageBoxForm" Then
+                                       messaggi.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                       f.Close()
+                                   ElseIf altro IsNot Nothing Then
+                                       altro(f)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Private Shared Function Controllo(Of T As Control)(frm As Form, nome As String) As T
+        Return CType(frm.Controls.Find(nome, True).Single(), T)
+    End Function
+
+    Private Shared Sub Invoca(frm As Object, metodo As String, ParamArray argomenti As Object())
+        frm.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, argomenti)
+    End Sub
+
+    ''' <summary>A click on a grid cell, as the grid raises it.</summary>
+    Private Shared Sub Clic(grid As DataGridView, colonna As Integer, riga As Integer, Optional evento As String = "OnCellClick")
+        GetType(DataGridView).GetMethod(evento, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(DataGridViewCellEventArgs)}, Nothing).Invoke(grid, {New DataGridViewCellEventArgs(colonna, riga)})
+    End Sub
+
+    ''' <summary>The list as Main's Gestione entry opens it.</summary>
+    Private Shared Function ApriElenco(main As Main) As FrmEleRecesso
+        main.Show()
+        Dim gestione = CType(main.MainMenuStrip.Items("GestioneToolStripMenuItem"), ToolStripMenuItem)
+        gestione.DropDownItems("RecessiToolStripMenuItem").PerformClick()
+        Return main.MdiChildren.OfType(Of FrmEleRecesso).Single()
+    End Function
+
+    Private Shared Function Righe(elenco As FrmEleRecesso) As List(Of DataGridViewRow)
+        Return Controllo(Of DataGridView)(elenco, "dgLista").Rows.Cast(Of DataGridViewRow).ToList
+    End Function
+
+    ''' <summary>
+    ''' A new case for the customer's invoice: the invoice's line taken (heading row and line), its
+    ''' conformity set, a message and an attachment; saved by the test's own call behind the gate.
+    ''' </summary>
+    Private Function NuovoRecesso(testo As String) As Long
+        Dim allegato = Path.Combine(dati.Cartella, testo & ".txt")
+        File.WriteAllText(allegato, "foto del pacco")
+        Using timer = ChiudiMessaggi()
+            Dim frm As New FrmRecesso With {.tipologia = 8}
+            frm.Show()
+            Controllo(Of ComboBox)(frm, "cboCliente").SelectedValue = dati.IdCliente
+            Dim documenti = Controllo(Of ComboBox)(frm, "CboDocCliente")
+            documenti.SelectedItem = documenti.Items.Cast(Of PrivateModels.KeyValuePairString).Single(Function(d) d.Key.StartsWith("6|" & dati.IdFattura & "|"))
+            Dim prodotti = Controllo(Of DataGridView)(frm, "dgrProdotti")
+            Clic(prodotti, 5, 1)
+            Controllo(Of ComboBox)(frm, "cboConformita").Text = "Conforme"
+            Controllo(Of Button)(frm, "cmdSaveProdotti").PerformClick()
+            Controllo(Of TabControl)(frm, "tabExtras").SelectedTab = Controllo(Of TabPage)(frm, "Conversazioni")
+            Controllo(Of TextBox)(frm, "txtTestoMess").Text = testo
+            Controllo(Of RadioButton)(frm, "rdbRicevuto").Checked = True
+            Controllo(Of TextBox)(frm, "txtMail").Text = "neri@clienti.example"
+            Controllo(Of Button)(frm, "btnSalvaConversazione").PerformClick()
+            Invoca(frm, "AggiungiAllegato", allegato)
+            Controllo(Of CheckBox)(frm, "chk_Destinazione").Checked = True
+            Assert.False(Controllo(Of Button)(frm, "cmdSave").Enabled)
+            Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
+            Assert.True(frm.IsDisposed)
+        End Using
+        Using db As New GSDataModel
+            Return db.Ordine.Where(Function(o) o.tipologia = 8).Max(Function(o) o.idOrdine)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub NuovoRecesso_DallaFatturaConMessaggioEAllegato_SalvatoEInElenco()
+        Using main As New Main
+            Dim elenco = ApriElenco(main)
+            Dim prima = Righe(elenco).Count
+            Dim idRecesso = NuovoRecesso("Pacco arrivato aperto")
+            Assert.Equal({"Sicuro di voler aggiungere il documento selezionato?"}, messaggi)
+            Using db As New GSDataModel
+                Dim recesso = db.Ordine.Single(Function(o) o.idOrdine = idRecesso)
+                Assert.Equal(1, CInt(recesso.EsitoRecesso))
+                Assert.Equal("7/2026/A del 02/03/2026", recesso.RecessoRifFattura)
+                Assert.Equal(recesso.numero & "/2026/A", recesso.Protocollo)
+                Assert.Equal(dati.IdIndirizzo, CInt(recesso.idIndirizzoSpedizione))
+                Dim righe = recesso.ProdottoOrdine1.OrderBy(Function(r) r.IdProdOrdine).ToList
+                Assert.Equal({6S, 1S}, righe.Select(Function(r) CShort(r.IdTipologiaRow)))
+                Assert.Equal(CLng(dati.IdPenna), righe(1).idProdotto.Value)
+                Assert.Equal("Conforme", righe(1).ConformitaRecesso)
+                Assert.Equal(6.1D, CDec(recesso.totale))
+                Assert.True(db.Ass_DDT_Fatture.Any(Function(a) a.IdDDT = dati.IdFattura AndAlso a.IdFattura = idRecesso))
+                Assert.Equal("Pacco arrivato aperto", db.Dat_MessaggiRecesso.Single(Function(m) m.IdOrdine = idRecesso).TestoMessaggio)
+                Dim percorso = db.Dat_AllegatiOrdine.Single(Function(a) a.IdOrdine = idRecesso).Percorso
+                Assert.Equal(Path.Combine(dati.Cartella, "recesso", "Recessi", CStr(idRecesso), "Pacco arrivato aperto.txt"), percorso.Replace("\", "/"))
+                Assert.Equal("foto del pacco", File.ReadAllText(percorso))
+            End Using
+            ' The save reloads the list Main opened.
+            Dim riga = Righe(elenco).Single(Function(r) CLng(r.Cells(0).Value) = idRecesso)
+            Assert.Equal(prima + 1, Righe(elenco).Count)
+            Assert.Equal("Neri Anna", CStr(riga.Cells(6).Value).Trim)
+            Assert.Equal("In Valutazione", riga.Cells(12).Value)
+            Assert.Equal("Pratica Creata", riga.Cells(13).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecessoSalvato_RiapertoEModificato_TolgeIlMessaggioEUnAggiornamentoFallitoNonChiude()
+        Dim idRecesso = NuovoRecesso("Da togliere")
+        Using timer = ChiudiMessaggi()
+            Dim frm As New FrmRecesso With {.tipologia = 8, .idOrdine = CInt(idRecesso)}
+            frm.Show()
+            Assert.Contains("Via Po 3", Controllo(Of TextBox)(frm, "txtIndirizzoFatturazione").Text)
+            Assert.Equal(2, Controllo(Of DataGridView)(frm, "dgrProdotti").Rows.Count)
+            Assert.Equal(1, Controllo(Of DataGridView)(frm, "dgrAllegati").Rows.Count)
+            Dim conversazioni = Controllo(Of DataGridView)(frm, "dgrConversazioni")
+            Assert.Equal("Ricevuto", conversazioni.Rows(0).Cells(6).Value)
+            Clic(conversazioni, 0, 0)
+            Controllo(Of RadioButton)(frm, "rdbAccettato").Checked = True
+            Controllo(Of DateTimePicker)(frm, "dtDataArrivo").Checked = True
+            Controllo(Of DateTimePicker)(frm, "dtDataArrivo").Value = New Date(2026, 3, 10)
+            Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
+            Assert.True(frm.IsDisposed)
+        End Using
+        Using db As New GSDataModel
+            Dim recesso = db.Ordine.Single(Function(o) o.idOrdine = idRecesso)
+            Assert.Equal(2, CInt(recesso.EsitoRecesso))
+            Assert.Equal(New Date(2026, 3, 10), recesso.DataArrivo.Value)
+            Assert.False(db.Dat_MessaggiRecesso.Any(Function(m) m.IdOrdine = idRecesso))
+            Assert.Equal(2, recesso.ProdottoOrdine1.Count)
+        End Using
+
+        ' An update the database refuses (a quantity beyond its column) is rolled back and
+        ' reported; the case stays open.
+        Using timer = ChiudiMessaggi()
+            Dim frm As New FrmRecesso With {.tipologia = 8, .idOrdine = CInt(idRecesso)}
+            frm.Show()
+            Controllo(Of TextBox)(frm, "txtTracking").Text = "TRK1"
+            Clic(Controllo(Of DataGridView)(frm, "dgrProdotti"), 5, 1)
+            Controllo(Of TextBox)(frm, "txtQta").Text = "999999999999"
+            Controllo(Of Button)(frm, "cmdSaveProdotti").PerformClick()
+            Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
+            Assert.False(frm.IsDisposed)
+            frm.Dispose()
+        End Using
+        Assert.NotEmpty(messaggi)
+        Using db As New GSDataModel
+            Dim recesso = db.Ordine.Single(Function(o) o.idOrdine = idRecesso)
+            Assert.Null(recesso.TrackSpedizione)
+            Assert.Equal(2D, recesso.ProdottoOrdine1.Single(Function(r) r.idProdotto.HasValue).qta.Value)
+        End Using
+    End Sub
+End Class
