@@ -285,15 +285,14 @@ Public Class FrmEleRecesso
 
                     If (Collegati = "") Then
                     Else
-                        Dim c9 As New DataGridViewLinkCell
+                        ' The column's own link cell: Mono adds no row whose cell was replaced.
+                        Dim c9 As DataGridViewCell = riga.Cells(idriga)
                         Dim temp = CType(Collegati, String).Split("|")
                         If temp.Length = 1 Then
                             c9.Value = temp(0)
-                            riga.Cells(idriga) = c9
                         Else
                             c9.Value = temp(0)
                             c9.Tag = temp(1)
-                            riga.Cells(idriga) = c9
                         End If
                     End If
 

@@ -140,6 +140,8 @@ Public Class RecessoTests
             Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
             Assert.True(frm.IsDisposed)
         End Using
+        Assert.Equal({"Sicuro di voler aggiungere il documento selezionato?"}, messaggi)
+        messaggi.Clear()
         Using db As New GSDataModel
             Return db.Ordine.Where(Function(o) o.tipologia = 8).Max(Function(o) o.idOrdine)
         End Using
@@ -151,7 +153,6 @@ Public Class RecessoTests
             Dim elenco = ApriElenco(main)
             Dim prima = Righe(elenco).Count
             Dim idRecesso = NuovoRecesso("Pacco arrivato aperto")
-            Assert.Equal({"Sicuro di voler aggiungere il documento selezionato?"}, messaggi)
             Using db As New GSDataModel
                 Dim recesso = db.Ordine.Single(Function(o) o.idOrdine = idRecesso)
                 Assert.Equal(1, CInt(recesso.EsitoRecesso))
@@ -222,6 +223,121 @@ Public Class RecessoTests
             Dim recesso = db.Ordine.Single(Function(o) o.idOrdine = idRecesso)
             Assert.Null(recesso.TrackSpedizione)
             Assert.Equal(2D, recesso.ProdottoOrdine1.Single(Function(r) r.idProdotto.HasValue).qta.Value)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub NotaDiCredito_DalRecesso_SoloLeRigheProdotto_ApertaDaiDocumentiCollegati()
+        Dim idRecesso = NuovoRecesso("Reso accettato")
+        Using timer = ChiudiMessaggi()
+            Dim frm As New FrmRecesso With {.tipologia = 8, .idOrdine = CInt(idRecesso)}
+            frm.Show()
+            Controllo(Of Button)(frm, "btnNotaCredito").PerformClick()
+            Assert.Equal("Nota di Credito", frm.Text)
+            Assert.Equal(1, Controllo(Of DataGridView)(frm, "dgrProdotti").Rows.Count)
+            Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
+            Assert.True(frm.IsDisposed)
+        End Using
+        Dim idNota As Long
+        Using db As New GSDataModel
+            Dim nota = db.Ordine.Single(Function(o) o.tipologia = 2 AndAlso o.idOrdineRelativo = idRecesso)
+            idNota = nota.idOrdine
+            Assert.Equal(6.1D, CDec(nota.totale))
+            Assert.Equal(CLng(dati.IdPenna), nota.ProdottoOrdine1.Single().idProdotto.Value)
+            ' The case's attachment is listed on the note too, with its own file.
+            Assert.True(File.Exists(db.Dat_AllegatiOrdine.Single(Function(a) a.IdOrdine = idNota).Percorso))
+        End Using
+
+        Dim aperto As Fattura = Nothing
+        Using main As New Main, timer = ChiudiMessaggi(Sub(f) If TypeOf f Is Fattura Then aperto = CType(f, Fattura) : f.Close())
+            Dim elenco = ApriElenco(main)
+            Dim indice = Righe(elenco).Single(Function(r) CLng(r.Cells(0).Value) = idRecesso).Index
+            Dim riga = Righe(elenco)(indice)
+            Assert.Equal("Emessa Nota Credito", riga.Cells(13).Value)
+            Assert.StartsWith("Nota di credito ", CStr(riga.Cells(9).Value))
+            Clic(Controllo(Of DataGridView)(elenco, "dgLista"), 9, indice)
+        End Using
+        Assert.Empty(messaggi)
+        Assert.Equal(CInt(idNota), aperto.idOrdine)
+        Assert.Equal(2, aperto.tipologia)
+    End Sub
+
+    <Fact>
+    Public Sub Elenco_FiltraPerClienteNumeroEDate_OrdinaPaginaEdElimina()
+        Dim primo = NuovoRecesso("Primo")
+        Dim secondo = NuovoRecesso("Secondo")
+        Dim protocollo As String
+        Using db As New GSDataModel
+            db.Database.ExecuteSqlCommand("UPDATE Ordine SET dataOrdine = '2026-01-05' WHERE idOrdine = @p0", primo)
+            protocollo = db.Ordine.Single(Function(o) o.idOrdine = secondo).Protocollo
+        End Using
+        Using main As New Main, timer = ChiudiMessaggi()
+            Dim elenco = ApriElenco(main)
+            Dim griglia = Controllo(Of DataGridView)(elenco, "dgLista")
+            Controllo(Of TextBox)(elenco, "txtdestinatario").Text = "Anna Neri"
+            Assert.Contains(Righe(elenco), Function(r) CLng(r.Cells(0).Value) = primo)
+            Controllo(Of TextBox)(elenco, "txtdestinatario").Text = "Bianchi"
+            Assert.Empty(Righe(elenco))
+            Assert.Equal("0", Controllo(Of Label)(elenco, "lblNumDocumenti").Text)
+            Controllo(Of TextBox)(elenco, "txtdestinatario").Text = ""
+            Controllo(Of TextBox)(elenco, "txt_numeroFattura").Text = protocollo
+            Assert.Equal({secondo}, Righe(elenco).Select(Function(r) CLng(r.Cells(0).Value)))
+            Controllo(Of TextBox)(elenco, "txt_numeroFattura").Text = ""
+
+            Dim dal = Controllo(Of DateTimePicker)(elenco, "dtDal"), al = Controllo(Of DateTimePicker)(elenco, "DtAl")
+            al.Value = New Date(2026, 1, 31)
+            al.Checked = True
+            dal.Value = New Date(2026, 1, 1)
+            dal.Checked = True
+            Assert.Equal({primo}, Righe(elenco).Select(Function(r) CLng(r.Cells(0).Value)))
+            ' The harmless mistake: a start after the end is refused and the list stays.
+            dal.Value = New Date(2026, 2, 1)
+            Assert.Equal({"Attenzione la data dal deve essere minore della data al"}, messaggi)
+            Assert.Equal({primo}, Righe(elenco).Select(Function(r) CLng(r.Cells(0).Value)))
+            dal.Checked = False
+            al.Checked = False
+
+            ' A header sorts by its column, then the other way.
+            Dim ordina = Sub() GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(griglia, {New DataGridViewCellMouseEventArgs(8, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
+            ordina()
+            Dim numeri = Righe(elenco).Select(Function(r) CLng(CStr(r.Cells(8).Value).Split("/"c)(0))).ToList
+            Assert.Equal(numeri.OrderBy(Function(n) n), numeri)
+            ordina()
+            numeri = Righe(elenco).Select(Function(r) CLng(CStr(r.Cells(8).Value).Split("/"c)(0))).ToList
+            Assert.Equal(numeri.OrderByDescending(Function(n) n), numeri)
+
+            ' Fifty cases to a page.
+            Using db As New GSDataModel
+                db.Database.ExecuteSqlCommand("DECLARE @i int = 0 WHILE @i < 50 BEGIN INSERT INTO Ordine (tipologia, numero, dataOrdine, idCliente, FlgOrdineOnline, id_shop) VALUES (8, 901 + @i, GETDATE(), @p0, 0, 1) SET @i = @i + 1 END", dati.IdCliente)
+            End Using
+            Try
+                Dim totale As Integer
+                Using db As New GSDataModel
+                    totale = db.Ordine.Count(Function(o) o.tipologia = 8)
+                End Using
+                Controllo(Of TextBox)(elenco, "txtdestinatario").Text = "Neri"
+                Assert.Equal(CStr(totale), Controllo(Of Label)(elenco, "lblNumDocumenti").Text)
+                Assert.Equal(50, Righe(elenco).Count)
+                Controllo(Of Button)(elenco, "Btn_PageNext").PerformClick()
+                Assert.Equal("2", Controllo(Of TextBox)(elenco, "Txt_NPage").Text)
+                Assert.Equal(totale - 50, Righe(elenco).Count)
+                Controllo(Of Button)(elenco, "Btn_PagePrev").PerformClick()
+                Assert.Equal(50, Righe(elenco).Count)
+            Finally
+                Using db As New GSDataModel
+                    db.Database.ExecuteSqlCommand("DELETE FROM Ordine WHERE numero > 900 AND tipologia = 8")
+                End Using
+            End Try
+            Controllo(Of TextBox)(elenco, "txtdestinatario").Text = ""
+
+            messaggi.Clear()
+            Clic(griglia, 3, Righe(elenco).Single(Function(r) CLng(r.Cells(0).Value) = primo).Index)
+            Assert.Equal("Sicuro di voler procedere con la cancellazione?", messaggi.First)
+            Assert.DoesNotContain(Righe(elenco), Function(r) CLng(r.Cells(0).Value) = primo)
+        End Using
+        Using db As New GSDataModel
+            Assert.False(db.Ordine.Any(Function(o) o.idOrdine = primo))
+            Assert.False(db.Dat_MessaggiRecesso.Any(Function(m) m.IdOrdine = primo))
+            Assert.False(db.Dat_AllegatiOrdine.Any(Function(a) a.IdOrdine = primo))
         End Using
     End Sub
 End Class
