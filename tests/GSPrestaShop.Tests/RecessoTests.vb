@@ -186,7 +186,12 @@ Public Class RecessoTests
             Dim frm As New FrmRecesso With {.tipologia = 8, .idOrdine = CInt(idRecesso)}
             frm.Show()
             Assert.Contains("Via Po 3", Controllo(Of TextBox)(frm, "txtIndirizzoFatturazione").Text)
-            Assert.Equal(2, Controllo(Of DataGridView)(frm, "dgrProdotti").Rows.Count)
+            Dim prodotti = Controllo(Of DataGridView)(frm, "dgrProdotti")
+            Assert.Equal(2, prodotti.Rows.Count)
+            ' The heading row of a stored document has no delete icon.
+            Clic(prodotti, 4, 0)
+            Assert.Equal(2, prodotti.Rows.Count)
+            Assert.Empty(messaggi)
             Assert.Equal(1, Controllo(Of DataGridView)(frm, "dgrAllegati").Rows.Count)
             Dim conversazioni = Controllo(Of DataGridView)(frm, "dgrConversazioni")
             Assert.Equal("Ricevuto", conversazioni.Rows(0).Cells(6).Value)
@@ -339,5 +344,211 @@ Public Class RecessoTests
             Assert.False(db.Dat_MessaggiRecesso.Any(Function(m) m.IdOrdine = primo))
             Assert.False(db.Dat_AllegatiOrdine.Any(Function(a) a.IdOrdine = primo))
         End Using
+    End Sub
+    <Fact>
+    Public Sub Nuovo_DallElencoUnRecessoNumerato_ChiudiCancellaGliAllegatiNonSalvati()
+        Dim file = Path.Combine(dati.Cartella, "scontrino.txt")
+        IO.File.WriteAllText(file, "scontrino")
+        Dim aperto As FrmRecesso = Nothing
+        Dim numero As String = Nothing
+        Using main As New Main, timer = ChiudiMessaggi(Sub(f)
+                                                            If TypeOf f Is FrmRecesso AndAlso aperto Is Nothing Then
+                                                                aperto = CType(f, FrmRecesso)
+                                                                numero = Controllo(Of TextBox)(f, "txtNumeroFattura").Text
+                                                                Invoca(f, "AggiungiAllegato", file)
+                                                                Assert.True(IO.File.Exists(ClsCurrent.CurrentPathAllTmp & "scontrino.txt"))
+                                                                Controllo(Of Button)(f, "btnChiudi").PerformClick()
+                                                            End If
+                                                        End Sub)
+            Dim elenco = ApriElenco(main)
+            Controllo(Of Button)(elenco, "cmdNuovo").PerformClick()
+        End Using
+        Assert.Equal(8, aperto.tipologia)
+        Assert.True(aperto.IsDisposed)
+        Using db As New GSDataModel
+            Assert.Equal(CStr(db.Ordine.Where(Function(o) o.tipologia = 8 AndAlso o.dataOrdine.Value.Year = Date.Today.Year).Select(Function(o) o.numero).DefaultIfEmpty(0).Max() + 1), numero)
+        End Using
+        Assert.False(IO.File.Exists(ClsCurrent.CurrentPathAllTmp & "scontrino.txt"))
+        Assert.True(IO.File.Exists(file))
+    End Sub
+
+    <Fact>
+    Public Sub Stampa_DalRecessoDopoIlSalvataggioEDallElencoInPdf()
+        Dim idRecesso = NuovoRecesso("Da stampare")
+        Dim stampa As FrmStampa = Nothing
+        Dim numero As String
+        Using timer = ChiudiMessaggi(Sub(f) If TypeOf f Is FrmStampa Then stampa = CType(f, FrmStampa) : f.Close())
+            Dim frm As New FrmRecesso With {.tipologia = 8, .idOrdine = CInt(idRecesso)}
+            frm.Show()
+            numero = Controllo(Of TextBox)(frm, "txtNumeroFattura").Text
+            Controllo(Of TextBox)(frm, "txtNote").Text = "Ritiro al piano"
+            Invoca(frm, "cmdPrint_Click", Nothing, EventArgs.Empty)
+            frm.Dispose()
+        End Using
+        Assert.Equal(CInt(idRecesso), stampa.idOrdine)
+        Assert.Equal(8, CInt(stampa.tipologia))
+        Assert.Equal("Recesso" & numero & "-A del " & Utility.DateOutput(Date.Today) & ".pdf", stampa.nomeFile)
+        Using db As New GSDataModel
+            Assert.Equal("Ritiro al piano", db.Ordine.Single(Function(o) o.idOrdine = idRecesso).note)
+        End Using
+
+        Dim pdf = ClsCurrent.CurrentPathFilePdf & "Recesso " & numero & "-" & Date.Today.Year & "-A del " & Utility.DateOutput(Date.Today) & ".pdf"
+        IO.File.Delete(pdf)
+        Using main As New Main, timer = ChiudiMessaggi()
+            Dim elenco = ApriElenco(main)
+            Clic(Controllo(Of DataGridView)(elenco, "dgLista"), 2, Righe(elenco).Single(Function(r) CLng(r.Cells(0).Value) = idRecesso).Index)
+        End Using
+        Assert.Equal("Sicuro di voler procedere con la stampa?", messaggi.First)
+        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim testo = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Assert.Contains("Penna blu", testo)
+        Assert.Contains("Neri", testo)
+    End Sub
+
+    <Fact>
+    Public Sub EmailIstruzioniRecesso_InCodaDopoIlSalvataggio_InviataDalloScheduler()
+        Using db As New GSDataModel
+            With db.Bas_AccountEmail.Find(7S)
+                .Server = "127.0.0.1" : .Email = "recesso@negozio.example" : .Utente = "" : .Pwd = "" : .FlgAbilitaInvio = True
+                .Oggetto = "Istruzioni per il recesso" : .Testo = "Spedire il pacco a Via Po 3"
+            End With
+            db.SaveChanges()
+        End Using
+        Dim destinatario = "reso-" & Guid.NewGuid().ToString("N").Substring(0, 8) & "@clienti.example"
+        Dim richiesta As String = Nothing
+        Try
+            Using timer = ChiudiMessaggi(Sub(f)
+                                              If f.Text = "Invio Email a Cliente" Then
+                                                  Dim casella = f.Controls.OfType(Of TextBox).Single()
+                                                  richiesta = casella.Text
+                                                  casella.Text = destinatario
+                                                  f.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                                              End If
+                                          End Sub)
+                Dim frm As New FrmRecesso With {.tipologia = 8}
+                frm.Show()
+                Controllo(Of ComboBox)(frm, "cboCliente").SelectedValue = dati.IdCliente
+                Controllo(Of CheckBox)(frm, "chk_Destinazione").Checked = True
+                frm.selectProdottoFromSearc(dati.IdPenna, 0, "Penna blu")
+                Controllo(Of Button)(frm, "cmdSaveProdotti").PerformClick()
+                Invoca(frm, "cmdSave_Click", Nothing, EventArgs.Empty)
+                Assert.True(frm.IsDisposed)
+            End Using
+        Finally
+            Using db As New GSDataModel
+                db.Bas_AccountEmail.Find(7S).FlgAbilitaInvio = False
+                db.SaveChanges()
+            End Using
+        End Try
+        Assert.Equal("neri@clienti.example", richiesta)
+        Assert.Equal({"E-mail aggiunta correttamente alla coda di invio."}, messaggi)
+        Dim azione As Dat_Azioni
+        Using db As New GSDataModel
+            azione = db.Dat_Azioni.Single(Function(a) a.Email = destinatario)
+        End Using
+        Assert.Equal(7S, azione.IdAccountEmail)
+        Assert.StartsWith("Istruzioni per il recesso Ordine n°", azione.OggettoAzione)
+
+        Using db As New GSDataModel
+            db.Bas_AccountEmail.Find(7S).FlgAbilitaInvio = True
+            db.SaveChanges()
+        End Using
+        GSPrestaShop.Program.AvviaScheduler()
+        Try
+            Dim limite = Now.AddSeconds(40)
+            Dim esito As String = Nothing
+            Do Until esito IsNot Nothing OrElse Now > limite
+                Threading.Thread.Sleep(500)
+                Using db As New GSDataModel
+                    esito = db.Dat_Azioni.AsNoTracking().Single(Function(a) a.IdAzione = azione.IdAzione).DesEsitoAzione
+                End Using
+            Loop
+            Assert.Equal("Email inviata", esito)
+        Finally
+            Call New Quartz.Impl.StdSchedulerFactory().GetScheduler().Result.Shutdown(False).Wait()
+            Using db As New GSDataModel
+                db.Bas_AccountEmail.Find(7S).FlgAbilitaInvio = False
+                db.SaveChanges()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RigheManualiSpeseNumerazione_EliminaUnaRigaOUnInteroDocumento()
+        Using timer = ChiudiMessaggi(Sub(f) If TypeOf f Is FrmTabelle OrElse TypeOf f Is FrmClienti OrElse TypeOf f Is FrmSpese Then f.Close())
+            Dim frm As New FrmRecesso With {.tipologia = 8}
+            frm.Show()
+            ' A name that is no customer offers to add one.
+            Dim cliente = Controllo(Of ComboBox)(frm, "cboCliente")
+            cliente.Text = "Cliente nuovo"
+            GetType(Control).GetMethod("OnValidating", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cliente, {New ComponentModel.CancelEventArgs()})
+            Assert.Equal({"Cliente non presente, lo si vuole inserire?"}, messaggi)
+            cliente.SelectedValue = dati.IdCliente
+            frm.selectProdottoFromSearc(dati.IdPenna, 0, "Penna blu")
+            Controllo(Of TextBox)(frm, "txtQta").Text = "4"
+            Controllo(Of Button)(frm, "cmdSaveProdotti").PerformClick()
+            Assert.Equal("12,20", Controllo(Of TextBox)(frm, "txtTotaleFattura").Text)
+            Dim spese = Controllo(Of ComboBox)(frm, "CboSpese")
+            Dim spesa As New Bas_Spese With {.DesSpese = "Ritiro corriere", .Importo = 5D, .FlgAttivo = 1}
+            Using db As New GSDataModel
+                spesa.IdIva = db.Iva.Single(Function(i) i.tasso = 22).idIva
+                db.Bas_Spese.Add(spesa)
+                db.SaveChanges()
+            End Using
+            RepoSpese.ResetRepoSpese()
+            ' The expense types' screen; the list is read again after it.
+            Invoca(frm, "AddSpese_Click", Nothing, EventArgs.Empty)
+            spese.SelectedValue = CInt(spesa.IdSpese)
+            Assert.Equal("18,30", Controllo(Of TextBox)(frm, "txtTotaleFattura").Text)
+
+            Dim prodotti = Controllo(Of DataGridView)(frm, "dgrProdotti")
+            Clic(prodotti, 4, 0)
+            Assert.Equal(0, prodotti.Rows.Count)
+            Dim documenti = Controllo(Of ComboBox)(frm, "CboDocCliente")
+            Dim fattura = documenti.Items.Cast(Of PrivateModels.KeyValuePairString).Single(Function(d) d.Key.StartsWith("6|" & dati.IdFattura & "|"))
+            documenti.SelectedItem = fattura
+            Assert.Equal(2, prodotti.Rows.Count)
+            Assert.DoesNotContain(fattura, documenti.Items.Cast(Of PrivateModels.KeyValuePairString))
+            ' The heading row takes its document's lines away, and the document is offered again.
+            Clic(prodotti, 4, 0)
+            Assert.Equal(0, prodotti.Rows.Count)
+            Assert.Contains(documenti.Items.Cast(Of PrivateModels.KeyValuePairString), Function(d) d.Key = "6|" & dati.IdFattura)
+
+            ' Another year has its own numbers.
+            Controllo(Of DateTimePicker)(frm, "dtpData").Value = New Date(2030, 5, 1)
+            Assert.Equal("1", Controllo(Of TextBox)(frm, "txtNumeroFattura").Text)
+            Invoca(frm, "picAddVettore_Click", Nothing, EventArgs.Empty)
+            frm.Dispose()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The customer's documents a new document may take: a case the invoices; an advance invoice
+    ''' the orders with an advance paid; another invoice the advance invoices not deducted yet.
+    ''' </summary>
+    <Fact>
+    Public Sub DocumentiDelCliente_PerRecessoFatturaDAccontoEFattura()
+        Dim idOrdine, idAcconto As Long
+        Using db As New GSDataModel
+            Dim ordine = db.Ordine.Add(New Ordine With {.tipologia = 7, .numero = 3, .Protocollo = "3/2026/A", .dataOrdine = New Date(2026, 2, 1), .idCliente = dati.IdCliente, .id_shop = 1})
+            Dim senzaAcconto = db.Ordine.Add(New Ordine With {.tipologia = 7, .numero = 4, .Protocollo = "4/2026/A", .dataOrdine = New Date(2026, 2, 2), .idCliente = dati.IdCliente, .id_shop = 1})
+            Dim acconto = db.Ordine.Add(New Ordine With {.tipologia = 1, .IdSTFattura = 4, .numero = 8, .Protocollo = "8/2026/A", .dataOrdine = New Date(2026, 2, 3), .idCliente = dati.IdCliente, .id_shop = 1})
+            db.SaveChanges()
+            db.Pagamento.Add(New Pagamento With {.idOrdine = ordine.idOrdine, .importo = 20D, .FlgAcconto = 1, .data = New Date(2026, 2, 1)})
+            db.SaveChanges()
+            idOrdine = ordine.idOrdine
+            idAcconto = acconto.idOrdine
+        End Using
+        Dim chiavi = Function(sottoTipo As Integer, tipologia As Integer) ClsOrdini.getListaDocCliente(dati.IdCliente, sottoTipo, tipologia).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Key"))).ToList
+        Assert.Contains("6|" & dati.IdFattura & "|7/2026/A|02/03/2026|" & dati.IdFattura, chiavi(0, 8))
+        Assert.Contains(chiavi(0, 8), Function(k) k.StartsWith("6|" & idAcconto & "|"))
+        Assert.Equal({"6|" & idOrdine & "|3/2026/A|01/02/2026|0"}, chiavi(4, 1))
+        Assert.Equal({"4|" & idAcconto & "|8/2026/A|03/02/2026|" & idAcconto}, chiavi(1, 1))
+        Using db As New GSDataModel
+            db.ProdottoOrdine.Add(New ProdottoOrdine With {.idOrdine = dati.IdFattura, .nome = "Acconto", .IdDDT = idAcconto, .IdTipologiaRow = 4})
+            db.SaveChanges()
+        End Using
+        Assert.Empty(chiavi(1, 1))
     End Sub
 End Class
