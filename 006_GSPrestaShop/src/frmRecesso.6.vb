@@ -224,10 +224,9 @@ Partial Public Class FrmRecesso
                 dgRow.Cells(indice).Value = TryParse(dr("idOrdine"), 0)
                 ' Skips column 2, the delete image column.
                 indice += 2
-                ' Keeps only the part after the last backslash, so "C:\docs\reso.pdf" gives
-                ' "reso.pdf". A path with no backslash is shown whole, and an empty path gives an
-                ' empty name.
-                dgRow.Cells(indice).Value = (loc.Substring((loc.LastIndexOf("\") + 1), (loc.Length - loc.LastIndexOf("\") - 1)))
+                ' Keeps only the file name, so "C:\docs\reso.pdf" gives "reso.pdf"; the save
+                ' builds the path again from it. An empty path gives an empty name.
+                dgRow.Cells(indice).Value = System.IO.Path.GetFileName(loc)
                 indice += 1
                 dgRow.Cells(indice).Value = DateOutput(dr("datacaricamento"))
                 indice += 1

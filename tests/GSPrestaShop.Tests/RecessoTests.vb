@@ -192,7 +192,7 @@ Public Class RecessoTests
             Clic(prodotti, 4, 0)
             Assert.Equal(2, prodotti.Rows.Count)
             Assert.Empty(messaggi)
-            Assert.Equal(1, Controllo(Of DataGridView)(frm, "dgrAllegati").Rows.Count)
+            Assert.Equal("Da togliere.txt", Controllo(Of DataGridView)(frm, "dgrAllegati").Rows.Cast(Of DataGridViewRow).Single().Cells(3).Value)
             Dim conversazioni = Controllo(Of DataGridView)(frm, "dgrConversazioni")
             Assert.Equal("Ricevuto", conversazioni.Rows(0).Cells(6).Value)
             Clic(conversazioni, 0, 0)
@@ -208,6 +208,8 @@ Public Class RecessoTests
             Assert.Equal(New Date(2026, 3, 10), recesso.DataArrivo.Value)
             Assert.False(db.Dat_MessaggiRecesso.Any(Function(m) m.IdOrdine = idRecesso))
             Assert.Equal(2, recesso.ProdottoOrdine1.Count)
+            ' The attachment saved again keeps its file.
+            Assert.Equal("foto del pacco", File.ReadAllText(db.Dat_AllegatiOrdine.Single(Function(a) a.IdOrdine = idRecesso).Percorso))
         End Using
 
         ' An update the database refuses (a quantity beyond its column) is rolled back and
