@@ -45,6 +45,7 @@ Partial Class Main
         Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RecessiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -211,6 +212,12 @@ Partial Class Main
         Me.DocumentiTrasportoToolStripMenuItem.Name = "DocumentiTrasportoToolStripMenuItem"
         Me.DocumentiTrasportoToolStripMenuItem.Text = "Documenti di trasporto"
         '
+        'RecessiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.RecessiToolStripMenuItem)
+        Me.RecessiToolStripMenuItem.Name = "RecessiToolStripMenuItem"
+        Me.RecessiToolStripMenuItem.Text = "Pratiche di recesso"
+        '
         'Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -257,4 +264,5 @@ Partial Class Main
     Friend WithEvents EvasioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DocumentiPassiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PagamentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecessiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -48,9 +48,9 @@ Partial Public Class FrmRecesso
                 ind += 1
                 dgRow.Cells(ind).Value = ""
                 ' A transparent bitmap in the delete image column hides the delete icon for this
-                ' row. The icon stays visible only when the subtype is 3 and the row type is
-                ' neither 4 nor 6.
-                If (IdSottoTipoFattura <> 3 OrElse cTipoRiga = 6) OrElse cTipoRiga = 4 Then
+                ' row: for subtype 3 and on rows of type 4, as when the lines are imported, and on
+                ' the heading rows (type 6) of the documents taken.
+                If (IdSottoTipoFattura = 3 OrElse cTipoRiga = 6) OrElse cTipoRiga = 4 Then
                     dgRow.Cells(4).Value = New Bitmap(My.Resources.trasparente22)
                 Else
                 End If
@@ -224,10 +224,9 @@ Partial Public Class FrmRecesso
                 dgRow.Cells(indice).Value = TryParse(dr("idOrdine"), 0)
                 ' Skips column 2, the delete image column.
                 indice += 2
-                ' Keeps only the part after the last backslash, so "C:\docs\reso.pdf" gives
-                ' "reso.pdf". A path with no backslash is shown whole, and an empty path gives an
-                ' empty name.
-                dgRow.Cells(indice).Value = (loc.Substring((loc.LastIndexOf("\") + 1), (loc.Length - loc.LastIndexOf("\") - 1)))
+                ' Keeps only the file name, so "C:\docs\reso.pdf" gives "reso.pdf"; the save
+                ' builds the path again from it. An empty path gives an empty name.
+                dgRow.Cells(indice).Value = System.IO.Path.GetFileName(loc)
                 indice += 1
                 dgRow.Cells(indice).Value = DateOutput(dr("datacaricamento"))
                 indice += 1
