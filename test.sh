@@ -18,7 +18,8 @@ rm -rf TestResults
 # One project after the other: both make the databases through the same server.
 status=0
 for t in tests/GS.Tests tests/GSPrestaShop.Tests; do
-  MONO_IOMAP=all LANG=it_IT.UTF-8 dotnet test "$t" --no-build --logger trx --results-directory TestResults || status=1
+  # A screen test left waiting on a dialog would hold the run: each project gets 20 minutes at most.
+  MONO_IOMAP=all LANG=it_IT.UTF-8 timeout 1200 dotnet test "$t" --no-build --logger trx --results-directory TestResults || status=1
 done
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as ET
