@@ -9,6 +9,7 @@ dotnet build GestionaleSemplice.slnx -v q -nologo || exit 1
 bash stubs/SqlServer/start.sh || exit 1
 bash mailserver.sh || exit 1
 bash stubs/SmsGateway/start.sh || exit 1
+bash stubs/Shop/start.sh || exit 1
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   pgrep -f "Xvfb :99" >/dev/null || { rm -f /tmp/.X99-lock; Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 & sleep 1; }
@@ -17,7 +18,8 @@ rm -rf TestResults
 # One project after the other: both make the databases through the same server.
 status=0
 for t in tests/GS.Tests tests/GSPrestaShop.Tests; do
-  MONO_IOMAP=all LANG=it_IT.UTF-8 dotnet test "$t" --no-build --logger trx --results-directory TestResults || status=1
+  # A screen test left waiting on a dialog would hold the run: each project gets 20 minutes at most.
+  MONO_IOMAP=all LANG=it_IT.UTF-8 timeout 1200 dotnet test "$t" --no-build --logger trx --results-directory TestResults || status=1
 done
 python3 - <<'PY'
 import glob, xml.etree.ElementTree as ET

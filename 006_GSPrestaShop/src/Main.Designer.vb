@@ -44,6 +44,8 @@ Partial Class Main
         Me.ElencoAzioniToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ClientiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RecessiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -144,6 +146,13 @@ Partial Class Main
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
         Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
+        Me.SincroMagaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.SincroMagaToolStripMenuItem)
+        '
+        'SincroMagaToolStripMenuItem
+        '
+        Me.SincroMagaToolStripMenuItem.Name = "SincroMagaToolStripMenuItem"
+        Me.SincroMagaToolStripMenuItem.Text = "Sincronizza magazzino"
         '
         'AzioniToolStripMenuItem
         '
@@ -154,6 +163,12 @@ Partial Class Main
         '
         Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
         Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.EvasioneToolStripMenuItem)
+        '
+        'EvasioneToolStripMenuItem
+        '
+        Me.EvasioneToolStripMenuItem.Name = "EvasioneToolStripMenuItem"
+        Me.EvasioneToolStripMenuItem.Text = "Evasione prodotti vs fornitore"
         '
         'ProdottiToolStripMenuItem
         '
@@ -172,6 +187,16 @@ Partial Class Main
         Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
         Me.FornitoriToolStripMenuItem.Text = "Fornitori"
         '
+        'DocumentiPassiviToolStripMenuItem, PagamentiToolStripMenuItem
+        '
+        Me.DocumentiPassiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PagamentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DocumentiPassiviToolStripMenuItem, Me.PagamentiToolStripMenuItem})
+        Me.DocumentiPassiviToolStripMenuItem.Name = "DocumentiPassiviToolStripMenuItem"
+        Me.DocumentiPassiviToolStripMenuItem.Text = "Documenti passivi"
+        Me.PagamentiToolStripMenuItem.Name = "PagamentiToolStripMenuItem"
+        Me.PagamentiToolStripMenuItem.Text = "Pagamenti"
+        '
         'DocumentiAttiviToolStripMenuItem
         '
         Me.DocumentiAttiviToolStripMenuItem.Name = "DocumentiAttiviToolStripMenuItem"
@@ -186,6 +211,12 @@ Partial Class Main
         '
         Me.DocumentiTrasportoToolStripMenuItem.Name = "DocumentiTrasportoToolStripMenuItem"
         Me.DocumentiTrasportoToolStripMenuItem.Text = "Documenti di trasporto"
+        '
+        'RecessiToolStripMenuItem
+        '
+        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.RecessiToolStripMenuItem)
+        Me.RecessiToolStripMenuItem.Name = "RecessiToolStripMenuItem"
+        Me.RecessiToolStripMenuItem.Text = "Pratiche di recesso"
         '
         'Main
         '
@@ -229,4 +260,9 @@ Partial Class Main
     Friend WithEvents ClientiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FornitoriToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LiquidazioneIvaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SincroMagaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EvasioneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DocumentiPassiviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagamentiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecessiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

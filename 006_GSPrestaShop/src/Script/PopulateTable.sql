@@ -1707,6 +1707,207 @@ WHERE i.attivo = 1 AND (@idCliente = 0 OR i.idCliente = @idCliente) AND (@idIndi
 ORDER BY i.predefinito DESC, i.idIndirizzoCliente
 END
 GO
+-- Shop plug-in (FrmSincroMaga, PluginImport): the web orders of the language get the numbering the
+-- catalogue sync gives a new language ("/WEB-" and its code), and the stock movements not yet sent to
+-- the shop, with the shop's ids of product, combination and shop (only products the shop has).
+INSERT INTO [dbo].[Bas_NumerazioneDocumenti] ([NameNumDoc], [IdTipoDoc], [FlgAttivo]) VALUES ('/WEB-IT', 7, 1)
+UPDATE [dbo].[Bas_Lang] SET [IdNumDoc] = (SELECT [IdNumDoc] FROM [dbo].[Bas_NumerazioneDocumenti] WHERE [NameNumDoc] = '/WEB-IT' AND [IdTipoDoc] = 7) WHERE [Id_lang] = 1
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaMovimentiDaSincronizzare]
+    @IdLang int
+AS
+BEGIN
+    SELECT lm.IdMovimento, lm.DataMov, lm.segno, lm.quantity, WS.name AS nomeShop, ISNULL(pl.name, p.nome) AS nomeProdotto,
+        CASE WHEN lm.id_product_attribute = 0 THEN '' ELSE dbo.DesCombinazione(lm.id_product_attribute, @IdLang) END AS Combinazione,
+        p.WPS_id_product AS id_product, ISNULL(pa.WPS_id_product_attribute, 0) AS id_product_attribute, WS.WPS_id_shop AS id_shop, lm.id_shop_group
+    FROM Log_MovimentiMagazzino lm
+    JOIN Prodotto p ON p.idProdotto = lm.id_product
+    JOIN WPS_shop WS ON WS.id_shop = lm.id_shop
+    LEFT JOIN WPS_product_attribute pa ON pa.id_product_attribute = lm.id_product_attribute
+    LEFT JOIN WPS_product_lang pl ON pl.id_product = lm.id_product AND pl.id_lang = @IdLang AND pl.id_shop = lm.id_shop
+    WHERE p.WPS_id_product IS NOT NULL
+    ORDER BY lm.IdMovimento
+END
+GO
+-- Supplier fulfilment (issue 20): FrmEleEvasione, FrmProdottiEvasione, FrmEvasioneMail.
+-- The fulfilment dates of a customer order line: sent to the supplier (DataEva, set by FrmEvasioneMail),
+-- confirmed by the supplier (DataCon) and available (DataDis), beside its own DataSca and DataRit.
+ALTER TABLE [dbo].[ProdottoOrdine] ADD [DataEva] date NULL, [DataCon] date NULL, [DataDis] date NULL
+GO
+-- One page of the customer order lines (tipologia 7) whose product has a supplier. PO is the line with its
+-- product's idFornitore and idProduttore; @varchar: a condition on it starting with AND, or empty.
+-- @ckEva/@ckCon/@ckDis/@ckRit: 0 all, 1 with the date, 2 without; @DataDal/@DataAl bound DataEva;
+-- @dataSca: due by that day; @NumOrd, @Cliente: the start of the order number and of the customer's surname.
+CREATE PROCEDURE [dbo].[Sel_ListaEvasioneProdottiPaging] @intPage int, @intPageSize int, @OrderBY varchar(300), @varchar varchar(1000), @ckEva int, @ckCon int, @ckDis int, @ckRit int,
+    @DataDal datetime, @DataAl datetime, @NumOrd varchar(30), @dataSca date, @CodRifForn varchar(100), @Cliente varchar(100)
+AS
+DECLARE @sql nvarchar(max)
+SET @sql = N'SELECT PO.IdProdOrdine AS idProdOrdine, O.Protocollo, O.dataOrdine, LTRIM(RTRIM(ISNULL(C.cognome, '''') + '' '' + ISNULL(C.nome, '''') + '' '' + ISNULL(C.ragioneSociale, ''''))) AS Cliente,'
+    + N' PO.nome AS Nome, PO.riferimento, PO.CodRifFornitore, LTRIM(RTRIM(ISNULL(F.cognome, '''') + '' '' + ISNULL(F.nome, '''') + '' '' + ISNULL(F.ragioneSociale, ''''))) AS Fornitore,'
+    + N' PO.DataSca AS dataSca, PO.DataEva AS dataEva, PO.DataCon AS dataCon, PO.DataDis AS dataDis, PO.DataRit AS dataRit, PO.CodProdFornitore, PO.Note, C.cognome AS CognomeCliente, PO.qta,'
+    + N' PR.name AS Produttore, CAST(COUNT(*) OVER () AS int) AS intTotalHits'
+    + N' FROM (SELECT x.IdProdOrdine, x.idOrdine, x.nome, x.riferimento, x.CodRifFornitore, x.CodProdFornitore, x.Note, x.qta, x.DataSca, x.DataEva, x.DataCon, x.DataDis, x.DataRit,'
+    + N' p.idFornitore, p.idProduttore FROM [dbo].[ProdottoOrdine] x INNER JOIN [dbo].[Prodotto] p ON p.idProdotto = x.idProdotto) PO'
+    + N' INNER JOIN [dbo].[Ordine] O ON O.idOrdine = PO.idOrdine INNER JOIN [dbo].[Fornitore] F ON F.idFornitore = PO.idFornitore'
+    + N' LEFT JOIN [dbo].[Cliente] C ON C.idCliente = O.idCliente LEFT JOIN [dbo].[Produttore] PR ON PR.idProduttore = PO.idProduttore'
+    + N' WHERE O.tipologia = 7'
+    + N' AND (@ckEva = 0 OR (@ckEva = 1 AND PO.DataEva IS NOT NULL) OR (@ckEva = 2 AND PO.DataEva IS NULL))'
+    + N' AND (@ckCon = 0 OR (@ckCon = 1 AND PO.DataCon IS NOT NULL) OR (@ckCon = 2 AND PO.DataCon IS NULL))'
+    + N' AND (@ckDis = 0 OR (@ckDis = 1 AND PO.DataDis IS NOT NULL) OR (@ckDis = 2 AND PO.DataDis IS NULL))'
+    + N' AND (@ckRit = 0 OR (@ckRit = 1 AND PO.DataRit IS NOT NULL) OR (@ckRit = 2 AND PO.DataRit IS NULL))'
+    + N' AND (@DataDal IS NULL OR PO.DataEva >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR PO.DataEva <= CAST(@DataAl AS date))'
+    + N' AND (@dataSca IS NULL OR PO.DataSca <= @dataSca) AND ISNULL(O.Protocollo, '''') LIKE @NumOrd + ''%'''
+    + N' AND ISNULL(PO.CodRifFornitore, '''') LIKE ''%'' + @CodRifForn + ''%'' AND ISNULL(C.cognome, '''') LIKE @Cliente + ''%'''
+    + ISNULL(@varchar, '')
+    + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @ckEva int, @ckCon int, @ckDis int, @ckRit int, @DataDal datetime, @DataAl datetime, @NumOrd varchar(30), @dataSca date, @CodRifForn varchar(100), @Cliente varchar(100)',
+    @intPage, @intPageSize, @ckEva, @ckCon, @ckDis, @ckRit, @DataDal, @DataAl, @NumOrd, @dataSca, @CodRifForn, @Cliente
+GO
+-- Purchase invoices and payments (issue 12): FatturaAcquisto's header and lines, the payments list
+-- (FrmElePagamenti) and the expense accounts a purchase line can be booked to.
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Merci c/acquisti')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Spese di trasporto')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Utenze')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Consulenze')
+INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Cancelleria')
+GO
+-- The header of one purchase document; a return gives the invoice it comes from as RifFattura.
+CREATE PROCEDURE [dbo].[Sel_FatturaAcquistoByID] @idFattura bigint AS
+BEGIN
+SET NOCOUNT ON
+SELECT FA.idFornitore, FA.IdNumDoc, 'Riferimento fattura ' + FR.numero + ' del ' + CONVERT(varchar(10), FR.data, 103) AS RifFattura,
+FA.data, FA.numero AS Numero, FA.Progressivo, FA.Note, FA.totale, FA.imposte, FA.imponibile, FA.IdIndirizzoSpedizione
+FROM FatturaAcquisto FA LEFT JOIN FatturaAcquisto FR ON FR.idFatturaAcquisto = FA.IdFattRelativa
+WHERE FA.idFatturaAcquisto = @idFattura
+END
+GO
+-- The lines of one purchase document in the order they were entered, with their expense account.
+CREATE PROCEDURE [dbo].[Sel_ProdottiFatturaAcquisto] @idFattura bigint AS
+BEGIN
+SET NOCOUNT ON
+SELECT PF.IdFAProdotto, PF.idProdotto AS IdProdotto, PF.Nome, PF.qta, PF.prezzo AS Prezzo, PF.iva, PF.IdContoSpese, CS.DesContoSpese, PF.Id_Product_Attribute, PF.IdTipologiaRow
+FROM ProdottoFatturaAcquisto PF LEFT JOIN Bas_ContoSpese CS ON CS.IdContoSpese = PF.IdContoSpese
+WHERE PF.idFatturaAcquisto = @idFattura
+ORDER BY PF.IdFAProdotto
+END
+GO
+-- One page of the payments of invoices, credit notes and receipts (Entrata, a credit note's as Uscita) and of
+-- purchase invoices (Uscita, a supplier return's as Entrata), with the sums of the whole selection.
+-- Cells read by position: 1 idOrdine, 2 idFatturaAcquisto, 3 tipologia, 12 IdSottoTipoFattura.
+-- @varchar: text of the customer or supplier, its quotes doubled by the screen; @ChkEntrata, @ChkUscita: 1 lists
+-- that side; @Saldato -1 all, 0 open, 1 settled; @DataDal, @DataAl NULL leave the range open; @intPageSize 0 every row.
+CREATE PROCEDURE [dbo].[Sel_ListaPagamentiPaging]
+    @intPage int, @intPageSize int, @OrderBY nvarchar(200), @varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint
+AS
+BEGIN
+    SET NOCOUNT ON
+    DECLARE @sql nvarchar(max)
+    SET @varchar = REPLACE(@varchar, '''''', '''')
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'data DESC'
+    SET @sql = N'SELECT T.*, SUM(T.Entrata) OVER () AS SommaEntrate, SUM(T.Uscita) OVER () AS SommaUscite, COUNT(*) OVER () AS intTotalHits FROM (
+SELECT P.idPagamento, P.idOrdine, CAST(0 AS bigint) AS idFatturaAcquisto, CAST(O.tipologia AS int) AS tipologia, P.data, TD.DesTipoDoc + '' '' + ISNULL(O.Protocollo, '''') AS NumDocumento,
+LTRIM(RTRIM(ISNULL(C.ragioneSociale, '''') + '' '' + ISNULL(C.cognome, '''') + '' '' + ISNULL(C.nome, ''''))) AS Destinatario, TP.nome AS TipoPagamento,
+CASE WHEN O.tipologia <> 2 THEN P.importo END AS Entrata, CASE WHEN O.tipologia = 2 THEN P.importo END AS Uscita,
+CAST(ISNULL(P.saldato, 0) AS bit) AS saldato, P.note, ISNULL(O.IdSTFattura, 0) AS IdSottoTipoFattura
+FROM Pagamento P INNER JOIN Ordine O ON O.idOrdine = P.idOrdine INNER JOIN Cliente C ON C.idCliente = O.idCliente
+LEFT JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE O.tipologia IN (1, 2, 10) AND P.softdeleted = 0 AND P.id_shop = @idShop
+UNION ALL
+SELECT P.idPagamento, CAST(0 AS bigint), FA.idFatturaAcquisto, CAST(FA.Tipologia AS int), P.data, TD.DesTipoDoc + '' '' + ISNULL(FA.numero, ''''),
+LTRIM(RTRIM(ISNULL(F.ragioneSociale, '''') + '' '' + ISNULL(F.cognome, '''') + '' '' + ISNULL(F.nome, ''''))), TP.nome,
+CASE WHEN FA.Tipologia = 5 THEN P.importo END, CASE WHEN FA.Tipologia <> 5 THEN P.importo END,
+CAST(ISNULL(P.saldato, 0) AS bit), P.note, 0
+FROM Pagamento P INNER JOIN FatturaAcquisto FA ON FA.idFatturaAcquisto = P.idFatturaAcquisto INNER JOIN Fornitore F ON F.idFornitore = FA.idFornitore
+LEFT JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = FA.Tipologia LEFT JOIN TipoPagamento TP ON TP.idTipoPagamento = P.idTipoPagamento
+WHERE P.softdeleted = 0 AND P.id_shop = @idShop) T
+WHERE T.Destinatario LIKE ''%'' + @varchar + ''%'' AND ((@ChkEntrata = 1 AND T.Entrata IS NOT NULL) OR (@ChkUscita = 1 AND T.Uscita IS NOT NULL))
+AND (@Saldato = -1 OR T.saldato = @Saldato) AND (@DataDal IS NULL OR T.data >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR T.data <= CAST(@DataAl AS date))
+ORDER BY ' + @OrderBY + N', idPagamento'
+    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
+    EXEC sp_executesql @sql, N'@varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint', @varchar, @ChkEntrata, @ChkUscita, @Saldato, @DataDal, @DataAl, @idShop
+END
+GO
+-- Withdrawals (recesso, issue 16): the list of the cases, a case's attachments and messages and its
+-- delete; the customer's documents a new document may take lines from (FrmRecesso, Fattura) and
+-- the lines a case takes from one of them.
+-- One page of the cases (tipologia 8). @varchar: text searched in the customer's names (the screen
+-- doubles its quotes); @NumDoc: the start of the protocol; @OrderBY: the ORDER BY of the column tags.
+-- DesDocCollegatiPost: the credit notes issued from the case, "text|id" for one, "N documenti|desc!id?desc!id?" for more.
+CREATE PROCEDURE [dbo].[Sel_ListaRecessoPaging] @intPage int, @intPageSize int, @OrderBY varchar(500), @varchar varchar(200), @Saldato int, @DataDal datetime, @DataAl datetime, @NumDoc varchar(30)
+AS
+BEGIN
+    DECLARE @sql nvarchar(max)
+    SET @varchar = REPLACE(ISNULL(@varchar, ''), '''''', '''')
+    IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'dataOrdine DESC'
+    SELECT o.idOrdine AS IdRecesso,
+        (SELECT COUNT(*) FROM Ordine n WHERE n.idOrdineRelativo = o.idOrdine AND n.tipologia = 2) AS Notacredito,
+        (SELECT STRING_AGG(po.nome, ', ') FROM ProdottoOrdine po WHERE po.idOrdine = o.idOrdine AND po.idProdotto IS NOT NULL AND ISNULL(po.ConformitaRecesso, '') = '') AS prodottisenzaconformita,
+        (SELECT STRING_AGG(BT.DesTipoDoc + ' ' + ISNULL(n.Protocollo, '') + '!' + CAST(n.idOrdine AS varchar(20)) + '?', '') FROM Ordine n INNER JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = n.tipologia WHERE n.idOrdineRelativo = o.idOrdine AND n.tipologia = 2) AS Collegati
+    INTO #Recessi
+    FROM Ordine o LEFT JOIN Cliente c ON c.idCliente = o.idCliente
+    WHERE o.tipologia = 8
+        AND (@DataDal IS NULL OR CAST(o.dataOrdine AS date) >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR CAST(o.dataOrdine AS date) <= CAST(@DataAl AS date))
+        AND (ISNULL(@NumDoc, '') = '' OR o.Protocollo LIKE @NumDoc + '%')
+        AND (@varchar = '' OR ISNULL(c.cognome, '') + ' ' + ISNULL(c.nome, '') LIKE '%' + @varchar + '%' OR ISNULL(c.nome, '') + ' ' + ISNULL(c.cognome, '') LIKE '%' + @varchar + '%' OR c.ragioneSociale LIKE '%' + @varchar + '%')
+    SET @sql = N'SELECT o.idOrdine, o.tipologia AS Tipologia, o.dataOrdine, LTRIM(ISNULL(Cliente.cognome, '''') + '' '' + ISNULL(Cliente.nome, '''') + '' '' + ISNULL(Cliente.ragioneSociale, '''')) AS Destinatario,'
+        + N' o.Protocollo AS protocollo, CASE WHEN r.Notacredito = 1 THEN REPLACE(REPLACE(r.Collegati, ''?'', ''''), ''!'', ''|'') WHEN r.Notacredito > 1 THEN CAST(r.Notacredito AS varchar(10)) + '' documenti|'' + r.Collegati END AS DesDocCollegatiPost,'
+        + N' o.DatSendMail, o.EmailCliente, o.EsitoRecesso, o.note AS Note, o.IdIncTras, o.DataOraIniTrasp, o.DataArrivo, r.prodottisenzaconformita, r.Notacredito, COUNT(*) OVER () AS intTotalHits'
+        + N' FROM #Recessi r INNER JOIN Ordine o ON o.idOrdine = r.IdRecesso LEFT JOIN Cliente ON Cliente.idCliente = o.idCliente'
+        + N' LEFT JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = o.tipologia LEFT JOIN Bas_SottoTipoFattura BST ON BST.IdSTFattura = o.IdSTFattura'
+        + N' ORDER BY ' + @OrderBY + N', o.idOrdine OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int', @intPage, @intPageSize
+    DROP TABLE #Recessi
+END
+GO
+-- A case's messages and attachments go with it; its lines, payments, links and stock movements
+-- are deleted with the document.
+CREATE PROCEDURE [dbo].[Del_Recesso] @IdOrdine bigint, @IdTipoDoc int
+AS
+BEGIN
+    DELETE FROM Dat_MessaggiRecesso WHERE IdOrdine = @IdOrdine
+    DELETE FROM Dat_AllegatiOrdine WHERE IdOrdine = @IdOrdine
+    DELETE FROM Ordine WHERE idOrdine = @IdOrdine AND tipologia = @IdTipoDoc
+END
+GO
+CREATE PROCEDURE [dbo].[Sel_ListaAllegati] @idOrdine bigint
+AS
+SELECT IdAllegato, IdOrdine AS idOrdine, Percorso AS percorso, DataCaricamento AS datacaricamento FROM Dat_AllegatiOrdine WHERE IdOrdine = @idOrdine ORDER BY IdAllegato
+GO
+-- DirezioneMess: 0 received from the customer, 1 sent.
+CREATE PROCEDURE [dbo].[Sel_ListaMessaggiRecesso] @idOrdine bigint
+AS
+SELECT IdMessaggio, IdOrdine AS idOrdine, TestoMessaggio, DataMessaggio, DirezioneMess, Email FROM Dat_MessaggiRecesso WHERE IdOrdine = @idOrdine ORDER BY DataMessaggio, IdMessaggio
+GO
+-- The customer's documents offered for a new document, Key "row type|id|number|date|referenced invoice":
+-- a case (8) takes the lines of an invoice; an advance invoice (1, sub-type 4) the advance paid on an
+-- order; another invoice deducts (row type 4) an advance invoice not deducted yet.
+CREATE PROCEDURE [dbo].[Sel_ListaDocumentiClientePerNuovaFattura] @idCliente int, @IdTipoFattura int, @IdTipoDocumento int
+AS
+BEGIN
+    SELECT CASE WHEN @IdTipoDocumento = 1 AND @IdTipoFattura <> 4 THEN '4' ELSE '6' END + '|' + CAST(o.idOrdine AS varchar(20)) + '|' + ISNULL(o.Protocollo, '') + '|' + CONVERT(varchar(10), o.dataOrdine, 103)
+            + '|' + CASE WHEN o.tipologia = 1 THEN CAST(o.idOrdine AS varchar(20)) ELSE '0' END AS [Key],
+        BT.DesTipoDoc + ' n. ' + ISNULL(o.Protocollo, '') + ' del ' + CONVERT(varchar(10), o.dataOrdine, 103) AS [Value]
+    FROM Ordine o INNER JOIN Bas_TipologiaDocumento BT ON BT.IdTipoDoc = o.tipologia
+    WHERE o.idCliente = @idCliente
+        AND ((@IdTipoDocumento = 8 AND o.tipologia = 1)
+        OR (@IdTipoDocumento = 1 AND @IdTipoFattura = 4 AND o.tipologia = 7 AND EXISTS (SELECT 1 FROM Pagamento p WHERE p.idOrdine = o.idOrdine AND p.FlgAcconto = 1))
+        OR (@IdTipoDocumento = 1 AND @IdTipoFattura <> 4 AND o.tipologia = 1 AND o.IdSTFattura = 4 AND NOT EXISTS (SELECT 1 FROM ProdottoOrdine d WHERE d.IdDDT = o.idOrdine AND d.IdTipologiaRow = 4)))
+    ORDER BY o.dataOrdine DESC, o.idOrdine DESC
+END
+GO
+-- The product lines of a customer's document that a case may take back, with the stock flag of
+-- their product type; then its carrier and addresses.
+CREATE PROCEDURE [dbo].[Sel_DettaglioDocumentoClienteDaInserireRecesso] @idOrdine bigint, @idTipoDoc int
+AS
+BEGIN
+    SELECT ISNULL(po.IdTipologiaRow, 1) AS IdTipologiaRow, po.IdFatturaDacconto AS idOrdine, po.prezzo, po.sconto, po.iva, po.qta, po.idProdotto, po.nome,
+        po.Imponibile, po.Lordo, tp.FlgMovMagazzino, po.IdProdOrdine, po.SiglaMisura AS Siglamisura, po.riferimento AS Riferimento
+    FROM ProdottoOrdine po LEFT JOIN Prodotto p ON p.idProdotto = po.idProdotto LEFT JOIN Bas_TipologiaProdotti tp ON tp.IdTipoProd = p.tipologia
+    WHERE po.idOrdine = @idOrdine AND po.idProdotto IS NOT NULL AND ISNULL(po.IdTipologiaRow, 1) = 1
+    ORDER BY po.IdProdOrdine
+    SELECT idVettore, idIndirizzoFatturazione, idIndirizzoSpedizione FROM Ordine WHERE idOrdine = @idOrdine
+END
+GO
 -- Extra charges (FrmSpese): every charge, active or not, with the name of its VAT rate.
 CREATE PROCEDURE [dbo].[Sel_ListaSpese] AS
 SELECT s.IdSpese AS idspese, s.DesSpese, s.Importo, i.nome AS NomeIVA, s.FlgAttivo, s.IdIva AS idIva
