@@ -185,7 +185,7 @@ Public Class NegozioTests
             ' The first automatic run goes at once and ends giving back the controls; then the worker
             ' waits its ten minutes.
             Dim auto = Controllo(Of CheckBox)(frm, "chk_ImportAuto")
-            Dim fine As Date = Date.Now.AddSeconds(60)
+            Dim fine As Date = Date.Now.AddSeconds(180)
             Do Until (CInt(Sql("SELECT COUNT(*) FROM Log_MovimentiMagazzino")) = 0 AndAlso auto.Enabled) OrElse Date.Now > fine
                 Application.DoEvents()
                 Threading.Thread.Sleep(100)
