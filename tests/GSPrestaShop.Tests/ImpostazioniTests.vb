@@ -225,4 +225,23 @@ Public Class ImpostazioniTests
         Assert.Equal("", New Setting("fax").getValore())
     End Sub
 
+    <Fact>
+    Public Sub FrmGestioneUtenti_AggiungeEModificaSoloConLaVecchiaPassword()
+        Dim nome = "UTENTE" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        Using timer = ChiudiMessaggi(), frm As New FrmGestioneUtenti
+            frm.Show()
+            Scrivi(frm, {{"txtUtente", nome}, {"txtNewPwd", "pw1"}, {"txtConfermaPwd", "pw1"}})
+            Clicca(frm, "cmdSaveIndirizzi")
+            Dim riga = Controllo(Of DataGridView)(frm, "dgrLista").Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(3).Value) = nome).Index
+            ' A double click on the row fills the detail; then the new password and the old one.
+            For Each vecchia In {"sbagliata", "pw1"}
+                frm.GetType().GetMethod("fillDettaglio", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {riga})
+                Scrivi(frm, {{"txtOldPwd", vecchia}, {"txtNewPwd", "pw2"}, {"txtConfermaPwd", "pw2"}})
+                Clicca(frm, "cmdSaveIndirizzi")
+            Next
+        End Using
+        Assert.Equal({"Per effettuare la modifica inserire la password valida!"}, Messaggi)
+        Assert.Equal("pw2", New GSBLL.Utenti.BLLDatUtenti().GetAll().Single(Function(u) u.Utente = nome).Password)
+    End Sub
+
 End Class
