@@ -105,9 +105,7 @@ Partial Class FrmEleProdotti
         '
         'GsGrid
         '
-        Me.GsGrid.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GsGrid.Dock = System.Windows.Forms.DockStyle.Fill
         Me.GsGrid.BackColor = System.Drawing.Color.FromArgb(CType(CType(194, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(247, Byte), Integer))
         Me.GsGrid.CmdAzioneVisibile = False
         Me.GsGrid.CmdEsportaVisibile = False
