@@ -1991,8 +1991,10 @@ namespace PlugingImportPrestaShop
                             s.SetLimit(Enum.IndiceLista.Product_attribute_combination, Math.Min(ncorso, s.RecordTotali).ToString());
                     }
 
-                    // Local stock is reset before the stock pages are imported.
-                    s.Reset_stock_available();
+                    // Local stock is reset before the stock pages are imported; only the new
+                    // pages are read when only new records are asked for, so it is kept then.
+                    if (!solonuovi)
+                        s.Reset_stock_available();
                     s.CountOccorrenze(Enum.IndiceLista.Stock_available);
                     ncorso = 0;
                     s.cindex = 0;

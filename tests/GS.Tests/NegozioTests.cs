@@ -202,6 +202,8 @@ namespace GS.Tests
                     Assert.Equal(5, db.Prodotto.Count(p => p.WPS_id_product != null));
                     Assert.Equal("SCI-01", db.Prodotto.Single(p => p.WPS_id_product == 5).riferimento);
                     Assert.Equal("5", db.Impostazioni.Single(i => i.chiave == "limit_" + PlugingImportPrestaShop.Enum.IndiceLista.Product).valore);
+                    // The stock read by the first run stays.
+                    Assert.Equal(6, db.WPS_stock_available.Count());
                 }
             }
         }
