@@ -4,8 +4,9 @@ Imports GestionaleSempliceDataModels
 
 ''' <summary>
 ''' VAT settlement and registers (FrmProsLiqIVA, FrmStampaRegistriSpese) on the first quarter of 2026
-''' made in a company database of its own: two sales invoices (the second with charges), a credit note,
-''' a purchase invoice on two cost accounts and one without, and an invoice of the next quarter.
+''' made in a company database of its own: two sales invoices (the second with charges), a credit note
+''' (on the credit notes' own series, as Fattura gives it), a purchase invoice on two cost accounts and
+''' one without, and an invoice of the next quarter.
 ''' The quarter by hand: VAT on sales 222,00 + 31,60 - 22,00 = 231,60, on purchases 77,80, due 153,80.
 ''' </summary>
 Public Class LiquidazioneIvaTests
@@ -34,7 +35,7 @@ Public Class LiquidazioneIvaTests
             "INSERT INTO Ordine (tipologia, numero, Protocollo, IdNumDoc, dataOrdine, idCliente, imponibile, imposta, totale, ImportoSpese, IdIvaSpese, FlgOrdineOnline, id_shop) VALUES (1, 2, '2/A', 1, '2026-02-10', 2, 160, 31.6, 191.6, 10, 1, 0, 1);" &
             "INSERT INTO ProdottoOrdine (idOrdine, nome, qta, prezzo, iva, Imponibile, Id_Product_Attribute, FlgOrdineOnline) VALUES (2, 'Lampada da tavolo', 3, 40, 22, 120, 0, 0);" &
             "INSERT INTO ProdottoOrdine (idOrdine, nome, qta, prezzo, iva, Imponibile, Id_Product_Attribute, FlgOrdineOnline) VALUES (2, 'Cuscino', 1, 30, 10, 30, 0, 0);" &
-            "INSERT INTO Ordine (tipologia, numero, Protocollo, IdNumDoc, dataOrdine, idCliente, idIndirizzoFatturazione, imponibile, imposta, totale, idOrdineRelativo, FlgOrdineOnline, id_shop) VALUES (2, 3, '3/A', 1, '2026-03-05', 1, 1, 100, 22, 122, 1, 0, 1);" &
+            "INSERT INTO Ordine (tipologia, numero, Protocollo, IdNumDoc, dataOrdine, idCliente, idIndirizzoFatturazione, imponibile, imposta, totale, idOrdineRelativo, FlgOrdineOnline, id_shop) VALUES (2, 3, '3/A', (SELECT IdNumDoc FROM Bas_NumerazioneDocumenti WHERE IdTipoDoc = 2), '2026-03-05', 1, 1, 100, 22, 122, 1, 0, 1);" &
             "INSERT INTO ProdottoOrdine (idOrdine, nome, qta, prezzo, iva, Imponibile, Id_Product_Attribute, FlgOrdineOnline) VALUES (3, 'Abbuono su divano', 1, 100, 22, 100, 0, 0);" &
             "INSERT INTO Ordine (tipologia, numero, Protocollo, IdNumDoc, dataOrdine, idCliente, imponibile, imposta, totale, FlgOrdineOnline, id_shop) VALUES (1, 4, '4/A', 1, '2026-04-02', 2, 100, 22, 122, 0, 1);" &
             "INSERT INTO ProdottoOrdine (idOrdine, nome, qta, prezzo, iva, Imponibile, Id_Product_Attribute, FlgOrdineOnline) VALUES (4, 'Lampada da terra', 1, 100, 22, 100, 0, 0);" &

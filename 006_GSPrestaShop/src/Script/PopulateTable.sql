@@ -1532,7 +1532,8 @@ BEGIN
 END
 GO
 -- FrmProsLiqIVA's two grids: the sales of the checked types (invoices 1, credit notes 2, receipts 10)
--- and numbering (0 all), then the purchase invoices; each row carries the period's total tax.
+-- and numbering (0 all, else each series of that name: credit notes keep a series of their own), then
+-- the purchase invoices; each row carries the period's total tax.
 CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_LiquidazioneIva] @Partizione int, @Anno int, @Segno varchar(2), @Importo decimal(14,2), @datdal date, @datal date,
     @Fatture int, @NoteCredito int, @RicevuteFiscali int, @IdNumDoc int
 AS
@@ -1546,7 +1547,8 @@ BEGIN
     FROM Ordine O INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
     WHERE O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal)
         AND ((O.tipologia = 1 AND @Fatture = 1) OR (O.tipologia = 2 AND @NoteCredito = 1) OR (O.tipologia = 10 AND @RicevuteFiscali = 1))
-        AND (@IdNumDoc = 0 OR O.IdNumDoc = @IdNumDoc) AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
+        AND (@IdNumDoc = 0 OR O.IdNumDoc IN (SELECT N2.IdNumDoc FROM Bas_NumerazioneDocumenti N1 INNER JOIN Bas_NumerazioneDocumenti N2 ON N2.NameNumDoc = N1.NameNumDoc WHERE N1.IdNumDoc = @IdNumDoc))
+        AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
     ORDER BY O.dataOrdine, O.numero
     SELECT FA.data, FA.numero AS Numero, TD.DesTipoDoc AS Tipo, COALESCE(NULLIF(F.ragioneSociale, ''), LTRIM(ISNULL(F.cognome, '') + ' ' + ISNULL(F.nome, ''))) AS Controparte,
         FA.totale, FA.imposte AS Imposta, SUM(FA.imposte) OVER () AS ImpostaTotale, FA.idFatturaAcquisto
