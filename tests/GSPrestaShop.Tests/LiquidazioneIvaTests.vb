@@ -23,9 +23,9 @@ Public Class LiquidazioneIvaTests
         Using cn As New SqlConnection(CurrentSession.DbConnection), cmd As New SqlCommand(
             "INSERT INTO Provincia (Nome, Sigla) VALUES ('Firenze', 'FI');" &
             "INSERT INTO Comune (Nome, CAP, IDProvincia, Attivo) SELECT 'Firenze', '50123', IDProvincia, 1 FROM Provincia WHERE Sigla = 'FI';" &
-            "INSERT INTO Cliente (ragioneSociale, piva, cf, FEFlgViaPec, attivo) VALUES ('Bianchi Arredamenti srl', '01234567890', '01234567890', 0, 1);" &
+            "INSERT INTO Cliente (ragioneSociale, FEFlgViaPec, attivo) VALUES ('Bianchi Arredamenti srl', 0, 1);" &
             "INSERT INTO Cliente (cognome, nome, cf, FEFlgViaPec, attivo) VALUES ('Verdi', 'Mario', 'VRDMRA80A01H501U', 0, 1);" &
-            "INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, predefinito, attivo) SELECT 'Via Roma 12', 1, IDComune, 1, 1 FROM Comune WHERE CAP = '50123';" &
+            "INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, predefinito, attivo, PIva, CodFis) SELECT 'Via Roma 12', 1, IDComune, 1, 1, '01234567890', '01234567890' FROM Comune WHERE CAP = '50123';" &
             "INSERT INTO Fornitore (ragioneSociale, piva, attivo) VALUES ('Pelletterie Toscane spa', '11122233344', 1);" &
             "INSERT INTO Bas_ContoSpese (DesContoSpese) VALUES ('Merci c/acquisti');" &
             "INSERT INTO Bas_ContoSpese (DesContoSpese) VALUES ('Spese di trasporto');" &

@@ -1631,7 +1631,8 @@ BEGIN
 END
 GO
 -- The Zucchetti export of the period's invoices and credit notes not exported yet (all with
--- @flgriesporta 1): their customers, the documents with the billing address, their taxable and tax per rate.
+-- @flgriesporta 1): their customers (VAT number and tax code, when the customer has none, from the billing
+-- address, where FrmClienti takes them), the documents with the billing address, their taxable and tax per rate.
 CREATE PROCEDURE [dbo].[Sel_ExportZucchetti] @Partizione int, @Anno int, @datdal date, @datal date, @flgriesporta int
 AS
 BEGIN
@@ -1642,7 +1643,9 @@ BEGIN
     INTO #Doc
     FROM Ordine O
     WHERE O.tipologia IN (1, 2) AND O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal) AND (@flgriesporta = 1 OR O.DatExportZucchetti IS NULL)
-    SELECT CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, CL.piva, CL.cf FROM Cliente CL WHERE CL.idCliente IN (SELECT idCliente FROM #Doc) ORDER BY CL.idCliente
+    SELECT CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, ISNULL(NULLIF(CL.piva, ''), MAX(NULLIF(IC.PIva, ''))) AS piva, ISNULL(NULLIF(CL.cf, ''), MAX(NULLIF(IC.CodFis, ''))) AS cf
+    FROM Cliente CL INNER JOIN #Doc D ON D.idCliente = CL.idCliente LEFT JOIN IndirizzoCliente IC ON IC.idIndirizzoCliente = D.idIndirizzoFatturazione
+    GROUP BY CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, CL.piva, CL.cf ORDER BY CL.idCliente
     SELECT D.idordine, D.tipologia, D.Protocollo, D.numero, D.dataOrdine, D.idCliente, D.imponibile, D.imposta, D.totale, IC.indirizzo, C.CAP AS cap, C.Nome AS comune, P.Sigla AS provincia
     FROM #Doc D LEFT JOIN IndirizzoCliente IC ON IC.idIndirizzoCliente = D.idIndirizzoFatturazione LEFT JOIN Comune C ON C.IDComune = IC.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
     ORDER BY D.dataOrdine, D.numero
