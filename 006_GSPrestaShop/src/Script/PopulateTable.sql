@@ -1532,7 +1532,8 @@ BEGIN
 END
 GO
 -- FrmProsLiqIVA's two grids: the sales of the checked types (invoices 1, credit notes 2, receipts 10)
--- and numbering (0 all), then the purchase invoices; each row carries the period's total tax.
+-- and numbering (0 all, else each series of that name: credit notes keep a series of their own), then
+-- the purchase invoices; each row carries the period's total tax.
 CREATE PROCEDURE [dbo].[Sel_Lista_Documenti_LiquidazioneIva] @Partizione int, @Anno int, @Segno varchar(2), @Importo decimal(14,2), @datdal date, @datal date,
     @Fatture int, @NoteCredito int, @RicevuteFiscali int, @IdNumDoc int
 AS
@@ -1546,7 +1547,8 @@ BEGIN
     FROM Ordine O INNER JOIN Bas_TipologiaDocumento TD ON TD.IdTipoDoc = O.tipologia LEFT JOIN Cliente CL ON CL.idCliente = O.idCliente
     WHERE O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal)
         AND ((O.tipologia = 1 AND @Fatture = 1) OR (O.tipologia = 2 AND @NoteCredito = 1) OR (O.tipologia = 10 AND @RicevuteFiscali = 1))
-        AND (@IdNumDoc = 0 OR O.IdNumDoc = @IdNumDoc) AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
+        AND (@IdNumDoc = 0 OR O.IdNumDoc IN (SELECT N2.IdNumDoc FROM Bas_NumerazioneDocumenti N1 INNER JOIN Bas_NumerazioneDocumenti N2 ON N2.NameNumDoc = N1.NameNumDoc WHERE N1.IdNumDoc = @IdNumDoc))
+        AND dbo.ImportoNelFiltro(O.totale, @Segno, @Importo) = 1
     ORDER BY O.dataOrdine, O.numero
     SELECT FA.data, FA.numero AS Numero, TD.DesTipoDoc AS Tipo, COALESCE(NULLIF(F.ragioneSociale, ''), LTRIM(ISNULL(F.cognome, '') + ' ' + ISNULL(F.nome, ''))) AS Controparte,
         FA.totale, FA.imposte AS Imposta, SUM(FA.imposte) OVER () AS ImpostaTotale, FA.idFatturaAcquisto
@@ -1629,7 +1631,8 @@ BEGIN
 END
 GO
 -- The Zucchetti export of the period's invoices and credit notes not exported yet (all with
--- @flgriesporta 1): their customers, the documents with the billing address, their taxable and tax per rate.
+-- @flgriesporta 1): their customers (VAT number and tax code, when the customer has none, from the billing
+-- address, where FrmClienti takes them), the documents with the billing address, their taxable and tax per rate.
 CREATE PROCEDURE [dbo].[Sel_ExportZucchetti] @Partizione int, @Anno int, @datdal date, @datal date, @flgriesporta int
 AS
 BEGIN
@@ -1640,7 +1643,9 @@ BEGIN
     INTO #Doc
     FROM Ordine O
     WHERE O.tipologia IN (1, 2) AND O.dataOrdine >= @datdal AND O.dataOrdine < DATEADD(day, 1, @datal) AND (@flgriesporta = 1 OR O.DatExportZucchetti IS NULL)
-    SELECT CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, CL.piva, CL.cf FROM Cliente CL WHERE CL.idCliente IN (SELECT idCliente FROM #Doc) ORDER BY CL.idCliente
+    SELECT CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, ISNULL(NULLIF(CL.piva, ''), MAX(NULLIF(IC.PIva, ''))) AS piva, ISNULL(NULLIF(CL.cf, ''), MAX(NULLIF(IC.CodFis, ''))) AS cf
+    FROM Cliente CL INNER JOIN #Doc D ON D.idCliente = CL.idCliente LEFT JOIN IndirizzoCliente IC ON IC.idIndirizzoCliente = D.idIndirizzoFatturazione
+    GROUP BY CL.idCliente, CL.ragioneSociale, CL.cognome, CL.nome, CL.piva, CL.cf ORDER BY CL.idCliente
     SELECT D.idordine, D.tipologia, D.Protocollo, D.numero, D.dataOrdine, D.idCliente, D.imponibile, D.imposta, D.totale, IC.indirizzo, C.CAP AS cap, C.Nome AS comune, P.Sigla AS provincia
     FROM #Doc D LEFT JOIN IndirizzoCliente IC ON IC.idIndirizzoCliente = D.idIndirizzoFatturazione LEFT JOIN Comune C ON C.IDComune = IC.idComune LEFT JOIN Provincia P ON P.IDProvincia = C.IDProvincia
     ORDER BY D.dataOrdine, D.numero
