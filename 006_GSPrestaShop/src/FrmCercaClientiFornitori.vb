@@ -31,7 +31,8 @@ Public Class FrmCercaClientiFornitori
     Private Function Destinatari() As List(Of ClsDestinatariAzione)
         Using db As New GSDataModel
             If rdbClienti.Checked Then
-                Return db.Cliente.ToList().Select(Function(c) New ClsDestinatariAzione With {.IdDest = c.idCliente, .IsCliente = True, .Cognome = c.cognome, .Nome = c.nome, .RagSoc = c.ragioneSociale, .Piva = c.piva, .CF = c.cf, .Telefono = c.tel, .Cellulare = c.cell, .Email = c.email}).ToList()
+                ' A customer's mobile is on his addresses (FrmClienti, the shop import): the default one first
+                Return db.Cliente.ToList().Select(Function(c) New ClsDestinatariAzione With {.IdDest = c.idCliente, .IsCliente = True, .Cognome = c.cognome, .Nome = c.nome, .RagSoc = c.ragioneSociale, .Piva = c.piva, .CF = c.cf, .Telefono = c.tel, .Cellulare = If(c.IndirizzoCliente.OrderByDescending(Function(i) i.predefinito.GetValueOrDefault).Select(Function(i) i.Cel).FirstOrDefault(Function(x) x <> ""), c.cell), .Email = c.email}).ToList()
             End If
             Return db.Fornitore.ToList().Select(Function(f) New ClsDestinatariAzione With {.IdDest = f.idFornitore, .IsCliente = False, .Cognome = f.cognome, .Nome = f.nome, .RagSoc = f.ragioneSociale, .Piva = f.piva, .CF = f.cf, .Telefono = f.tel, .Cellulare = f.cell, .Email = f.email}).ToList()
         End Using

@@ -28,7 +28,7 @@ Public Class AzioniDatabase
         Using db As New GSDataModel
             Dim clienti = {New Cliente With {.cognome = "Rossi", .nome = "Mario", .email = "rossi@clienti.example", .cell = "3331112222", .attivo = True},
                            New Cliente With {.cognome = "Bianchi", .nome = "Lucia", .email = "bianchi@clienti.example", .attivo = True},
-                           New Cliente With {.cognome = "Verdi", .nome = "Paolo", .cell = "3474445555", .attivo = True}}
+                           New Cliente With {.cognome = "Verdi", .nome = "Paolo", .attivo = True}}
             db.Cliente.AddRange(clienti)
             Dim fornitore = New Fornitore With {.ragioneSociale = "Forniture Nord", .email = "ordini@fornord.example", .attivo = True}
             db.Fornitore.Add(fornitore)
@@ -37,6 +37,8 @@ Public Class AzioniDatabase
             End With
             db.SaveChanges()
             IdClienti.AddRange(clienti.Select(Function(c) c.idCliente))
+            db.IndirizzoCliente.Add(New IndirizzoCliente With {.idCliente = IdClienti(2), .Cel = "3474445555", .predefinito = True, .attivo = True})
+            db.SaveChanges()
             IdFornitore = fornitore.idFornitore
         End Using
     End Sub
