@@ -22,8 +22,9 @@ Public Class StampeTests
         For Each s In {"denominazione|Bottega Rossi srl", "indirizzo|Via Verdi 3", "cap|20121", "citta|Milano", "pIva|09876543210", "tel|02 1234567", "email|info@bottegarossi.it"}
             Call New Setting(s.Split("|"c)(0), s.Split("|"c)(1)).save()
         Next
-        Dim idCliente = Inserisci("INSERT INTO Cliente (ragioneSociale, piva, cf, FEFlgViaPec, attivo) VALUES ('Bianchi Arredamenti srl', '01234567890', '01234567890', 0, 1)")
-        Dim idFatt = Inserisci("INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, attivo) VALUES ('Via Roma 12', @p0, @p1, 1)", idCliente, Comune("Firenze", "50123", "FI"))
+        Dim idCliente = Inserisci("INSERT INTO Cliente (ragioneSociale, FEFlgViaPec, attivo) VALUES ('Bianchi Arredamenti srl', 0, 1)")
+        ' FrmClienti keeps the VAT number and tax code on the address
+        Dim idFatt = Inserisci("INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, attivo, PIva, CodFis) VALUES ('Via Roma 12', @p0, @p1, 1, '01234567890', '01234567890')", idCliente, Comune("Firenze", "50123", "FI"))
         Dim idSped = Inserisci("INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, attivo, Tel) VALUES ('Via del Corso 5', @p0, @p1, 1, '055 123456')", idCliente, Comune("Prato", "59100", "PO"))
         Dim idSpese = Inserisci("INSERT INTO Bas_Spese (DesSpese, Importo, FlgAttivo, IdIva) VALUES ('Spedizione', 10, 1, 1)")
         idFattura = Documento(1, "1/2026/A", New Date(2026, 3, 10), idCliente, idFatt, idSped, 1395D, 298.8D, 1706D, "Consegna al piano terra", DBNull.Value)

@@ -1099,6 +1099,8 @@ BEGIN
     RETURN @rif
 END
 GO
+-- A customer's VAT number and tax code, when the customer has none, come from the billing address,
+-- where FrmClienti keeps them.
 CREATE PROCEDURE [dbo].[Sel_DocumentoStampa_byID] @IdTipologia int, @IdOrdine bigint
 AS
 BEGIN
@@ -1122,7 +1124,7 @@ BEGIN
     ELSE
         SELECT O.IdSTFattura, InS.indirizzo AS indSpedizione, O.note, O.Protocollo AS NumeroFattura, O.dataOrdine AS DataFattura,
             ISNULL(dbo.GetRifFatturaNC(O.idOrdineRelativo), O.note) AS FatturaRif, TD.DesTipoDdt AS TipoDDT,
-            CL.ragioneSociale AS RagSocFatt, CL.cognome AS cognomeFatt, CL.nome AS nomeFatt, InC.indirizzo AS IndirizzoFatt, IndCom.CAP AS Cap, IndCom.Nome AS DesComune, IndProv.Sigla, CL.cf AS CodFiscFatt, CL.piva AS PIvaFatt,
+            CL.ragioneSociale AS RagSocFatt, CL.cognome AS cognomeFatt, CL.nome AS nomeFatt, InC.indirizzo AS IndirizzoFatt, IndCom.CAP AS Cap, IndCom.Nome AS DesComune, IndProv.Sigla, ISNULL(NULLIF(CL.cf, ''), InC.CodFis) AS CodFiscFatt, ISNULL(NULLIF(CL.piva, ''), InC.PIva) AS PIvaFatt,
             ISNULL(InS.Company, CL.ragioneSociale) AS RagSocSped, ISNULL(InS.Cognome, CL.cognome) AS cognomeSped, ISNULL(InS.Nome, CL.nome) AS nomeSped, IndComS.CAP AS CapS, IndComS.Nome AS DesComuneS, IndProvS.Sigla AS provS, InS.Tel AS TelSped, InS.Cel AS CelSped,
             O.imponibile AS TotaleImponibile, O.imposta AS TotaleIva, O.totale AS TotaleOrdine,
             CAST(NULL AS varchar(100)) AS ContributiDes, CAST(NULL AS decimal(5,2)) AS ContributiVal, CAST(NULL AS decimal(12,2)) AS ContributiImporto,
@@ -1697,12 +1699,13 @@ END
 GO
 -- Sel_IndirizziClientiDocumenti: a customer's active addresses (or one address by id), each as a line for the
 -- pickers (Key, Value) and as the text printed on the document, with the literal char(10) between its lines.
+-- The VAT number and tax code: the customer's, else the address's (where FrmClienti keeps them).
 CREATE PROCEDURE [dbo].[Sel_IndirizziClientiDocumenti] @idCliente int, @idIndirizzo bigint AS
 BEGIN
 SELECT i.idIndirizzoCliente AS [Key],
 ISNULL(i.indirizzo, '') + ' ' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') AS [Value],
 ISNULL(i.Company, '') + 'char(10)' + ISNULL(i.Nome, '') + ' ' + ISNULL(i.Cognome, '') + 'char(10)' + ISNULL(i.indirizzo, '') + ' ' + ISNULL(i.indirizzo2, '') + 'char(10)' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') + ' ' + ISNULL(pr.Sigla, '') AS IndirizzoSpedizioni,
-ISNULL(cl.ragioneSociale, '') + 'char(10)' + ISNULL(cl.nome, '') + ' ' + ISNULL(cl.cognome, '') + 'char(10)' + ISNULL(i.indirizzo, '') + ' ' + ISNULL(i.indirizzo2, '') + 'char(10)' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') + ' ' + ISNULL(pr.Sigla, '') + 'char(10)P.IVA ' + ISNULL(cl.piva, '') + ' C.F. ' + ISNULL(cl.cf, '') AS IndirizzoFatturazioni,
+ISNULL(cl.ragioneSociale, '') + 'char(10)' + ISNULL(cl.nome, '') + ' ' + ISNULL(cl.cognome, '') + 'char(10)' + ISNULL(i.indirizzo, '') + ' ' + ISNULL(i.indirizzo2, '') + 'char(10)' + ISNULL(c.CAP, '') + ' ' + ISNULL(c.Nome, '') + ' ' + ISNULL(pr.Sigla, '') + 'char(10)P.IVA ' + ISNULL(NULLIF(cl.piva, ''), ISNULL(i.PIva, '')) + ' C.F. ' + ISNULL(NULLIF(cl.cf, ''), ISNULL(i.CodFis, '')) AS IndirizzoFatturazioni,
 i.idCliente AS IdParent, CAST(ISNULL(i.predefinito, 0) AS bit) AS predefinito
 FROM IndirizzoCliente i
 INNER JOIN Cliente cl ON cl.idCliente = i.idCliente
