@@ -310,7 +310,9 @@ Partial Public Class Fattura
         cboNumerazione.DisplayMember = "NameNumDoc"
         cboNumerazione.ValueMember = "IdNumDoc"
         Dim NumDoc As New RepoNumerazioneDocumenti
-        cboNumerazione.DataSource = NumDoc.ListaNumerazioneDocumentiAttivi(tipologia)
+        ' Credit notes numbered with the invoices (FLGNUMNOTECREDITO off) take the invoices' series,
+        ' so that RepoOrdini.getNewProgressivo counts both in one sequence.
+        cboNumerazione.DataSource = NumDoc.ListaNumerazioneDocumentiAttivi(If(tipologia = 2 AndAlso Not NumeraSeparatamenteNCF, 1, tipologia))
     End Sub
 
     Sub LoadSpese()

@@ -345,7 +345,9 @@ Public Class FrmGruppiFatturazione
     End Sub
     Private Sub fillIndirizzo(ByVal rowindex As Integer)
         Try
-            CboProdotto.Text = dgrListaProdotti.Rows(rowindex).Cells(6).Value
+            ' Chosen by the product id of column 1: the name shown in column 6 also carries the
+            ' product's reference, so it matches no item of the list.
+            Utility.SetDropDownValuePair(CboProdotto, dgrListaProdotti.Rows(rowindex).Cells(1).Value)
             ' The product is locked while a line is being edited. Changing it would bypass the
             ' duplicate check done against this row index.
             CboProdotto.Enabled = False

@@ -180,6 +180,9 @@ Public Class FatturaEmissioneTests
         Dim nuova = Ricevute(Indirizzo).Skip(prima).Single()
         Assert.Contains("From: negozio@example.it", nuova)
         Assert.Contains("In allegato il documento.", nuova)
+        ' The HTML text, with the document printed from its layout attached.
+        Assert.Contains("text/html", nuova)
+        Assert.Contains(".pdf", nuova)
     End Sub
 
     <Fact>
@@ -275,6 +278,11 @@ Public Class FatturaEmissioneTests
             ClicCella(gruppi, 3, 0, True)
             Assert.Equal("Scuola", C(Of TextBox)(frm, "txtNomeGruppo").Text)
             Assert.Equal("15,86", C(Of TextBox)(frm, "txtTotaleFattura").Text)
+            ' A stored line edited: it keeps its product and takes the new quantity.
+            ClicCella(righe, 5, 0)
+            C(Of TextBox)(frm, "txtQta").Text = "3"
+            Clic(frm, "cmdSaveIndirizzi")
+            Assert.Equal(3D, CDec(righe.Rows(0).Cells(7).Value))
             ClicCella(righe, 4, 0)
             Clic(frm, "btnAnnulla")
             ClicCella(gruppi, 3, 1, True)

@@ -230,6 +230,8 @@ Public Class FatturaTests
         Using db As New GSDataModel
             Dim nota = db.Ordine.Single(Function(o) o.idOrdineRelativo = id)
             Assert.Equal(2, CInt(nota.tipologia))
+            ' Numbered with the invoices: the invoices' series.
+            Assert.Equal(db.Ordine.Single(Function(o) o.idOrdine = id).IdNumDoc, nota.IdNumDoc)
             Assert.Equal(CDec(db.Ordine.Single(Function(o) o.idOrdine = id).totale), CDec(nota.totale))
             Assert.Equal(2, nota.ProdottoOrdine1.Count)
             ' A credit note takes the goods back into stock.
