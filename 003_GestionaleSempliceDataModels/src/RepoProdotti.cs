@@ -56,13 +56,18 @@ namespace GestionaleSempliceDataModels
         }
 
         /// <summary>
-        /// Key is idProdotto, Value the name; a blank item (Key 0) heads the list.
+        /// Key is idProdotto, Value the name (for a product of the shop's catalogue, which keeps its
+        /// names in WPS_product_lang only, its first name there); a blank item (Key 0) heads the list.
         /// </summary>
         public List<KeyValuePair> ListaProdottiFull
         {
             get
             {
-                return ConRigaVuota(_db.Prodotto.OrderBy(p => p.nome).Select(p => new KeyValuePair { Key = p.idProdotto, Value = p.nome }).ToList());
+                var lista = _db.Prodotto.Select(p => new KeyValuePair { Key = p.idProdotto, Value = p.nome }).ToList();
+                var nomi = _db.WPS_product_lang.Select(l => new { l.id_product, l.name }).ToList();
+                foreach (var p in lista.Where(p => string.IsNullOrEmpty(p.Value)))
+                    p.Value = nomi.Where(n => n.id_product == p.Key).Select(n => n.name).FirstOrDefault();
+                return ConRigaVuota(lista.OrderBy(p => p.Value).ToList());
             }
         }
 

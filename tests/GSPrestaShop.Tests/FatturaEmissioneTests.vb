@@ -246,6 +246,10 @@ Public Class FatturaEmissioneTests
     Public Sub Gruppi_CreaApreModificaEliminaSenzaToccareGliAltri()
         Using db As New GSDataModel
             db.Bas_GruppiFatturazione.RemoveRange(db.Bas_GruppiFatturazione)
+            ' A product of the shop's catalogue keeps its name in WPS_product_lang only.
+            Dim gomma = db.Prodotto.Add(New Prodotto With {.nome = "", .tipologia = 0, .prezzo = 1D, .idIva = db.Iva.First.idIva, .attivo = True})
+            db.SaveChanges()
+            db.WPS_product_lang.Add(New WPS_product_lang With {.id_product = gomma.idProdotto, .id_shop = 1, .id_lang = 1, .name = "Gomma"})
             db.SaveChanges()
         End Using
         Using t = Rispondi(Sub(f)
@@ -258,6 +262,7 @@ Public Class FatturaEmissioneTests
             Dim prodotto = C(Of ComboBox)(frm, "CboProdotto")
             Dim gruppi = C(Of DataGridView)(frm, "dgrListaGruppi")
             Dim righe = C(Of DataGridView)(frm, "dgrListaProdotti")
+            Assert.Contains(prodotto.Items.Cast(Of Object), Function(i) CStr(CallByName(i, "Value", CallType.Get)) = "Gomma")
             Clic(frm, "cmdSave")
             Assert.Equal("Inserire i seguenti dati:" & vbCrLf & " - Nome Gruppo" & vbCrLf & " - Prodotti", messaggi.Last)
             For Each gruppo In {"Scuola", "Ufficio"}
