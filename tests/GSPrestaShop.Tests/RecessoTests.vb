@@ -176,6 +176,12 @@ Public Class RecessoTests
             Assert.Equal("Neri Anna", CStr(riga.Cells(6).Value).Trim)
             Assert.Equal("In Valutazione", riga.Cells(12).Value)
             Assert.Equal("Pratica Creata", riga.Cells(13).Value)
+            ' A double click on the row opens the case it lists.
+            Dim rifFattura As String = Nothing
+            Using timer = ChiudiMessaggi(Sub(f) If TypeOf f Is FrmRecesso Then rifFattura = Controllo(Of TextBox)(f, "txt_FattRif").Text : f.Close())
+                Clic(Controllo(Of DataGridView)(elenco, "dgLista"), 6, riga.Index, "OnCellDoubleClick")
+            End Using
+            Assert.Equal("7/2026/A del 02/03/2026", rifFattura)
         End Using
     End Sub
 
