@@ -846,7 +846,7 @@ namespace PlugingImportPrestaShop
                 {
                     item.WPS_id_category = item.id_category;
                     item.id_category = 0;
-                    WPS_category tmp = _db.WPS_category.Where(p => p.WPS_id_category == item.WPS_id_category).FirstOrDefault();
+                    WPS_category tmp = _db.WPS_category.SqlQuery("SELECT * FROM WPS_category WHERE WPS_id_category=@p0 ", item.WPS_id_category).FirstOrDefault();
                     item.id_shop_default = listshop.Where(p => p.WPS_id_shop == item.id_shop_default).Select(p => p.id_shop).FirstOrDefault();
                     item.id_parent = _db.WPS_category.Where(p => p.WPS_id_category == item.id_parent).Select(p => p.id_category).FirstOrDefault();
                     if (tmp == null)
