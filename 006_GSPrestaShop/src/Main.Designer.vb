@@ -46,6 +46,9 @@ Partial Class Main
         Me.FornitoriToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EvasioneToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RecessiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SincroMagaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DocumentiPassiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PagamentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -106,7 +109,7 @@ Partial Class Main
         '
         'GestioneToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem})
+        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GestioneUtentiToolStripMenuItem, Me.MovimentiToolStripMenuItem, Me.MagazzinoToolStripMenuItem, Me.RepMagazzinoToolStripMenuItem, Me.StampaRegistriSpeseToolStripMenuItem, Me.OpzioniToolStripMenuItem, Me.ProdottiToolStripMenuItem, Me.DocumentiAttiviToolStripMenuItem, Me.OrdiniClientiToolStripMenuItem, Me.DocumentiTrasportoToolStripMenuItem, Me.LiquidazioneIvaToolStripMenuItem, Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem, Me.SincroMagaToolStripMenuItem, Me.EvasioneToolStripMenuItem, Me.ClientiToolStripMenuItem, Me.FornitoriToolStripMenuItem, Me.DocumentiPassiviToolStripMenuItem, Me.PagamentiToolStripMenuItem, Me.RecessiToolStripMenuItem})
         Me.GestioneToolStripMenuItem.Name = "GestioneToolStripMenuItem"
         Me.GestioneToolStripMenuItem.Text = "Gestione"
         '
@@ -134,7 +137,6 @@ Partial Class Main
         '
         Me.StampaRegistriSpeseToolStripMenuItem.Name = "StampaRegistriSpeseToolStripMenuItem"
         Me.StampaRegistriSpeseToolStripMenuItem.Text = "Stampa riepilogo spese"
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.LiquidazioneIvaToolStripMenuItem)
         '
         'LiquidazioneIvaToolStripMenuItem
         '
@@ -145,9 +147,6 @@ Partial Class Main
         '
         Me.OpzioniToolStripMenuItem.Name = "OpzioniToolStripMenuItem"
         Me.OpzioniToolStripMenuItem.Text = "Opzioni"
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AzioniToolStripMenuItem, Me.ElencoAzioniToolStripMenuItem})
-        Me.SincroMagaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.SincroMagaToolStripMenuItem)
         '
         'SincroMagaToolStripMenuItem
         '
@@ -163,7 +162,6 @@ Partial Class Main
         '
         Me.ElencoAzioniToolStripMenuItem.Name = "ElencoAzioniToolStripMenuItem"
         Me.ElencoAzioniToolStripMenuItem.Text = "Elenco azioni"
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.EvasioneToolStripMenuItem)
         '
         'EvasioneToolStripMenuItem
         '
@@ -177,23 +175,21 @@ Partial Class Main
         '
         'ClientiToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.ClientiToolStripMenuItem)
         Me.ClientiToolStripMenuItem.Name = "ClientiToolStripMenuItem"
         Me.ClientiToolStripMenuItem.Text = "Clienti"
         '
         'FornitoriToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.FornitoriToolStripMenuItem)
         Me.FornitoriToolStripMenuItem.Name = "FornitoriToolStripMenuItem"
         Me.FornitoriToolStripMenuItem.Text = "Fornitori"
         '
-        'DocumentiPassiviToolStripMenuItem, PagamentiToolStripMenuItem
+        'DocumentiPassiviToolStripMenuItem
         '
-        Me.DocumentiPassiviToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.PagamentiToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.GestioneToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DocumentiPassiviToolStripMenuItem, Me.PagamentiToolStripMenuItem})
         Me.DocumentiPassiviToolStripMenuItem.Name = "DocumentiPassiviToolStripMenuItem"
         Me.DocumentiPassiviToolStripMenuItem.Text = "Documenti passivi"
+        '
+        'PagamentiToolStripMenuItem
+        '
         Me.PagamentiToolStripMenuItem.Name = "PagamentiToolStripMenuItem"
         Me.PagamentiToolStripMenuItem.Text = "Pagamenti"
         '
@@ -214,7 +210,6 @@ Partial Class Main
         '
         'RecessiToolStripMenuItem
         '
-        Me.GestioneToolStripMenuItem.DropDownItems.Add(Me.RecessiToolStripMenuItem)
         Me.RecessiToolStripMenuItem.Name = "RecessiToolStripMenuItem"
         Me.RecessiToolStripMenuItem.Text = "Pratiche di recesso"
         '
