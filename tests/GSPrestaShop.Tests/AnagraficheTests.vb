@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
-Imports System.Data.SqlClient
 Imports GestionaleSempliceDataModels
+Imports GSPrestaShop.Tests.MagazzinoTests
 
 ''' <summary>
 ''' The customer and supplier screens (FrmClienti, FrmFornitori) driven through their own
@@ -34,13 +34,6 @@ Public Class AnagraficheTests
 
     Private Shared Function Campo(o As Object, nomeCampo As String) As Object
         Return o.GetType().GetField(nomeCampo, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o)
-    End Function
-
-    Private Shared Function Sql(testo As String) As Object
-        Using cn As New SqlConnection(CurrentSession.DbConnection)
-            cn.Open()
-            Return New SqlCommand(testo, cn).ExecuteScalar()
-        End Using
     End Function
 
     Private Shared Function C(Of T As Control)(frm As Form, nomeControllo As String) As T
@@ -136,7 +129,7 @@ Public Class AnagraficheTests
     <Fact>
     Public Sub Clienti_ListaCercaOrdinaPagina()
         For i = 1 To 55
-            Sql("INSERT INTO Cliente (tipologia, nome, cognome, FEFlgViaPec, attivo, CodCliente) VALUES (0, 'Nome', 'Cognome" & i.ToString("00") & "', 0, 1, 'C" & i.ToString("00") & "')")
+            Sql("INSERT INTO Cliente (tipologia, nome, cognome, FEFlgViaPec, attivo, CodCliente) VALUES (0, 'Nome', @p0, 0, 1, @p1)", "Cognome" & i.ToString("00"), "C" & i.ToString("00"))
         Next
         Using frm = Apri(New FrmClienti)
             Dim lista = C(Of DataGridView)(frm, "dgLista")
@@ -260,7 +253,7 @@ Public Class AnagraficheTests
     <Fact>
     Public Sub Fornitori_ListaCercaOrdinaPagina()
         For i = 1 To 55
-            Sql("INSERT INTO Fornitore (ragioneSociale, piva, attivo) VALUES ('Fornitore" & i.ToString("00") & "', '" & (10000000000L + i) & "', 1)")
+            Sql("INSERT INTO Fornitore (ragioneSociale, piva, attivo) VALUES (@p0, @p1, 1)", "Fornitore" & i.ToString("00"), CStr(10000000000L + i))
         Next
         Using frm = Apri(New FrmFornitori)
             Dim lista = C(Of DataGridView)(frm, "dgLista")

@@ -112,17 +112,6 @@ Public Class EvasioneTests
         Return Controllo(Of DataGridView)(frm, "dgLista").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(indice).Value)).ToList()
     End Function
 
-    ''' <summary>The messages the mail server stored for this address (run/maildir/new of the worktree).</summary>
-    Private Shared Function Ricevute(indirizzo As String) As List(Of String)
-        Dim cartella As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(cartella.FullName, "mailserver.sh"))
-            cartella = cartella.Parent
-        Loop
-        Dim nuove = Path.Combine(cartella.FullName, "run", "maildir", "new")
-        If Not Directory.Exists(nuove) Then Return New List(Of String)
-        Return Directory.GetFiles(nuove).Select(Function(f) File.ReadAllText(f)).Where(Function(m) m.Contains("To: " & indirizzo)).ToList()
-    End Function
-
     Private Shared Function DataEva(id As Integer) As Date?
         Using db As New GSDataModel
             Return db.ProdottoOrdine.Find(id).DataEva
@@ -241,12 +230,12 @@ Public Class EvasioneTests
             Controllo(Of ComboBox)(frm, "cboEva").SelectedIndex = 2
             Assert.Equal({"Articolo Delta 2"}, Colonna(frm, 4))
         End Using
-        Dim perAlfa = Ricevute("alfa" & codice & "@fornitori.example").Single()
+        Dim perAlfa = ImpostazioniTests.Ricevute("alfa" & codice & "@fornitori.example").Single()
         Assert.Contains("Subject: Ordine prodotti", perAlfa)
         Assert.Contains("<td>Articolo Alfa 1</td><td>1</td>", perAlfa)
         Assert.Contains("<td>Articolo Alfa 2</td><td>2</td>", perAlfa)
         Assert.DoesNotContain("Articolo Beta", perAlfa)
-        Assert.Contains("<td>Articolo Beta 1</td><td>4</td>", Ricevute("beta" & codice & "@fornitori.example").Single())
+        Assert.Contains("<td>Articolo Beta 1</td><td>4</td>", ImpostazioniTests.Ricevute("beta" & codice & "@fornitori.example").Single())
         Assert.Equal(Today, DataEva(rossi(0)).Value)
         Assert.Equal(Today, DataEva(bianchi(0)).Value)
         Assert.Null(DataEva(bianchi(1)))
@@ -277,8 +266,8 @@ Public Class EvasioneTests
             Assert.Equal({"Articolo Beta 1"}, elencate)
             Assert.Equal("E-mail inviate ai fornitori: 1", Messaggi(1))
         End Using
-        Assert.Contains("<td>Articolo Beta 1</td><td>2</td>", Ricevute("beta" & codice & "@fornitori.example").Single())
-        Assert.Empty(Ricevute("alfa" & codice & "@fornitori.example"))
+        Assert.Contains("<td>Articolo Beta 1</td><td>2</td>", ImpostazioniTests.Ricevute("beta" & codice & "@fornitori.example").Single())
+        Assert.Empty(ImpostazioniTests.Ricevute("alfa" & codice & "@fornitori.example"))
         Assert.Null(DataEva(righe(0)))
         Assert.Equal(Today, DataEva(righe(1)).Value)
     End Sub

@@ -68,7 +68,7 @@ Public Class ImpostazioniTests
     End Sub
 
     ''' <summary>The messages the mail server stored for this address (run/maildir/new of the worktree).</summary>
-    Private Shared Function Ricevute(indirizzo As String) As List(Of String)
+    Friend Shared Function Ricevute(indirizzo As String) As List(Of String)
         Dim cartella As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until File.Exists(Path.Combine(cartella.FullName, "mailserver.sh"))
             cartella = cartella.Parent

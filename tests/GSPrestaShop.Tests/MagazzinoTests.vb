@@ -25,7 +25,7 @@ Public Class MagazzinoTests
         Sql("DELETE FROM Log_MovimentiMagazzino; DELETE FROM MovimentoMagazzino; DELETE FROM WPS_stock_available; DELETE FROM WPS_product_attribute; DELETE FROM Prodotto")
     End Sub
 
-    Private Shared Function Sql(testo As String, ParamArray valori() As Object) As Object
+    Friend Shared Function Sql(testo As String, ParamArray valori() As Object) As Object
         Using cn As New SqlConnection(CurrentSession.DbConnection), cmd As New SqlCommand(testo, cn)
             For i As Integer = 0 To valori.Length - 1
                 cmd.Parameters.AddWithValue("@p" & i, valori(i))
