@@ -484,7 +484,8 @@ Public Class RecessoTests
 
     <Fact>
     Public Sub RigheManualiSpeseNumerazione_EliminaUnaRigaOUnInteroDocumento()
-        Using timer = ChiudiMessaggi(Sub(f) If TypeOf f Is FrmTabelle OrElse TypeOf f Is FrmClienti OrElse TypeOf f Is FrmSpese Then f.Close())
+        Dim titoli As New List(Of String)
+        Using timer = ChiudiMessaggi(Sub(f) If TypeOf f Is FrmTabelle OrElse TypeOf f Is FrmClienti OrElse TypeOf f Is FrmSpese Then titoli.Add(f.Text) : f.Close())
             Dim frm As New FrmRecesso With {.tipologia = 8}
             frm.Show()
             ' A name that is no customer offers to add one.
@@ -526,7 +527,9 @@ Public Class RecessoTests
             ' Another year has its own numbers.
             Controllo(Of DateTimePicker)(frm, "dtpData").Value = New Date(2030, 5, 1)
             Assert.Equal("1", Controllo(Of TextBox)(frm, "txtNumeroFattura").Text)
+            ' The carriers' table opens from the case; the list is read again after it.
             Invoca(frm, "picAddVettore_Click", Nothing, EventArgs.Empty)
+            Assert.Equal("Vettori", titoli.Last)
             frm.Dispose()
         End Using
     End Sub
