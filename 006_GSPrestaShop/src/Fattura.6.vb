@@ -359,6 +359,7 @@ Partial Public Class Fattura
             Next
             CboDocCliente.Enabled = CboDocCliente.Items.Count <> 1
         Catch ex As Exception
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 #End Region

@@ -345,8 +345,7 @@ Public Class FrmGruppiFatturazione
     End Sub
     Private Sub fillIndirizzo(ByVal rowindex As Integer)
         Try
-            ' Chosen by the product id of column 1: the name shown in column 6 also carries the
-            ' product's reference, so it matches no item of the list.
+            ' Chosen by the product id of column 1.
             Utility.SetDropDownValuePair(CboProdotto, dgrListaProdotti.Rows(rowindex).Cells(1).Value)
             ' The product is locked while a line is being edited. Changing it would bypass the
             ' duplicate check done against this row index.
