@@ -14,7 +14,7 @@ porta, file_messaggi = int(sys.argv[1]), sys.argv[2]
 class Gateway(BaseHTTPRequestHandler):
     def do_POST(self):
         campi = parse_qs(self.rfile.read(int(self.headers.get("Content-Length", 0))).decode())
-        codice = self.headers.get("Authorization", "").removeprefix("Bearer ").strip()
+        codice = self.headers.get("Authorization", "").strip().removeprefix("Bearer").strip()
         if not codice or not campi.get("destinatario") or not campi.get("testo"):
             self.send_response(401 if not codice else 400)
             self.end_headers()
