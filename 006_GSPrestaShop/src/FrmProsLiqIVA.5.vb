@@ -320,8 +320,8 @@ Partial Public Class FrmProsLiqIVA
             pnlDate.Visible = True
             ' Choosing a date range clears and locks partition and year. Both dates start at
             ' today, which is a one-day range.
-            cboPartizione.SelectedValue = 0L
-            cboAnno.SelectedValue = 0L
+            cboPartizione.SelectedValue = 0
+            cboAnno.SelectedValue = 0
             cboPartizione.Enabled = False
             cboAnno.Enabled = False
             dtpDataDal.Value = New Date(Now.Year, Now.Month, Now.Day)
