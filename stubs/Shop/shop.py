@@ -76,15 +76,16 @@ FILTRI = {1: "id_category", 2: "WPS_id_product", 9: "WPS_id_product", 10: "WPS_i
 
 
 def ordine_web(d, o):
-    """One order as the plug-in reads it: customer, carrier, invoice (AI) and delivery (AD) address."""
+    """One order as the plug-in reads it: customer, carrier, invoice (AI) and delivery (AD) address,
+    the payment surcharge (cod_extra) where the order has one."""
     cliente = next(c for c in d["clienti"] if c["id_customer"] == o["id_customer"])
     corriere = next((c["name"] for c in d["corrieri"] if c["id_carrier"] == o["id_carrier"]), "")
-    w = {"cod_extra": "0", "id_order": str(o["id_order"]), "OrderStatus": str(o["current_state"]), "OrderModule": o["module"],
+    w = {"cod_extra": o.get("cod_extra", "0"), "id_order": str(o["id_order"]), "OrderStatus": str(o["current_state"]), "OrderModule": o["module"],
          "OrderIdCart": str(o["id_order"]), "id_lang": str(o["id_lang"]), "date_add": o["date_add"], "total_paid": o["total_paid"],
          "payment": o["payment"], "Clastname": cliente["lastname"], "Cfirstname": cliente["firstname"], "Cemail": cliente["email"],
          "Cnote": cliente["note"], "Cbirthday": cliente["birthday"], "CARname": corriere, "carrier_tax_rate": o["carrier_tax_rate"],
          "total_shipping": o["total_shipping"], "id_address_invoice": str(o["id_address_invoice"]),
-         "id_address_delivery": str(o["id_address_delivery"]), "id_shop": str(o["id_shop"]), "FlgSaldato": 1, "RiferimentoWeb": o["reference"]}
+         "id_address_delivery": str(o["id_address_delivery"]), "id_shop": str(o["id_shop"]), "RiferimentoWeb": o["reference"]}
     for prefisso, id_indirizzo in (("AI", o["id_address_invoice"]), ("AD", o["id_address_delivery"])):
         a = next(x for x in d["indirizzi"] if x["id_address"] == id_indirizzo)
         nazione = next(n for n in d["nazioni"] if n["id_country"] == a["id_country"])
@@ -131,8 +132,8 @@ def getlista(d, c):
     if n == 22:
         return ordini[c["id"]]["regole"], False
     if n == 31:
-        o = ordini[c["id"]]
-        return {"key": o.get("supplemento", "0"), "value": "Supplemento pagamento"}, False
+        # An order paid by a custom payment: its fee, key the gross amount, value the row's name.
+        return ordini[c["id"]]["supplemento"], False
     if n == 28:
         comb = next(x for x in d["combinazioni"] if str(x["id_product_attribute"]) == c["id"])
         return [{"key": a["name"], "value": g["name"]} for a in d["attributi"] if a["id_attribute"] in comb["attributi"]

@@ -1433,9 +1433,7 @@ INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Milano', 'MI')
 INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Napoli', 'NA')
 INSERT INTO [dbo].[Provincia] ([Nome], [Sigla]) VALUES ('Torino', 'TO')
 INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Roma', '00184', 'H501', 1, 1, 1)
-INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Fiumicino', '00054', 'M297', 1, 1, 1)
 INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Milano', '20121', 'F205', 2, 1, 1)
-INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Sesto San Giovanni', '20099', 'I690', 2, 1, 1)
 INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Napoli', '80133', 'F839', 3, 1, 1)
 INSERT INTO [dbo].[Comune] ([Nome], [CAP], [CodCatastale], [IDProvincia], [idNazione], [Attivo]) VALUES ('Torino', '10121', 'L219', 4, 1, 1)
 GO
@@ -1453,8 +1451,8 @@ BEGIN
     IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'CodCliente ASC'
     SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT C.idCliente, C.CodCliente, C.cognome AS Cognome, C.nome AS Nome, C.ragioneSociale AS RagioneSociale, C.piva, C.cf, C.tel, C.cell, L.DesListino AS listino, L.DesListino AS deslistino FROM Cliente C LEFT JOIN Bas_Listini L ON L.IdListino = C.idListino) T'
     IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
-    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
-    EXEC sp_executesql @sql
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int', @intPage, @intPageSize
 END
 GO
 CREATE PROCEDURE [dbo].[Sel_ListaFornitoriPaging]
@@ -1469,8 +1467,8 @@ BEGIN
     IF ISNULL(@OrderBY, '') = '' SET @OrderBY = 'idFornitore ASC'
     SET @sql = N'SELECT *, COUNT(*) OVER () AS intTotalHits FROM (SELECT F.idFornitore, F.cognome AS Cognome, F.nome AS Nome, F.ragioneSociale AS RagioneSociale, F.piva, F.cf, F.tel, F.cell FROM Fornitore F) T'
     IF ISNULL(@varchar, '') <> '' SET @sql = @sql + N' WHERE ' + @varchar
-    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
-    EXEC sp_executesql @sql
+    SET @sql = @sql + N' ORDER BY ' + @OrderBY + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int', @intPage, @intPageSize
 END
 GO
 CREATE PROCEDURE [dbo].[Sel_IndirizziCliente]
@@ -1775,9 +1773,6 @@ GO
 -- (FrmElePagamenti) and the expense accounts a purchase line can be booked to.
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Merci c/acquisti')
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Spese di trasporto')
-INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Utenze')
-INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Consulenze')
-INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Cancelleria')
 GO
 -- The header of one purchase document; a return gives the invoice it comes from as RifFattura.
 CREATE PROCEDURE [dbo].[Sel_FatturaAcquistoByID] @idFattura bigint AS
@@ -1831,8 +1826,9 @@ WHERE P.softdeleted = 0 AND P.id_shop = @idShop) T
 WHERE T.Destinatario LIKE ''%'' + @varchar + ''%'' AND ((@ChkEntrata = 1 AND T.Entrata IS NOT NULL) OR (@ChkUscita = 1 AND T.Uscita IS NOT NULL))
 AND (@Saldato = -1 OR T.saldato = @Saldato) AND (@DataDal IS NULL OR T.data >= CAST(@DataDal AS date)) AND (@DataAl IS NULL OR T.data <= CAST(@DataAl AS date))
 ORDER BY ' + @OrderBY + N', idPagamento'
-    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET ' + CAST((@intPage - 1) * @intPageSize AS nvarchar(20)) + N' ROWS FETCH NEXT ' + CAST(@intPageSize AS nvarchar(20)) + N' ROWS ONLY'
-    EXEC sp_executesql @sql, N'@varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint', @varchar, @ChkEntrata, @ChkUscita, @Saldato, @DataDal, @DataAl, @idShop
+    IF @intPageSize > 0 SET @sql = @sql + N' OFFSET (@intPage - 1) * @intPageSize ROWS FETCH NEXT @intPageSize ROWS ONLY'
+    EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @varchar nvarchar(200), @ChkEntrata int, @ChkUscita int, @Saldato int, @DataDal datetime, @DataAl datetime, @idShop tinyint',
+        @intPage, @intPageSize, @varchar, @ChkEntrata, @ChkUscita, @Saldato, @DataDal, @DataAl, @idShop
 END
 GO
 -- Withdrawals (recesso, issue 16): the list of the cases, a case's attachments and messages and its
