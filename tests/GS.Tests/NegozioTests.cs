@@ -7,7 +7,6 @@ using System.Net;
 using System.Net.Sockets;
 using System.Threading;
 using GestionaleSempliceDataModels;
-using GSBLL.TabelleDiBase;
 using GSPInterface.ImportPrestaShop;
 using Newtonsoft.Json.Linq;
 using PlugingImportPrestaShop;
@@ -75,13 +74,11 @@ namespace GS.Tests
     }
 
     /// <summary>
-    /// The shop plug-in (008) as the program drives it: order import, catalogue sync (full and only
-    /// the new records), and an order's state sent back to the shop.
+    /// The shop plug-in (008) as the program drives it: order import and catalogue sync (full and only
+    /// the new records); an order's state sent back to the shop is tested from Fattura (GSPrestaShop.Tests).
     /// </summary>
     public class NegozioTests
     {
-        private static JToken Ordine(JObject negozio, int id) => negozio["ordini"].First(o => (int)o["id_order"] == id);
-
         [Fact]
         public void Import_brings_the_orders_with_customers_addresses_and_lines_and_marks_them_imported()
         {
@@ -205,35 +202,6 @@ namespace GS.Tests
                     // The stock read by the first run stays.
                     Assert.Equal(6, db.WPS_stock_available.Count());
                 }
-            }
-        }
-
-        [Fact]
-        public void UpdateStatoOrdine_sends_an_online_orders_state_and_lines_to_the_shop()
-        {
-            using (var negozio = new Negozio())
-            {
-                IImportPrestaShop plugin = new PluginImport();
-                plugin.Import("", new DateTime(2024, 1, 1));
-                int idOrdine;
-                using (var db = new GSDataModel())
-                {
-                    var ordine = db.Ordine.Single(o => o.WPS_IdOrdine == 101);
-                    idOrdine = (int)ordine.idOrdine;
-                    ordine.IdStOrdineImport = 4;
-                    var riga = db.ProdottoOrdine.First(r => r.idOrdine == ordine.idOrdine && r.nome == "T-shirt cotone");
-                    riga.qta = 3;
-                    riga.Imponibile = 60;
-                    db.SaveChanges();
-                }
-
-                plugin.UpdateStatoOrdine(new BLLWebOrderUpdate().GetOrderUpdateWeb(idOrdine));
-
-                JToken o = Ordine(negozio.Contenuto(), 101);
-                Assert.Equal(4, (int)o["current_state"]);
-                Assert.Equal(4, (int)o["storia"].Last["id_order_state"]);
-                Assert.Equal(3, (int)o["dettagli"].Single()["product_quantity"]);
-                Assert.Equal(2, (int)Ordine(negozio.Contenuto(), 103)["current_state"]);
             }
         }
     }

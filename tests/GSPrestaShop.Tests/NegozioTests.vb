@@ -139,6 +139,7 @@ Public Class NegozioTests
     Public Sub Fattura_LoStatoDiUnOrdineOnlineSalvatoArrivaAlNegozio()
         LoadAssembly.LoadAssemblyImportPrestaShop().Import("", New Date(2024, 1, 1))
         Dim id As Integer = CInt(Sql("SELECT idOrdine FROM Ordine WHERE WPS_IdOrdine = 101"))
+        Sql("UPDATE ProdottoOrdine SET qta = 3, Imponibile = 60 WHERE idOrdine = @p0 AND nome = 'T-shirt cotone'", id)
         Dim frm As New Fattura With {.tipologia = 7, .idOrdine = id}
         frm.Show()
         Controllo(Of ComboBox)(frm, "CboStatoOrdine").SelectedValue = 4S
@@ -147,7 +148,9 @@ Public Class NegozioTests
         Assert.True(frm.IsDisposed)
         Assert.Empty(messaggi)
         Assert.Equal(4, CInt(OrdineNelNegozio(101)("current_state")))
-        Assert.Equal(2, CInt(OrdineNelNegozio(101)("dettagli").Single()("product_quantity")))
+        Assert.Equal(4, CInt(OrdineNelNegozio(101)("storia").Last()("id_order_state")))
+        Assert.Equal(3, CInt(OrdineNelNegozio(101)("dettagli").Single()("product_quantity")))
+        Assert.Equal(2, CInt(OrdineNelNegozio(103)("current_state")))
     End Sub
 
     <Fact>
