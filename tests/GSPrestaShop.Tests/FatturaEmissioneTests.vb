@@ -128,17 +128,6 @@ Public Class FatturaEmissioneTests
         End Using
     End Function
 
-    ''' <summary>The messages the mail server stored for this address (run/maildir/new of the worktree).</summary>
-    Private Shared Function Ricevute(destinatario As String) As List(Of String)
-        Dim cartella As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(cartella.FullName, "mailserver.sh"))
-            cartella = cartella.Parent
-        Loop
-        Dim nuove = Path.Combine(cartella.FullName, "run", "maildir", "new")
-        If Not Directory.Exists(nuove) Then Return New List(Of String)
-        Return Directory.GetFiles(nuove).Select(Function(f) File.ReadAllText(f)).Where(Function(m) m.Contains("To: " & destinatario)).ToList()
-    End Function
-
     <Fact>
     Public Sub Stampa_SalvaIlDocumentoEApreFrmStampaSuDiEsso()
         Dim stampa As FrmStampa = Nothing
@@ -162,7 +151,7 @@ Public Class FatturaEmissioneTests
 
     <Fact>
     Public Sub Salva_OffreLEmailCheArrivaAlServerDiPosta()
-        Dim prima = Ricevute(Indirizzo).Count
+        Dim prima = ImpostazioniTests.Ricevute(Indirizzo).Count
         Using Rispondi(Sub(f)
                            If Not TypeOf f Is FrmMailLayout Then Return
                            ' The harmless mistake first: no address.
@@ -177,7 +166,7 @@ Public Class FatturaEmissioneTests
             End Using
         End Using
         Assert.Equal({"Inserire i seguenti dati:" & vbCrLf & " - Indirizzo e-mail", "Email inviata con successo!"}, messaggi)
-        Dim nuova = Ricevute(Indirizzo).Skip(prima).Single()
+        Dim nuova = ImpostazioniTests.Ricevute(Indirizzo).Skip(prima).Single()
         Assert.Contains("From: negozio@example.it", nuova)
         Assert.Contains("In allegato il documento.", nuova)
         ' The HTML text, with the document printed from its layout attached.
