@@ -27,7 +27,7 @@ Public Class StampeTests
         Dim idFatt = Inserisci("INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, attivo, PIva, CodFis) VALUES ('Via Roma 12', @p0, @p1, 1, '01234567890', '01234567890')", idCliente, Comune("Firenze", "50123", "FI"))
         Dim idSped = Inserisci("INSERT INTO IndirizzoCliente (indirizzo, idCliente, idComune, attivo, Tel) VALUES ('Via del Corso 5', @p0, @p1, 1, '055 123456')", idCliente, Comune("Prato", "59100", "PO"))
         Dim idSpese = Inserisci("INSERT INTO Bas_Spese (DesSpese, Importo, FlgAttivo, IdIva) VALUES ('Spedizione', 10, 1, 1)")
-        idFattura = Documento(1, "1/2026/A", New Date(2026, 3, 10), idCliente, idFatt, idSped, 1395D, 298.8D, 1706D, "Consegna al piano terra", DBNull.Value)
+        idFattura = Documento(1, "1/2026/A", New Date(2026, 3, 10), idCliente, idFatt, idSped, 1405D, 301D, 1706D, "Consegna al piano terra", DBNull.Value)
         Esegui("UPDATE Ordine SET IdSTFattura = 1, IdSpese = @p0, ImportoSpese = 10, IdIvaSpese = 1 WHERE idOrdine = @p1", idSpese, idFattura)
         Riga(idFattura, "BOR-01", "Borsa in pelle", 2, 50, 0, 22, 100)
         Riga(idFattura, "DIV-03", "Divano tre posti", 1, 1250, 0, 22, 1250)
@@ -175,8 +175,8 @@ Public Class StampeTests
         Dim t = Stampa(idFattura, 1, "Fattura 1 del 10-03-2026.pdf")
         For Each atteso In {"Bottega Rossi srl", "Bianchi Arredamenti srl", "Via Roma 12", "50123 - Firenze (FI)", "Via del Corso 5", "59100 - Prato (PO)", "Tel: 055 123456",
                             "Fattura Fiscale", "1/2026/A", "10-03-2026", "1 di 1", "01234567890", "Consegna al piano terra",
-                            "Divano tre posti", "€ 1.250,00", "10,00 %", "€ 45,00", "€ 1.350,00", "€ 297,00", "€ 1,80", "Aliquota ordinaria",
-                            "€ 1.395,00", "€ 298,80", "€ 12,20", "€ 1.706,00", "Totale Fattura", "Bonifico bancario"}
+                            "Divano tre posti", "€ 1.250,00", "10,00 %", "€ 45,00", "€ 1.360,00", "€ 299,20", "€ 1,80", "Aliquota ordinaria",
+                            "€ 1.405,00", "€ 301,00", "€ 12,20", "€ 1.706,00", "Totale Fattura", "Bonifico bancario"}
             Assert.Contains(atteso, t)
         Next
         Assert.Matches("Borsa in pelle\s+2,00\s+€ 50,00\s+22,00\s+€ 100,00", t)

@@ -1165,8 +1165,9 @@ BEGIN
         SELECT PO.nome, PO.riferimento, PO.qta, PO.prezzo, PO.sconto, PO.ImportoSconto AS importosconto, PO.iva AS Iva, PO.Imponibile, PO.SiglaMisura AS misura
         FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine ORDER BY PO.IdProdOrdine
         SELECT PO.iva AS PIva, 0 AS FLGFCI, SUM(PO.Imponibile) AS SubImponibile, ROUND(SUM(PO.Imponibile) * PO.iva / 100, 2) AS SubImposta, I.descrizione AS Tipologia
-        FROM ProdottoOrdine PO LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PO.iva
-        WHERE PO.idOrdine = @IdOrdine GROUP BY PO.iva, I.descrizione ORDER BY PO.iva DESC
+        FROM (SELECT iva, Imponibile FROM ProdottoOrdine WHERE idOrdine = @IdOrdine UNION ALL SELECT IV.tasso, O.ImportoSpese FROM Ordine O INNER JOIN Iva IV ON IV.idIva = O.IdIvaSpese WHERE O.idOrdine = @IdOrdine AND O.ImportoSpese <> 0) PO
+            LEFT JOIN (SELECT tasso, MIN(descrizione) AS descrizione FROM Iva GROUP BY tasso) I ON I.tasso = PO.iva
+        GROUP BY PO.iva, I.descrizione ORDER BY PO.iva DESC
         SELECT PO.nome AS Nome, PO.Lordo AS lordo FROM ProdottoOrdine PO WHERE PO.idOrdine = @IdOrdine AND PO.IdTipologiaRow = 2
     END
 END
