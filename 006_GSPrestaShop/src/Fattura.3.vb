@@ -111,8 +111,6 @@ Partial Public Class Fattura
             Try
                 tipologia = 7 'ordine cliente
 
-                GeneraNumeroFattura()
-
                 loading = True
                 LoadNumerazione()
                 btnEmettiOrdine.Visible = False
@@ -125,6 +123,7 @@ Partial Public Class Fattura
                 LoadStatoOrdine()
                 pnlDataConsegna.Visible = True
                 loading = False
+                GeneraNumeroFattura()
             Catch ex As Exception
                 Utility.mostraErrore(ex)
             End Try

@@ -252,11 +252,16 @@ Public Class FatturaTests
             Assert.True(frm.IsDisposed)
             Using db As New GSDataModel
                 id = db.Ordine.Where(Function(o) o.tipologia = 3).Max(Function(o) o.idOrdine)
+                ' An order of the orders' series already stored: the new order takes the next number of that series.
+                Dim serie As Short = db.Bas_NumerazioneDocumenti.Single(Function(n) n.IdTipoDoc = 7 AndAlso n.NameNumDoc = "/A").IdNumDoc
+                db.Ordine.Add(New Ordine With {.tipologia = 7, .numero = 40, .IdNumDoc = serie, .Protocollo = "40/A", .dataOrdine = Date.Today, .idCliente = idCliente, .id_shop = 1})
+                db.SaveChanges()
             End Using
 
             frm = Apri(3, CInt(id), 0)
             Controllo(Of Button)(frm, "btnEmettiOrdine").PerformClick()
             Assert.True(Controllo(Of Panel)(frm, "Pnl_StatoOrdine").Visible)
+            Assert.Equal("41", Controllo(Of TextBox)(frm, "txtNumeroFattura").Text)
             ' An order ships: its destination is the customer's address.
             Controllo(Of ComboBox)(frm, "cboIndirizzoDestinazione").SelectedIndex = 1
             Controllo(Of Button)(frm, "cmdSave").PerformClick()
