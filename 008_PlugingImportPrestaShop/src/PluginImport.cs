@@ -1110,7 +1110,7 @@ namespace PlugingImportPrestaShop
                                 // gives 5.00 per unit, so 2 units give a net of (50 − 5) × 2 =
                                 // 90.00.
                                 sconto = (tot * scpercentuale) / 100;
-                                p.sconto = sconto;
+                                p.sconto = scpercentuale;
                             }
                             else
                             {

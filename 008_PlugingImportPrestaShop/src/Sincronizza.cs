@@ -1645,7 +1645,11 @@ namespace PlugingImportPrestaShop
                     {
                         item.id_product_attribute = listsprodAttribute.Where(p => p.WPS_id_product_attribute == item.id_product_attribute).Select(p => p.id_product_attribute).FirstOrDefault();
                         item.id_shop = listsshop.Where(p => p.WPS_id_shop == item.id_shop).Select(p => p.id_shop).FirstOrDefault();
-                        lstInsert.Add(item);
+                        WPS_stock_available tmp = (from c in _db.WPS_stock_available where c.WPS_id_stock_available == item.WPS_id_stock_available select c).FirstOrDefault();
+                        if (tmp == null)
+                            lstInsert.Add(item);
+                        else
+                            tmp.quantity = item.quantity;
                         cindex++;
                         if (UpdateStatus != null)
                         {

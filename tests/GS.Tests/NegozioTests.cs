@@ -183,6 +183,8 @@ namespace GS.Tests
             using (var negozio = new Negozio())
             {
                 var plugin = new PluginImport();
+                // A full run stores no offsets: the first only-new run after it reads every list again.
+                plugin.Sincronizza(false);
                 plugin.Sincronizza(true);
                 negozio.Cambia(d =>
                 {
@@ -199,7 +201,7 @@ namespace GS.Tests
                     Assert.Equal(5, db.Prodotto.Count(p => p.WPS_id_product != null));
                     Assert.Equal("SCI-01", db.Prodotto.Single(p => p.WPS_id_product == 5).riferimento);
                     Assert.Equal("5", db.Impostazioni.Single(i => i.chiave == "limit_" + PlugingImportPrestaShop.Enum.IndiceLista.Product).valore);
-                    // The stock read by the first run stays.
+                    // One row per shop stock record, read again by the first only-new run and kept by the last.
                     Assert.Equal(6, db.WPS_stock_available.Count());
                 }
             }

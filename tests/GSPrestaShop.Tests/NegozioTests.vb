@@ -154,6 +154,21 @@ Public Class NegozioTests
     End Sub
 
     <Fact>
+    Public Sub Fattura_UnaRigaImportataConScontoPercentualeRiapertaTieneIlSuoImponibile()
+        LoadAssembly.LoadAssemblyImportPrestaShop().Import("", New Date(2024, 1, 1))
+        Dim id As Integer = CInt(Sql("SELECT idOrdine FROM Ordine WHERE WPS_IdOrdine = 103"))
+        Using frm As New Fattura With {.tipologia = 7, .idOrdine = id}
+            frm.Show()
+            ' 3 x 8,00 at 10% off: opened in its row (column 5) and saved again, the net stays 21,60.
+            Dim griglia = Controllo(Of DataGridView)(frm, "dgrProdotti")
+            frm.GetType().GetMethod("dgrIndirizzi_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {griglia, New DataGridViewCellEventArgs(5, 0)})
+            Controllo(Of Button)(frm, "cmdSaveProdotti").PerformClick()
+            Assert.Equal(21.6D, Utility.tryparseDecimal(griglia.Rows(0).Cells(11).Value, 0))
+        End Using
+        Assert.Empty(messaggi)
+    End Sub
+
+    <Fact>
     Public Sub SincronizzaOra_SpedisceIMovimentiInSospesoEAggiornaLaGiacenzaDelNegozio()
         LoadAssembly.LoadAssemblyImportPrestaShop().Sincronizza(False)
         Movimento(1, 0, 2, 0)
