@@ -40,7 +40,6 @@ namespace License
                     }
                 }
                 myReader.Close();
-                ExecuteNonQuery(MasterConnection, CommandType.Text, "USE [master];IF NOT EXISTS (SELECT * FROM sys.server_principals WHERE name = N'keltawebagency') BEGIN CREATE LOGIN keltawebagency  WITH PASSWORD    = N'<SQL_LOGIN_PASSWORD>',  CHECK_POLICY     = OFF,  CHECK_EXPIRATION = OFF; EXEC sp_addsrvrolemember  @loginame = N'keltawebagency',  @rolename = N'sysadmin'; END;EXEC xp_instance_regwrite N'HKEY_LOCAL_MACHINE', N'Software\\Microsoft\\MSSQLServer\\MSSQLServer', N'LoginMode', REG_DWORD, 2;");
                 
             }
             catch (Exception ex)
