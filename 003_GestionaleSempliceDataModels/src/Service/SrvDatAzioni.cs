@@ -29,8 +29,8 @@ namespace GestionaleSempliceDataModels.Service
                 SqlParameter[] param = new SqlParameter[] {
                                                 new SqlParameter("@intPage", Pagina),
                                                 new SqlParameter("@intPageSize", PageSze),
-                                                new SqlParameter("@OrderBY", orderby),
-                                                new SqlParameter("@varchar", filtro),
+                                                new SqlParameter("@OrderBY", (object)orderby ?? DBNull.Value),
+                                                new SqlParameter("@varchar", (object)filtro ?? DBNull.Value),
                                                 new SqlParameter("@Evase", Evase),
                                                 new SqlParameter("@idTipoAzione", DBNull.Value),
                                                 new SqlParameter("@DataDal", DBNull.Value),
