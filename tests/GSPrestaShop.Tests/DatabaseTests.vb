@@ -79,6 +79,8 @@ Public Class DatabaseTests
             Assert.Contains(db.Iva.ToList(), Function(i) i.predefinito)
             Assert.DoesNotContain(db.Impostazioni.ToList(), Function(i) i.chiave = "TestAvvio")
         End Using
+        ' Making the databases adds no login to the server (the stand-in lists only those made through it).
+        Assert.Equal(0, CInt(MagazzinoTests.Sql("SELECT COUNT(*) FROM sys.server_principals")))
         Call New Setting("TestAvvio", "primo").save()
         Call New Setting("TestAvvio", "secondo").save()
 
