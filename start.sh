@@ -4,7 +4,7 @@
 set -euo pipefail
 root="$(cd "$(dirname "$0")" && pwd)"
 export FONTCONFIG_FILE="$root/stubs/fonts/fonts.conf"
-out="$root/006_GSPrestaShop/src/bin/Debug/net48"
+out="$root/GSPrestaShop/bin/Debug/net48"
 [ -f "$out/GSPrestaShop.exe" ] || dotnet build "$root/GestionaleSemplice.slnx" -v q -nologo
 bash "$root/stubs/SqlServer/start.sh"
 bash "$root/mailserver.sh"

@@ -6,7 +6,7 @@ namespace SupportUtility
     /// Reads a value of any kind as the type of its default: a null, DBNull or a value that does
     /// not convert (in the current culture) gives the default. An enum is read through its number,
     /// and a value that is not IConvertible (e.g. a MigraDoc Unit, "40mm") as text by its ToString.
-    /// Also extension methods: 004 calls x.TryParse(0).
+    /// Also extension methods: GSBLL calls x.TryParse(0).
     /// </summary>
     public static class Utilities
     {

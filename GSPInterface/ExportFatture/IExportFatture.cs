@@ -3,7 +3,7 @@ using System.Data;
 namespace GSPInterface.ExportFatture
 {
     /// <summary>
-    /// The invoice export plug-in as 006 loads it (LoadAssembly.vb) and calls it
+    /// The invoice export plug-in as GSPrestaShop loads it (LoadAssembly.vb) and calls it
     /// (FrmProsLiqIVA.5.vb): writes the export of the invoices in ds and returns the file path.
     /// </summary>
     public interface IExportFatture

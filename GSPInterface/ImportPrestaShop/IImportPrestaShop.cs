@@ -4,7 +4,7 @@ using GSModel.WPS;
 namespace GSPInterface.ImportPrestaShop
 {
     /// <summary>
-    /// The PrestaShop import plug-in as the program loads it (006 LoadAssembly.vb) and as 008
+    /// The PrestaShop import plug-in as the program loads it (GSPrestaShop LoadAssembly.vb) and as PlugingImportPrestaShop
     /// PluginImport implements it.
     /// </summary>
     public interface IImportPrestaShop

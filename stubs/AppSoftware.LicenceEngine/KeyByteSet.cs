@@ -1,6 +1,6 @@
 // Stand-in for AppSoftware.LicenceEngine.Common.KeyByteSet of the AppSoftware PKV licence
 // engine (a third-party library not served here). Holds one key byte and its three
-// generator parameters, as 007 License.cs builds it.
+// generator parameters, as License.cs builds it.
 namespace AppSoftware.LicenceEngine.Common
 {
     public class KeyByteSet

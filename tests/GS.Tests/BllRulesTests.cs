@@ -10,7 +10,7 @@ using Xunit;
 namespace GS.Tests
 {
     /// <summary>
-    /// The entity-to-DTO rules of 004's AutoMapper configuration, which every BLL Get and FindAll
+    /// The entity-to-DTO rules of GSBLL's AutoMapper configuration, which every BLL Get and FindAll
     /// goes through.
     /// </summary>
     public class BllRulesTests

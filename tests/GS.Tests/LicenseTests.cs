@@ -3,7 +3,7 @@ using Xunit;
 namespace GS.Tests
 {
     /// <summary>
-    /// The licence checks of 007 License: no key and no stored licence gets through.
+    /// The licence checks of License: no key and no stored licence gets through.
     /// </summary>
     public class LicenseTests
     {

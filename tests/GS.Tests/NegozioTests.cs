@@ -74,7 +74,7 @@ namespace GS.Tests
     }
 
     /// <summary>
-    /// The shop plug-in (008) as the program drives it: order import and catalogue sync (full and only
+    /// The shop plug-in (PlugingImportPrestaShop) as the program drives it: order import and catalogue sync (full and only
     /// the new records); an order's state sent back to the shop is tested from Fattura (GSPrestaShop.Tests).
     /// </summary>
     public class NegozioTests

@@ -13,7 +13,7 @@ using IndiceLista = PlugingImportPrestaShop.Enum.IndiceLista;
 namespace GS.Tests
 {
     /// <summary>
-    /// 008 talks to the shop module's getlista.php; a local listener plays the module.
+    /// The plug-in talks to the shop module's getlista.php; a local listener plays the module.
     /// </summary>
     public class PluginImportTests
     {

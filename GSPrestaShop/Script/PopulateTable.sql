@@ -1,6 +1,6 @@
 -- Tables, keys and seed rows of the program's databases (GSPCoreUtenti and the company database).
 -- Run by License.Script.ScriptTable on each new database: one transaction, batches split on GO lines.
--- Columns as the EF6 contexts GSDataModel and DBCoreUtenti map them (003_GestionaleSempliceDataModels).
+-- Columns as the EF6 contexts GSDataModel and DBCoreUtenti map them (GestionaleSempliceDataModels).
 -- Lines are joined with spaces before they run: comments only on lines of their own, from the first column.
 
 CREATE TABLE [dbo].[Ass_DDT_Fatture] (
