@@ -1032,7 +1032,7 @@ INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvi
 INSERT INTO [dbo].[Bas_AccountEmail] ([IdAccount], [DesAccount], [FlgAbilitaInvio], [FlgAbilitaSSL], [FlgRiceviCopia]) VALUES (8, 'PEC fatturazione elettronica', 0, 0, 0)
 SET IDENTITY_INSERT [dbo].[Bas_AccountEmail] OFF
 GO
--- Products (issue 10): the combination's description, the product list and search, one product.
+-- Products: the combination's description, the product list and search, one product.
 -- dbo.DesCombinazione: the names of a combination's attributes in a language, "Rosso - XL".
 CREATE FUNCTION [dbo].[DesCombinazione] (@id_product_attribute int, @IdLang int)
 RETURNS varchar(500)
@@ -1502,7 +1502,7 @@ BEGIN
     SELECT * FROM Cliente WHERE idCliente = @IdCliente
 END
 GO
--- VAT settlement and registers (issue 18): the settlement periods (partitions), the documents of a
+-- VAT settlement and registers: the settlement periods (partitions), the documents of a
 -- period for FrmProsLiqIVA, the sales and purchase VAT registers, the expense register and the
 -- Zucchetti export. A partition gives its first and last day as dd/MM, for any year; the last day
 -- is taken as the end of its month. Credit notes count with negative amounts.
@@ -1736,7 +1736,7 @@ BEGIN
     ORDER BY lm.IdMovimento
 END
 GO
--- Supplier fulfilment (issue 20): FrmEleEvasione, FrmProdottiEvasione, FrmEvasioneMail.
+-- Supplier fulfilment: FrmEleEvasione, FrmProdottiEvasione, FrmEvasioneMail.
 -- The fulfilment dates of a customer order line: sent to the supplier (DataEva, set by FrmEvasioneMail),
 -- confirmed by the supplier (DataCon) and available (DataDis), beside its own DataSca and DataRit.
 ALTER TABLE [dbo].[ProdottoOrdine] ADD [DataEva] date NULL, [DataCon] date NULL, [DataDis] date NULL
@@ -1770,7 +1770,7 @@ SET @sql = N'SELECT PO.IdProdOrdine AS idProdOrdine, O.Protocollo, O.dataOrdine,
 EXEC sp_executesql @sql, N'@intPage int, @intPageSize int, @ckEva int, @ckCon int, @ckDis int, @ckRit int, @DataDal datetime, @DataAl datetime, @NumOrd varchar(30), @dataSca date, @CodRifForn varchar(100), @Cliente varchar(100)',
     @intPage, @intPageSize, @ckEva, @ckCon, @ckDis, @ckRit, @DataDal, @DataAl, @NumOrd, @dataSca, @CodRifForn, @Cliente
 GO
--- Purchase invoices and payments (issue 12): FatturaAcquisto's header and lines, the payments list
+-- Purchase invoices and payments: FatturaAcquisto's header and lines, the payments list
 -- (FrmElePagamenti) and the expense accounts a purchase line can be booked to.
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Merci c/acquisti')
 INSERT INTO [dbo].[Bas_ContoSpese] ([DesContoSpese]) VALUES ('Spese di trasporto')
@@ -1832,7 +1832,7 @@ ORDER BY ' + @OrderBY + N', idPagamento'
         @intPage, @intPageSize, @varchar, @ChkEntrata, @ChkUscita, @Saldato, @DataDal, @DataAl, @idShop
 END
 GO
--- Withdrawals (recesso, issue 16): the list of the cases, a case's attachments and messages and its
+-- Withdrawals (recesso): the list of the cases, a case's attachments and messages and its
 -- delete; the customer's documents a new document may take lines from (FrmRecesso, Fattura) and
 -- the lines a case takes from one of them.
 -- One page of the cases (tipologia 8). @varchar: text searched in the customer's names (the screen
