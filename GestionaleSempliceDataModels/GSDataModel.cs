@@ -27,7 +27,7 @@ namespace GestionaleSempliceDataModels
         public enum Docs : short
         {
             FATTURA = 1,
-            FATTURAACCOMPAGNATORIA = 2
+            NOTADICREDITO = 2
         }
     
         public virtual DbSet<Bas_EmailTemplate> Bas_EmailTemplate { get; set; }

@@ -36,12 +36,12 @@ namespace GestionaleSempliceDataModels
             // two type codes below replace the single tipologia.
             if (!NumeraSeparatamenteNCF)
             {
-                if (tipologia == (short)GSDataModel.Docs.FATTURAACCOMPAGNATORIA ||
+                if (tipologia == (short)GSDataModel.Docs.NOTADICREDITO ||
                     tipologia == (short)GSDataModel.Docs.FATTURA)
                     allowedStatus = new short[]
                 {
-                    short.Parse("2"),
-                    short.Parse("1"),
+                    (short)GSDataModel.Docs.NOTADICREDITO,
+                    (short)GSDataModel.Docs.FATTURA,
                 };
             }
 
@@ -64,7 +64,7 @@ namespace GestionaleSempliceDataModels
         /// other order the same number. If the 10th has 5 and the 20th has 8, the 15th may take 6
         /// or 7.
         /// </summary>
-        public static bool ValidaProgressivo(GSDataModel an, long Progressivo,int IdOrdine, short tipologia, DateTime Data ,short IdNumDoc,bool NumeraSeparatamenteNCF)
+        public static bool ValidaProgressivo(GSDataModel db, long Progressivo,int IdOrdine, short tipologia, DateTime Data ,short IdNumDoc,bool NumeraSeparatamenteNCF)
         {
             long? ProgressivoLetto = null;
 
@@ -76,16 +76,16 @@ namespace GestionaleSempliceDataModels
             short[] allowedStatus = new short[] { tipologia };
             if (!NumeraSeparatamenteNCF)
             {
-                if (tipologia == (short)GSDataModel.Docs.FATTURAACCOMPAGNATORIA ||
+                if (tipologia == (short)GSDataModel.Docs.NOTADICREDITO ||
                     tipologia == (short)GSDataModel.Docs.FATTURA)
                     allowedStatus = new short[]
                 {
-                    short.Parse("2"),
-                    short.Parse("1"),
+                    (short)GSDataModel.Docs.NOTADICREDITO,
+                    (short)GSDataModel.Docs.FATTURA,
                 };
             }
 
-            ProgressivoLetto = an.Ordine.Where(p => 
+            ProgressivoLetto = db.Ordine.Where(p => 
                                         (
                                             (System.Data.Entity.DbFunctions.TruncateTime( p.dataOrdine.Value) < System.Data.Entity.DbFunctions.TruncateTime( Data)   &&
                                                 allowedStatus.Contains(p.tipologia) &&
