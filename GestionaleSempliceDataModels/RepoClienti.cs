@@ -61,12 +61,10 @@ namespace GestionaleSempliceDataModels
             int idCliente = 0;
 
             // Only the first row is kept. Returns null when the procedure returns no rows.
-            IndirizziDocumenti indirizzo = _db.Database.SqlQuery<IndirizziDocumenti>(
+            return _db.Database.SqlQuery<IndirizziDocumenti>(
                 "EXEC dbo.Sel_IndirizziClientiDocumenti @idCliente,@idIndirizzo"
                 , new SqlParameter("idCliente", idCliente),
                 new SqlParameter("idIndirizzo", idIndirizzo)).FirstOrDefault();
-
-            return indirizzo;
         }
 
         public IndirizzoCliente getIndirizzoDattagli(long idIndirizzo)

@@ -12,7 +12,7 @@ namespace GestionaleSempliceDataModels.Service
     public class SrvBasEmailTemplate : BaseServiceGS<Bas_EmailTemplate>
     {
         /// <summary>
-        /// Adds two empty language rows, for action types 2 and 3, for each Bas_Lang row before
+        /// Adds two empty language rows, for the Email and Sms action types, for each Bas_Lang row before
         /// saving. With three languages the template gains six rows. With no languages it gains
         /// none.
         /// </summary>
@@ -25,7 +25,7 @@ namespace GestionaleSempliceDataModels.Service
             {
                 t.Bas_EmailTemplateLang.Add(new Bas_EmailTemplateLang()
                 {
-                    Id_TipoAzione = 2,
+                    Id_TipoAzione = (byte)GSModel.Enum.TipoAzione.Email,
                     Id_Lang = item.Id_lang,
                     Oggetto = "",
                     Testo = ""
@@ -33,7 +33,7 @@ namespace GestionaleSempliceDataModels.Service
 
                 t.Bas_EmailTemplateLang.Add(new Bas_EmailTemplateLang()
                 {
-                    Id_TipoAzione = 3,
+                    Id_TipoAzione = (byte)GSModel.Enum.TipoAzione.Sms,
                     Id_Lang = item.Id_lang,
                     Oggetto = "",
                     Testo = ""
