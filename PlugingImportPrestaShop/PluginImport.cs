@@ -454,28 +454,28 @@ namespace PlugingImportPrestaShop
                                 {
                                     Estraibestkit_custompayment(id);
                                 }
-                                string cpadh = Utilities.TryParse(o.CARname, "");
-                                if (!cpadh.Equals(""))
+                                string nomecorriere = Utilities.TryParse(o.CARname, "");
+                                if (!nomecorriere.Equals(""))
                                 {
                                     var p = new ProdottoOrdine();
                                     decimal tassoivacorr = Utilities.TryParseDecimal(o.carrier_tax_rate, 0);
-                                    decimal opdhc = Utilities.TryParseDecimal(o.total_shipping, 0);
+                                    decimal importolordo = Utilities.TryParseDecimal(o.total_shipping, 0);
                                     string tipoivacorr = "Iva Ordinaria";
                                     // Shipping is treated as VAT-exempt when either the rate or
                                     // the amount is zero, so a free shipping row never creates a
                                     // VAT row at a non-zero rate.
-                                    if (tassoivacorr == 0 || opdhc == 0)
+                                    if (tassoivacorr == 0 || importolordo == 0)
                                     {
                                         tipoivacorr = "Esente IVA";
                                         tassoivacorr = 0;
                                     }
-                                    p.idProdotto = EstraiIDProdottoPerNome("", cpadh, EstraiIDIva(tassoivacorr, tipoivacorr), idTipologiaProdottoCorriere);
-                                    p.nome = cpadh;
+                                    p.idProdotto = EstraiIDProdottoPerNome("", nomecorriere, EstraiIDIva(tassoivacorr, tipoivacorr), idTipologiaProdottoCorriere);
+                                    p.nome = nomecorriere;
                                     p.qta = Quantita;
                                     // The shop gives shipping gross, so the net is taken out.
                                     // 12.20 at 22% gives 12.20 / 1.22 = 10.00 net. Lordo below
                                     // then gives back 10.00 × 122 / 100 = 12.20.
-                                    tot = (opdhc / (1 + tassoivacorr / 100));
+                                    tot = (importolordo / (1 + tassoivacorr / 100));
                                     tot = (tot / (decimal)p.qta);
                                     p.prezzo = tot;
                                     p.IdTipologiaRow = 1;
@@ -492,15 +492,15 @@ namespace PlugingImportPrestaShop
                                     // The payment surcharge is added only when a shipping row
                                     // exists. It is taxed at the carrier's rate and always stored
                                     // under the "Iva Ordinaria" name.
-                                    opdhc = Utilities.TryParseDecimal(o.cod_extra, 0);
-                                    if (opdhc > 0)
+                                    importolordo = Utilities.TryParseDecimal(o.cod_extra, 0);
+                                    if (importolordo > 0)
                                     {
                                         p = new ProdottoOrdine();
                                         tassoivacorr = Utilities.TryParseDecimal(o.carrier_tax_rate, 0);
                                         p.idProdotto = EstraiIDProdottoPerNome("", "Supplemento pagamento", EstraiIDIva(tassoivacorr, "Iva Ordinaria"), idTipologiaProdottoSupplemento);
                                         p.nome = "Supplemento pagamento";
                                         p.qta = Quantita;
-                                        tot = (opdhc / (1 + tassoivacorr / 100));
+                                        tot = (importolordo / (1 + tassoivacorr / 100));
                                         tot = (tot / (decimal)p.qta);
                                         p.prezzo = tot;
                                         p.IdTipologiaRow = 1;
@@ -1102,7 +1102,7 @@ namespace PlugingImportPrestaShop
                         {
                             decimal scpercentuale = Utilities.TryParseDecimal(o.reduction_percent.Replace(".", ","), 0);
                             decimal scimporto = Utilities.TryParseDecimal(o.reduction_amount_tax_excl.Replace(".", ","), 0);
-                            decimal optedho = Utilities.TryParseDecimal(o.unit_price_tax_excl.Replace(".", ","), 0);
+                            decimal prezzounitarionetto = Utilities.TryParseDecimal(o.unit_price_tax_excl.Replace(".", ","), 0);
                             decimal sconto = 0;
                             if (scpercentuale > 0)
                             {
@@ -1118,7 +1118,7 @@ namespace PlugingImportPrestaShop
                                 {
                                     // An amount discount is the difference between the line price
                                     // and the shop's unit net price.
-                                    sconto = tot - optedho;
+                                    sconto = tot - prezzounitarionetto;
                                 }
                                 p.ImportoSconto = sconto;
                             }
@@ -1131,9 +1131,9 @@ namespace PlugingImportPrestaShop
                                 p.Imponibile = p.qta * p.prezzo;
                             } 
                         }
-                        decimal tivacaccavola = (100 + tassoiva);
+                        decimal percentualelordo = (100 + tassoiva);
                         // Lordo adds VAT to the net. 90.00 at 22% gives 90 × 122 / 100 = 109.80.
-                        p.Lordo = (p.Imponibile * tivacaccavola) / nPezzi;
+                        p.Lordo = (p.Imponibile * percentualelordo) / nPezzi;
                         p.CodRifFornitore = Utilities.TryParse(o.RifFornitoreDetail, "");
                         if (data_di_scadenza)
                         {
@@ -1147,15 +1147,15 @@ namespace PlugingImportPrestaShop
                                 // For other items the due date comes from the availability text.
                                 // "Pronta consegna" gives 48 hours, while empty text or
                                 // "verificare disponibilità" gives 30 days.
-                                string pfcd = Utilities.TryParse(o.available_now, "").ToUpper();
-                                if (pfcd.ToUpper().Equals("IN PRONTA CONSEGNA") || pfcd.ToUpper().Equals("PRONTA CONSEGNA"))
+                                string disponibilita = Utilities.TryParse(o.available_now, "").ToUpper();
+                                if (disponibilita.ToUpper().Equals("IN PRONTA CONSEGNA") || disponibilita.ToUpper().Equals("PRONTA CONSEGNA"))
                                 {
                                     p.DataSca = _ordine.DataImport.Value.AddHours(48);
                                     p.DataRit = _ordine.DataImport;
                                 }
-                                else if (pfcd.ToUpper().Equals("") || 
-                                    pfcd.ToUpper().Equals("VERIFICARE DISPONIBILITA'") || 
-                                    pfcd.ToUpper().Equals("VERIFICARE DISPONIBILITÀ"))
+                                else if (disponibilita.ToUpper().Equals("") || 
+                                    disponibilita.ToUpper().Equals("VERIFICARE DISPONIBILITA'") || 
+                                    disponibilita.ToUpper().Equals("VERIFICARE DISPONIBILITÀ"))
                                 {
                                     p.DataSca = _ordine.DataImport.Value.AddDays(30);
                                 }
@@ -1165,22 +1165,22 @@ namespace PlugingImportPrestaShop
                                     // "5/7" and the first number is used, giving 5 days. A single
                                     // number such as "3" gives 3 days. Text without these markers
                                     // throws and is handled by the catch.
-                                    int pos = pfcd.IndexOf("DISPONIBILE IN");
-                                    pfcd = pfcd.Substring(pos);
-                                    pfcd = pfcd.Replace("DISPONIBILE IN", "");
-                                    if (!pfcd.Equals(""))
+                                    int pos = disponibilita.IndexOf("DISPONIBILE IN");
+                                    disponibilita = disponibilita.Substring(pos);
+                                    disponibilita = disponibilita.Replace("DISPONIBILE IN", "");
+                                    if (!disponibilita.Equals(""))
                                     {
-                                        pos = pfcd.IndexOf("GIORNI");
-                                        pfcd = pfcd.Substring(0, pos);
-                                        pfcd = pfcd.Replace("-", "/");
-                                        pfcd = pfcd.Trim();
-                                        string[] rgxstr = pfcd.Split(char.Parse("/"));
+                                        pos = disponibilita.IndexOf("GIORNI");
+                                        disponibilita = disponibilita.Substring(0, pos);
+                                        disponibilita = disponibilita.Replace("-", "/");
+                                        disponibilita = disponibilita.Trim();
+                                        string[] rgxstr = disponibilita.Split(char.Parse("/"));
                                         if (rgxstr.Length > 1)
                                         
                                             p.DataSca = _ordine.DataImport.Value.AddDays(int.Parse(rgxstr[0]));
                                         
                                         else
-                                            p.DataSca = _ordine.DataImport.Value.AddDays(int.Parse(pfcd));
+                                            p.DataSca = _ordine.DataImport.Value.AddDays(int.Parse(disponibilita));
                                        
                                     }
                                 }
@@ -1340,9 +1340,9 @@ namespace PlugingImportPrestaShop
         private long EstraiIDProdottoPerNome(Prodotto Prod)
         {
             long idret = 0;
-            int? _IdOrdLav;
+            int? idProduttore;
             // Manufacturer 0 is stored as null on new products.
-            _IdOrdLav = Prod.idProduttore == 0 ? (int?)null : Prod.idProduttore;
+            idProduttore = Prod.idProduttore == 0 ? (int?)null : Prod.idProduttore;
             try
             {
                 using (GSDataModel gsc = new GSDataModel())
@@ -1360,7 +1360,7 @@ namespace PlugingImportPrestaShop
                         resprod.idIva = Prod.idIva;
                         resprod.attivo = true;
                         resprod.prezzo = Prod.prezzo;                       
-                        resprod.idProduttore = _IdOrdLav;
+                        resprod.idProduttore = idProduttore;
                         gsc.Prodotto.Add(resprod);
                         gsc.SaveChanges();
                     }

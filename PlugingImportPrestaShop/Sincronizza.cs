@@ -16,16 +16,16 @@ namespace PlugingImportPrestaShop
     public class Sincronizza : IDisposable 
     {
         GSDataModel _db;
-        string _obrevelKey;
+        string _rundalKey;
         string _urlwebservice;
         public event Action<string> UpdateStatus;
         public long RecordTotali { get; set; }
         public long cindex { get; set; }
         public string maxImportato { get; set; }
         public int RecordPerPagina { get { return 500; } set { } }
-        public Sincronizza(string obrevelKey, string urlwebservice)
+        public Sincronizza(string rundalKey, string urlwebservice)
         {
-            _obrevelKey = obrevelKey;
+            _rundalKey = rundalKey;
             _urlwebservice = urlwebservice;
         _db = new GSDataModel();
         }
@@ -40,7 +40,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eBas_Lang).ToString()   }                                               
                 };
                 string url = _urlwebservice+"/getlista.php";
@@ -101,7 +101,7 @@ namespace PlugingImportPrestaShop
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
                                                                             { "id",  id.ToString()},
-                                                                            {"hjdbc",_obrevelKey },
+                                                                            {"hjdbc",_rundalKey },
                                                                             {"gspidlista", ((int) Enum.IndiceLista.eAggiornaMessaggioOrdine).ToString() } 
                 };
 
@@ -129,7 +129,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eEstraiMessaggiOrdine).ToString()   }
                 };
                 string url = _urlwebservice + "/getlista.php";
@@ -197,7 +197,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "id",  WPS_id_manufacturer},
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_manufacturer).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
@@ -274,7 +274,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },                                                                           
+                                                                            { "hjdbc",  _rundalKey  },                                                                           
                                                                             { "id",  ProductId},
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_product).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
@@ -427,7 +427,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },                                                                           
+                                                                            { "hjdbc",  _rundalKey  },                                                                           
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_product_lang).ToString()   },
                                                                             { "id",  WPS_IdProduct.ToString()},
                                                                             { "start",  StartRecord.ToString()},
@@ -575,7 +575,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "id",  AttributeId},
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_product_attribute).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
@@ -727,7 +727,7 @@ namespace PlugingImportPrestaShop
                );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },                                                                           
+                                                                            { "hjdbc",  _rundalKey  },                                                                           
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_product_attribute_combination).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -825,7 +825,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_category).ToString()   },
                                                                             { "id",  WPS_id_category},
                                                                             { "start",  StartRecord.ToString()},
@@ -896,7 +896,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_category_group).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -954,7 +954,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_category_shop).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1022,7 +1022,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_category_product).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1091,7 +1091,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_category_lang).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1170,7 +1170,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                              { "id",  WPS_id_shop},
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_shop).ToString()   }                                                                            
                                                                         };
@@ -1225,7 +1225,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute_group).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1293,7 +1293,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute_group_lang).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1359,7 +1359,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute_group_shop).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1428,7 +1428,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1490,7 +1490,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute_lang).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1556,7 +1556,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_attribute_shop).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1620,7 +1620,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },
+                                                                            { "hjdbc",  _rundalKey  },
                                                                             { "gspidlista",  ((int) Enum.IndiceLista.eWPS_stock_available).ToString()   },
                                                                             { "start",  StartRecord.ToString()},
                                                                             { "nrec",  RecordPerPagina.ToString()}
@@ -1688,7 +1688,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  }, 
+                                                                            { "hjdbc",  _rundalKey  }, 
                                                                             {"idproduct",idproduct },
                                                                             {"idproductattribute",idproductattribute },
                                                                             {"idshop",idshop },
@@ -1742,7 +1742,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  }, 
+                                                                            { "hjdbc",  _rundalKey  }, 
                                                                             {"gspidlistacount",  ((int)id).ToString() },
                                                                              {"gspidlista",  ((int) Enum.IndiceLista.eOccorreinEcounter).ToString() }
                                                                         };
@@ -1770,7 +1770,7 @@ namespace PlugingImportPrestaShop
                 );
                 WebClient client = new WebClient();
                 NameValueCollection postData = new NameValueCollection() {
-                                                                            { "hjdbc",  _obrevelKey  },                                                                            
+                                                                            { "hjdbc",  _rundalKey  },                                                                            
                                                                             {"gspidlista",  ((int) Enum.IndiceLista.eVersione).ToString() }
                                                                         };
 

@@ -42,7 +42,7 @@ namespace GS.Tests
             // Built without its constructor, which opens the company database: counting needs only
             // the key and the module address.
             var s = (Sincronizza)FormatterServices.GetUninitializedObject(typeof(Sincronizza));
-            typeof(Sincronizza).GetField("_obrevelKey", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(s, "chiave");
+            typeof(Sincronizza).GetField("_rundalKey", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(s, "chiave");
             typeof(Sincronizza).GetField("_urlwebservice", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(s, url);
             s.CountOccorrenze(IndiceLista.Produttori);
             module.Wait();
