@@ -32,10 +32,10 @@ namespace PlugingImportPrestaShop
         private bool _ElaborazioneInCorso = false;
         private short IdLang;
         
-        private byte IdTipoDoc = 7;
+        private byte IdTipoDoc = (byte)Enum.TipoDocumento.eOrdineWeb;
         private byte idTipologiaProdottoServizio = 1;
         private byte idTipologiaProdottoSconto = 2;
-        private byte idTipologiaProdottoCorriere = 3;
+        private byte idTipologiaProdottoCorriere = (byte)GSModel.Enum.TipoProdotto.Corrieri;
         private byte idTipologiaProdottoSupplemento = 4;
         private Cliente _cliente;
         private IndirizzoCliente _indirizzo;
@@ -52,7 +52,7 @@ namespace PlugingImportPrestaShop
                 var data = new NameValueCollection();
                 data.Add("id", id.ToString());
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista", 26.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Segnacomeimportato).ToString());
                 var url = _urlwebservice + "/getlista.php";
                 client.UploadValues(url, data);
             }
@@ -151,9 +151,9 @@ namespace PlugingImportPrestaShop
                 var client = new WebClient();
                 NameValueCollection data = new NameValueCollection();
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista",24.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Order_state).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<Bas_StatoOrdineImport> lstres = new List<Bas_StatoOrdineImport>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<Bas_StatoOrdineImport>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -203,9 +203,9 @@ namespace PlugingImportPrestaShop
                 var client = new WebClient();
                 NameValueCollection data = new NameValueCollection();
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista", 25.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Order_state_lang).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<Bas_StatoOrdineImport_Lang> lstres = new List<Bas_StatoOrdineImport_Lang>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<Bas_StatoOrdineImport_Lang>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -300,9 +300,9 @@ namespace PlugingImportPrestaShop
                 data.Add("data", ConvertToTimestamp(DtDal).ToString());
                 data.Add("idEsiti", idesit);
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista",19.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Getlistaordini).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<KeyValuePair> lstres = new List<KeyValuePair>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<KeyValuePair>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -328,7 +328,7 @@ namespace PlugingImportPrestaShop
                         NameValueCollection data1 = new NameValueCollection();
                         data1.Add("id", item.key);
                         data1.Add("hjdbc", _rundalKey);
-                        data1.Add("gspidlista", 12.ToString());
+                        data1.Add("gspidlista", ((int)Enum.IndiceLista.GetOrdine).ToString());
                         var url1 = _urlwebservice + "/getlista.php";
                         var res = client.UploadValues(url1, data1);
                         var o = new WebOrder();
@@ -478,7 +478,7 @@ namespace PlugingImportPrestaShop
                                     tot = (importolordo / (1 + tassoivacorr / 100));
                                     tot = (tot / (decimal)p.qta);
                                     p.prezzo = tot;
-                                    p.IdTipologiaRow = 1;
+                                    p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                                     p.SiglaMisura = DesUnitaMisuraQTA;
                                     p.iva = tassoivacorr;
                                     p.Imponibile = p.qta * p.prezzo;
@@ -503,7 +503,7 @@ namespace PlugingImportPrestaShop
                                         tot = (importolordo / (1 + tassoivacorr / 100));
                                         tot = (tot / (decimal)p.qta);
                                         p.prezzo = tot;
-                                        p.IdTipologiaRow = 1;
+                                        p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                                         p.SiglaMisura = DesUnitaMisuraQTA;
                                         p.iva = tassoivacorr;
                                         p.Imponibile = p.qta * p.prezzo;
@@ -756,9 +756,9 @@ namespace PlugingImportPrestaShop
                 NameValueCollection data = new NameValueCollection();
                 data.Add("id", idordine.ToString()); 
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista", 31.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Bestkit_custompayment).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 KeyValuePair o = new KeyValuePair();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(KeyValuePair));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -778,7 +778,7 @@ namespace PlugingImportPrestaShop
                     decimal tot = (supp / (1 + _ivaSC / 100));
                     tot = (tot / (decimal)p.qta);
                     p.prezzo = tot;
-                    p.IdTipologiaRow = 1;
+                    p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                     p.SiglaMisura = DesUnitaMisuraQTA;
                     p.iva = _ivaSC;
                     p.Imponibile = p.qta * p.prezzo;
@@ -807,9 +807,9 @@ namespace PlugingImportPrestaShop
                 NameValueCollection data = new NameValueCollection();
                 data.Add("id", idordine.ToString());
                 data.Add("hjdbc", _rundalKey);
-                data.Add("gspidlista", 22.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.CartRule).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<WEBCartRule> lstres = new List<WEBCartRule>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<WEBCartRule>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -835,11 +835,10 @@ namespace PlugingImportPrestaShop
                         p.nome = Utilities.TryParse(o.name, "");
                         p.qta = Quantita;
                         decimal SC = 0;
-                        decimal tot1 = (tot);
                         // Quantity is always 1 here, so the division leaves the amount unchanged.
-                        tot= tot1 / (decimal)p.qta;
+                        tot= tot / (decimal)p.qta;
                         p.prezzo = tot * segno;
-                        p.IdTipologiaRow = 1;
+                        p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                         p.SiglaMisura = DesUnitaMisuraQTA;
                         p.iva = SC;
                         p.Imponibile = p.qta * p.prezzo;
@@ -871,9 +870,9 @@ namespace PlugingImportPrestaShop
                 data.Add("id", id_product_attribute.ToString()); 
                 data.Add("hjdbc", _rundalKey);
                 data.Add("IdLang", IdLang.ToString());
-                data.Add("gspidlista",28.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.GetEstraiStringCombinazione).ToString());
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<KeyValuePair> lstres = new List<KeyValuePair>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<KeyValuePair>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -941,10 +940,10 @@ namespace PlugingImportPrestaShop
                 var client = new WebClient();
                 NameValueCollection data = new NameValueCollection();
                 data.Add("id", idordine.ToString());
-                data.Add("gspidlista",20.ToString());
+                data.Add("gspidlista", ((int)Enum.IndiceLista.Getlistaprodotti).ToString());
                 data.Add("hjdbc", _rundalKey);
                 var url = _urlwebservice + "/getlista.php";
-                byte[] response = (byte[])client.UploadValues(url, data);
+                byte[] response = client.UploadValues(url, data);
                 List<WebProductOrder> lstres = new List<WebProductOrder>();
                 DataContractJsonSerializer ser = new DataContractJsonSerializer(typeof(List<WebProductOrder>));
                 using (MemoryStream ms = new MemoryStream(response))
@@ -1049,7 +1048,7 @@ namespace PlugingImportPrestaShop
                              
                             p.idProdotto = idprodotto;
                             p.Id_Product_Attribute = 0;
-                            p.IdTipologiaRow = 1;
+                            p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                         }
                         else
                           {
@@ -1074,13 +1073,13 @@ namespace PlugingImportPrestaShop
                               {
                                   p.idProdotto = idprodotto;
                                   p.Id_Product_Attribute = idAttributo;
-                                  p.IdTipologiaRow = 1;
+                                  p.IdTipologiaRow = (short)RigaDocTypeEntity.Riga;
                               }
                               else
                               {
                                   p.idProdotto = null;
                                   p.Id_Product_Attribute = 0;
-                                  p.IdTipologiaRow = 5;
+                                  p.IdTipologiaRow = (short)RigaDocTypeEntity.TestoLibero;
                               }
                           }
 

@@ -46,7 +46,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice+"/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if(pagetoken == null) return;
-                List<Bas_Lang> listastandard = (List<Bas_Lang>)JsonConvert.DeserializeObject<List<Bas_Lang>>(pagetoken);
+                List<Bas_Lang> listastandard = JsonConvert.DeserializeObject<List<Bas_Lang>>(pagetoken);
                 if (listastandard == null) return;
 
                 foreach (Bas_Lang item in listastandard)
@@ -59,7 +59,7 @@ namespace PlugingImportPrestaShop
 
                     if (tmp == null)
                     {
-                        item.IdNumDoc = Convert.ToInt16(AssociaNumerazioneLingua("/WEB-" + SupportUtility.Utilities.TryParse(item.iso_code,"").ToUpper()));
+                        item.IdNumDoc = AssociaNumerazioneLingua("/WEB-" + SupportUtility.Utilities.TryParse(item.iso_code,"").ToUpper());
                         _db.Bas_Lang.Add(item);
                         var template = (from c in _db.Bas_EmailTemplate select c).ToList();
                         foreach (Bas_EmailTemplate item2 in template)
@@ -135,7 +135,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WebOrderMessage> listastandard = (List<WebOrderMessage>)JsonConvert.DeserializeObject<List<WebOrderMessage>>(pagetoken);
+                List<WebOrderMessage> listastandard = JsonConvert.DeserializeObject<List<WebOrderMessage>>(pagetoken);
                 if (listastandard == null) return;
 
                 foreach (WebOrderMessage item in listastandard)
@@ -206,7 +206,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<Produttore> manufacturerlist = (List<Produttore>)JsonConvert.DeserializeObject<List<Produttore>>(pagetoken);
+                List<Produttore> manufacturerlist = JsonConvert.DeserializeObject<List<Produttore>>(pagetoken);
                 if (manufacturerlist == null) return;
 
                 foreach (Produttore item in manufacturerlist)
@@ -283,7 +283,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<Prodotto> listproduct = (List<Prodotto>)JsonConvert.DeserializeObject<List<Prodotto>>(pagetoken);
+                List<Prodotto> listproduct = JsonConvert.DeserializeObject<List<Prodotto>>(pagetoken);
                 if (listproduct == null) return;
 
 
@@ -835,7 +835,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_category> categorylist = (List<WPS_category>)JsonConvert.DeserializeObject<List<WPS_category>>(pagetoken);
+                List<WPS_category> categorylist = JsonConvert.DeserializeObject<List<WPS_category>>(pagetoken);
                 if (categorylist == null) return;
 
                 var listshop = (from p in _db.WPS_shop select new { WPS_id_shop = p.WPS_id_shop, id_shop = p.id_shop }).ToList();
@@ -905,7 +905,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_category_group> categorylist = (List<WPS_category_group>)JsonConvert.DeserializeObject<List<WPS_category_group>>(pagetoken);
+                List<WPS_category_group> categorylist = JsonConvert.DeserializeObject<List<WPS_category_group>>(pagetoken);
                 if (categorylist == null) return;
 
                 var listscategory = (from p in _db.WPS_category select new { WPS_id_category = p.WPS_id_category, id_category = p.id_category }).ToList();
@@ -963,7 +963,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_category_shop> categorylist = (List<WPS_category_shop>)JsonConvert.DeserializeObject<List<WPS_category_shop>>(pagetoken);
+                List<WPS_category_shop> categorylist = JsonConvert.DeserializeObject<List<WPS_category_shop>>(pagetoken);
                 if (categorylist == null) return;
 
                 var listscategory = (from p in _db.WPS_category select new { WPS_id_category = p.WPS_id_category, id_category = p.id_category }).ToList();
@@ -1031,7 +1031,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_category_product> categorylist = (List<WPS_category_product>)JsonConvert.DeserializeObject<List<WPS_category_product>>(pagetoken);
+                List<WPS_category_product> categorylist = JsonConvert.DeserializeObject<List<WPS_category_product>>(pagetoken);
                 if (categorylist == null) return;
 
                 var listscategory = (from p in _db.WPS_category select new { WPS_id_category = p.WPS_id_category, id_category = p.id_category }).ToList();
@@ -1100,7 +1100,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_category_lang> categorylist = (List<WPS_category_lang>)JsonConvert.DeserializeObject<List<WPS_category_lang>>(pagetoken);
+                List<WPS_category_lang> categorylist = JsonConvert.DeserializeObject<List<WPS_category_lang>>(pagetoken);
                 if (categorylist == null) return;
 
                 var listscategory = (from p in _db.WPS_category select new { WPS_id_category = p.WPS_id_category, id_category = p.id_category }).ToList();
@@ -1178,7 +1178,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_shop> categorylist = (List<WPS_shop>)JsonConvert.DeserializeObject<List<WPS_shop>>(pagetoken);
+                List<WPS_shop> categorylist = JsonConvert.DeserializeObject<List<WPS_shop>>(pagetoken);
                 if (categorylist == null) return;
                 foreach (WPS_shop item in categorylist)
                 {
@@ -1234,7 +1234,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute_group> attributelist = (List<WPS_attribute_group>)JsonConvert.DeserializeObject<List<WPS_attribute_group>>(pagetoken);
+                List<WPS_attribute_group> attributelist = JsonConvert.DeserializeObject<List<WPS_attribute_group>>(pagetoken);
                 if (attributelist == null) return;
                 List<WPS_attribute_group> lstInsert = new List<WPS_attribute_group>();
                 foreach (WPS_attribute_group item in attributelist)
@@ -1302,7 +1302,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute_group_lang> attributelist = (List<WPS_attribute_group_lang>)JsonConvert.DeserializeObject<List<WPS_attribute_group_lang>>(pagetoken);
+                List<WPS_attribute_group_lang> attributelist = JsonConvert.DeserializeObject<List<WPS_attribute_group_lang>>(pagetoken);
                 if (attributelist == null) return;
                 var listprod = (from p in _db.WPS_attribute_group select new { WPS_id_attribute_group = p.WPS_id_attribute_group, id_attribute_group = p.id_attribute_group }).ToList();
 
@@ -1368,7 +1368,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute_group_shop> attributelist = (List<WPS_attribute_group_shop>)JsonConvert.DeserializeObject<List<WPS_attribute_group_shop>>(pagetoken);
+                List<WPS_attribute_group_shop> attributelist = JsonConvert.DeserializeObject<List<WPS_attribute_group_shop>>(pagetoken);
                 if (attributelist == null) return;
                 var listprod = (from p in _db.WPS_attribute_group select new { WPS_id_attribute_group = p.WPS_id_attribute_group, id_attribute_group = p.id_attribute_group }).ToList();
                 var listsshop = (from p in _db.WPS_shop select new { WPS_id_shop = p.WPS_id_shop, id_shop = p.id_shop }).ToList();
@@ -1437,7 +1437,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute> attributelist = (List<WPS_attribute>)JsonConvert.DeserializeObject<List<WPS_attribute>>(pagetoken);
+                List<WPS_attribute> attributelist = JsonConvert.DeserializeObject<List<WPS_attribute>>(pagetoken);
                 if (attributelist == null) return;
                 var listprod = (from p in _db.WPS_attribute_group select new { WPS_id_attribute_group = p.WPS_id_attribute_group, id_attribute_group = p.id_attribute_group }).ToList();
                 List<WPS_attribute> lstInsert = new List<WPS_attribute>();
@@ -1499,7 +1499,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute_lang> attributelist = (List<WPS_attribute_lang>)JsonConvert.DeserializeObject<List<WPS_attribute_lang>>(pagetoken);
+                List<WPS_attribute_lang> attributelist = JsonConvert.DeserializeObject<List<WPS_attribute_lang>>(pagetoken);
                 if (attributelist == null) return;
                 var listprod = (from p in _db.WPS_attribute select new { WPS_id_attribute = p.WPS_id_attribute, id_attribute = p.id_attribute }).ToList();
 
@@ -1565,7 +1565,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_attribute_shop> categorylist = (List<WPS_attribute_shop>)JsonConvert.DeserializeObject<List<WPS_attribute_shop>>(pagetoken);
+                List<WPS_attribute_shop> categorylist = JsonConvert.DeserializeObject<List<WPS_attribute_shop>>(pagetoken);
                 if (categorylist == null) return;
                 
                  
@@ -1629,7 +1629,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                List<WPS_stock_available> attributelist = (List<WPS_stock_available>)JsonConvert.DeserializeObject<List<WPS_stock_available>>(pagetoken);
+                List<WPS_stock_available> attributelist = JsonConvert.DeserializeObject<List<WPS_stock_available>>(pagetoken);
                 if (attributelist == null) return;
 
                 var listsshop = (from p in _db.WPS_shop select new { WPS_id_shop = p.WPS_id_shop, id_shop = p.id_shop }).ToList();
@@ -1701,7 +1701,7 @@ namespace PlugingImportPrestaShop
                 string url = _urlwebservice + "/getlista.php";
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
-                string retorno = (string)JsonConvert.DeserializeObject<string>(pagetoken);
+                string retorno = JsonConvert.DeserializeObject<string>(pagetoken);
                 if(retorno == "OK")
                 {
                     Log_MovimentiMagazzino tmp = (from f in _db.Log_MovimentiMagazzino
@@ -1751,7 +1751,7 @@ namespace PlugingImportPrestaShop
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return;
                 
-                RecordTotali =(long)JsonConvert.DeserializeObject<long>(pagetoken);
+                RecordTotali =JsonConvert.DeserializeObject<long>(pagetoken);
             }
             catch (Exception)
             {
@@ -1778,7 +1778,7 @@ namespace PlugingImportPrestaShop
                 string pagetoken = System.Text.Encoding.UTF8.GetString(client.UploadValues(url, postData));
                 if (pagetoken == null) return "";
 
-                return (string)JsonConvert.DeserializeObject<string>(pagetoken);
+                return JsonConvert.DeserializeObject<string>(pagetoken);
             }
             catch (Exception)
             {
