@@ -347,7 +347,7 @@ namespace License
                     cmd.CommandTimeout = cnn.ConnectionTimeout;
                     cmd.CommandText = commandText;
                     cmd.CommandType = commandType;
-                    int val = cmd.ExecuteNonQuery();
+                    cmd.ExecuteNonQuery();
                 }
             }
             catch (Exception Ex)

@@ -24,8 +24,7 @@ namespace GSBLL.Ordini
         /// <returns></returns>
         public DTOOrdine Get(long id)
         {
-            DTOOrdine o = _service.Get(id);
-            return o;
+            return _service.Get(id);
         }
 
         /// <summary>

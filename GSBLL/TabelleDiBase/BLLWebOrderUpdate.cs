@@ -42,12 +42,12 @@ namespace GSBLL.TabelleDiBase
             var web = new WebUpdateOrder(){ 
                 //valore preliminari sulla testata
                 IdOrder = o.WPS_IdOrdine.TryParse(0),
-                IdStatus = o.IdStOrdineImport.TryParse(short.Parse("0")),
+                IdStatus = o.IdStOrdineImport.TryParse((short)0),
                 TotalPaid = o.totale.TryParseDecimal(0),
-                Carrier = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).FirstOrDefault()?.nome,
-                TotalProducts = prodottiOrdinati.Where(f=>f.IdTipoProdotto==0).Sum(s=>s.Imponibile).TryParseDecimal(0),
-                TotalShippingTaxExl = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).Sum(s => s.Imponibile).TryParseDecimal(0),
-                TotalShippingTaxInc = prodottiOrdinati.Where(f => f.IdTipoProdotto == 3).Sum(s => s.Lordo).TryParseDecimal(0),
+                Carrier = prodottiOrdinati.Where(f => f.IdTipoProdotto == (byte)GSModel.Enum.TipoProdotto.Corrieri).FirstOrDefault()?.nome,
+                TotalProducts = prodottiOrdinati.Where(f => f.IdTipoProdotto == (byte)GSModel.Enum.TipoProdotto.Prodotto).Sum(s=>s.Imponibile).TryParseDecimal(0),
+                TotalShippingTaxExl = prodottiOrdinati.Where(f => f.IdTipoProdotto == (byte)GSModel.Enum.TipoProdotto.Corrieri).Sum(s => s.Imponibile).TryParseDecimal(0),
+                TotalShippingTaxInc = prodottiOrdinati.Where(f => f.IdTipoProdotto == (byte)GSModel.Enum.TipoProdotto.Corrieri).Sum(s => s.Lordo).TryParseDecimal(0),
             };
 
             // Only type 0 lines become details; shipping lines appear only in the header totals.
@@ -58,7 +58,7 @@ namespace GSBLL.TabelleDiBase
             // Separator is empty before the first term and " OR " afterwards, so no leading OR is
             // produced.
             string wheretemp2 = "";
-            foreach (var dett in prodottiOrdinati.Where(f => f.IdTipoProdotto == 0))
+            foreach (var dett in prodottiOrdinati.Where(f => f.IdTipoProdotto == (byte)GSModel.Enum.TipoProdotto.Prodotto))
             {
                 int Product_attribute_id = 0;
                 // Without a local attribute id, 0 is sent as the shop attribute id.
