@@ -1,4 +1,4 @@
-# Stand-in for the online shop that the import plug-in (008) talks to: the shop's wbgsprestashop
+# Stand-in for the online shop that the import plug-in (PlugingImportPrestaShop) talks to: the shop's wbgsprestashop
 # module, an HTTP server on 127.0.0.1 answering <url>/modules/wbgsprestashop/getlista.php (form
 # POST, the list asked for in gspidlista), updateorder.php and checkflgimport.php (JSON POST), each
 # call carrying the shop's key in hjdbc. It answers from a small shop of its own, a JSON file

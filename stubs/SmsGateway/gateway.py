@@ -1,4 +1,4 @@
-# Stand-in for the SMS gateway that the program's Sms job (006 Scheduler/Sms.vb) sends to: an HTTP
+# Stand-in for the SMS gateway that the program's Sms job (GSPrestaShop Scheduler/Sms.vb) sends to: an HTTP
 # server on 127.0.0.1 that takes a POST of the form fields destinatario and testo, with the SMSOAUTH
 # code as bearer token, and appends each message as one JSON line to a file. A message without a
 # code is refused (401), one without number or text too (400).
