@@ -37,8 +37,7 @@ Partial Public Class Fattura
         ' Payment checks run only when the document has payments. A failure returns False before
         ' any database work.
         If IBPagamenti = True Then
-            Dim r = ControllaPagamenti()
-            If r = False Then
+            If Not ControllaPagamenti() Then
                 salvato = False
                 Return False
             End If
@@ -125,7 +124,7 @@ Partial Public Class Fattura
             End If
             ' The transport-document type is read only for type 6 with its panel visible.
             ' Otherwise it stays 0 and is stored as Nothing.
-            If tipologia = 6 Then
+            If tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto Then
                 If pnl_tipodoctrasporto.Visible Then
                     IdTipoDDTinFAtt = Utility.TryParse(cboTipoDocTrasporto.SelectedValue, 0)
                 End If
@@ -147,17 +146,17 @@ Partial Public Class Fattura
             ' Protocol example: number 12 with numbering text "B" gives "12/" followed by the year
             ' and then "B". Type 7 omits the slash and the year, giving "12B".
             Select Case tipologia
-                Case 1, 10 ' Preventivo, Conferma ordine
+                Case PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita, PrivateModels.Enum.TipologiaDocumenti.RicevutaFiscale ' Fattura di vendita, Ricevuta fiscale
                     NumOrdine = numeroOrdine.ToString & "/" & dataOrdine.Year.ToString & cboNumerazione.Text
-                Case 6 'fattura accompagnatoria
+                Case PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto 'documento di trasporto
                     NumOrdine = numeroOrdine.ToString & "/" & dataOrdine.Year.ToString & cboNumerazione.Text
-                Case 2 ' Documento di trasporto
-                    ' Segno is True for transport documents and False for type 7; the sign of both
+                Case PrivateModels.Enum.TipologiaDocumenti.NotadiCredito ' Nota di credito
+                    ' Segno is True for credit notes and False for type 7; the sign of both
                     ' the stock movement and the log entry follows it.
                     Segno = True
                     idTipoMovimento = 1
                     NumOrdine = numeroOrdine.ToString & "/" & dataOrdine.Year.ToString & cboNumerazione.Text
-                Case 7
+                Case PrivateModels.Enum.TipologiaDocumenti.Ordine
                     Segno = False
                     idTipoMovimento = 1
                     ' An order state must be selected. With SelectedItem Nothing, .Key throws
@@ -165,7 +164,7 @@ Partial Public Class Fattura
                     IdStOrdineImport = CType(CboStatoOrdine.SelectedItem, GSModel.KeyPairValues(Of Int16)).Key
                     DataScadenza = New Date(dtDataConsegna.Value.Year, dtDataConsegna.Value.Month, dtDataConsegna.Value.Day)
                     NumOrdine = numeroOrdine.ToString & cboNumerazione.Text
-                Case 3 ' Fattura
+                Case PrivateModels.Enum.TipologiaDocumenti.Preventivo ' Preventivo
                     NumOrdine = numeroOrdine.ToString & "/" & dataOrdine.Year.ToString & cboNumerazione.Text
             End Select
 
@@ -180,7 +179,7 @@ Partial Public Class Fattura
 
             ' One unit-of-measure lookup is made per product row with a code above 0. Rows without
             ' a product get "".
-            Dim latriviRepo As New GestionaleSempliceDataModels.RepoProdotti
+            Dim repoProdotti As New GestionaleSempliceDataModels.RepoProdotti
 
             If idOrdine > 0 Then
                 Using dbTransaction = New GestionaleSempliceDataModels.GSDataModel
@@ -339,7 +338,7 @@ Partial Public Class Fattura
                                 End If
 
                                 If Codice > 0 Then
-                                    UnMis = latriviRepo.getUnitadiMisura(Codice)
+                                    UnMis = repoProdotti.getUnitadiMisura(Codice)
                                 End If
 
                                 ' The grid key is matched against this document's lines. A key of
@@ -466,10 +465,7 @@ Partial Public Class Fattura
                                         ' be Nothing, or .Value throws and the transaction rolls
                                         ' back.
                                         Dim diff As Integer = 0
-                                        Dim Qta1 As Decimal = Qta
-
-                                        Dim q1 As Decimal? = LaRigaDaModificare.qta
-                                        diff = Convert.ToInt32((Qta1 - q1).Value)
+                                        diff = Convert.ToInt32((Qta - LaRigaDaModificare.qta).Value)
 
 
                                         Dim MMagazzino As GestionaleSempliceDataModels.MovimentoMagazzino
@@ -497,10 +493,10 @@ Partial Public Class Fattura
                                 End If
 
                                 ' A row that is neither type 1 nor type 5, on a document that is
-                                ' not itself a transport document, gets linked to its transport
+                                ' not a credit note, gets linked to its transport
                                 ' document. On update only new rows (key 0) are linked, because
                                 ' existing links are kept.
-                                If Not (TipoRow = 1 Or TipoRow = 5) And Not tipologia = 2 Then
+                                If Not (TipoRow = RigaDocTypeEntity.Riga Or TipoRow = RigaDocTypeEntity.TestoLibero) And Not tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito Then
 
 
                                     'Ho un DdT
@@ -595,8 +591,8 @@ Partial Public Class Fattura
                             trans.Commit()
                             ' This runs after commit, so a failure in the e-commerce update only
                             ' shows a message and the saved document stays as it is.
-                            If tipologia = 7 Then
-                                Dim eCommercePluginChanged As Boolean = False
+                            If tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine Then
+                                Dim statoCambiato As Boolean = False
                                 Try
                                     If DaModificare.FlgOrdineOnline = 1 Then
                                         With New GSBLL.TabelleDiBase.BLLWebOrderUpdate
@@ -606,13 +602,13 @@ Partial Public Class Fattura
                                     ' Remembering the new state means a second save without a
                                     ' state change triggers no second state action.
                                     If Me._IdStatoOrdineCorrente <> IdStOrdineImport Then
-                                        eCommercePluginChanged = True
+                                        statoCambiato = True
                                         Me._IdStatoOrdineCorrente = IdStOrdineImport
                                     End If
                                 Catch ex As Exception
                                     MessageBox.Show("Impossibile aggiornare l'ordine sull'e-commerce", projectName, MessageBoxButtons.OK)
                                 End Try
-                                If eCommercePluginChanged Then SalvaAzionePerCambioStato(IdStOrdineImport, idCliente, idIndirizzoSpedizione, 0)
+                                If statoCambiato Then SalvaAzionePerCambioStato(IdStOrdineImport, idCliente, idIndirizzoSpedizione, 0)
 
                             End If
                         Catch ex As Exception
@@ -763,7 +759,7 @@ Partial Public Class Fattura
                                 End If
 
                                 If Codice > 0 Then
-                                    UnMis = latriviRepo.getUnitadiMisura(Codice)
+                                    UnMis = repoProdotti.getUnitadiMisura(Codice)
                                 End If
                                 Dim ProdottoAttr As Integer = Utility.TryParse(row.Cells(IndexProdottoAttributo).Value, 0)
 
@@ -835,7 +831,7 @@ Partial Public Class Fattura
                                 End If
 
                                 'Salvo legame con DdT se necessario
-                                If Not (TipoRow = 1 Or TipoRow = 5) And Not tipologia = 2 Then
+                                If Not (TipoRow = RigaDocTypeEntity.Riga Or TipoRow = RigaDocTypeEntity.TestoLibero) And Not tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito Then
                                     'Ho un DdT
                                     Dim ass = New GestionaleSempliceDataModels.Ass_DDT_Fatture
                                     ass.IdDDT = IdDdt
@@ -864,7 +860,7 @@ Partial Public Class Fattura
 
                             dbTransaction.SaveChanges()
                             trans.Commit()
-                            If tipologia = 7 Then
+                            If tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine Then
                                 ' A new type 7 document always records the state action, with no
                                 ' comparison to a previous state.
                                 SalvaAzionePerCambioStato(IdStOrdineImport, idCliente, idIndirizzoSpedizione, 0)

@@ -14,11 +14,10 @@ Partial Public Class Fattura
                     LicenzaAbilitata = ctx.Bas_AccountEmail.Where(Function(c) c.IdAccount = 1).FirstOrDefault.FlgAbilitaInvio
                 End Using
 
-                Dim tipologiaDocumento As Integer = tipologia
                 ' Only these document types offer the email dialog, and only when sending is
                 ' enabled.
-                If (tipologiaDocumento = 1 OrElse tipologiaDocumento = 2 OrElse tipologiaDocumento = 3 OrElse
-                    tipologiaDocumento = 10) AndAlso LicenzaAbilitata = True Then
+                If (tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita OrElse tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito OrElse tipologia = PrivateModels.Enum.TipologiaDocumenti.Preventivo OrElse
+                    tipologia = PrivateModels.Enum.TipologiaDocumenti.RicevutaFiscale) AndAlso LicenzaAbilitata = True Then
 
                     Dim frmMailLayout As New FrmMailLayout
                     frmMailLayout.idCliente = Utility.TryParse(cboCliente.SelectedValue, 0)
@@ -58,7 +57,7 @@ Partial Public Class Fattura
             ' lines would lose it.
             idOrdineRelativo = idOrdine
             idOrdine = 0
-            tipologia = 2
+            tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito
             IdSottoTipoFattura = 0
             LoadNumerazione()
             loading = False
@@ -89,7 +88,7 @@ Partial Public Class Fattura
             row.Cells.Item(IndexOrdineOriginarioFAcconto).Value = "0"
             row.Cells.Item(IndexProdOrdineAttuale).Value = "0"
             row.Cells.Item(IndexColDDT).Value = "0"
-            If isCredito AndAlso row.Cells.Item(IndexColTipoRow).Value = 4 Then
+            If isCredito AndAlso row.Cells.Item(IndexColTipoRow).Value = RigaDocTypeEntity.Fatture Then
                 dgrProdotti.Rows.RemoveAt(i)
                 ' Set to -1 so the increment below brings the index back to 0.
                 i = -1
@@ -109,7 +108,7 @@ Partial Public Class Fattura
         If idOrdine > 0 Then
             YearFattura = 0
             Try
-                tipologia = 7 'ordine cliente
+                tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine 'ordine cliente
 
                 loading = True
                 LoadNumerazione()
@@ -140,15 +139,15 @@ Partial Public Class Fattura
         Try
             For Each row As DataGridViewRow In dgrProdotti.Rows
                 row.Cells(IndexProdOrdineAttuale).Value = row.Cells(0).Value
-                If tipologia = 6 Then row.Cells(IndexColDDT).Value = idOrdine
+                If tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto Then row.Cells(IndexColDDT).Value = idOrdine
             Next
-            IdSottoTipoFattura = If(tipologia = 6, 3, 1)
-            Me.Text = If(tipologia = 6, "Fattura differita", "Fattura immediata")
+            IdSottoTipoFattura = If(tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto, PrivateModels.Enum.SottoTipoFattura.Differita, PrivateModels.Enum.SottoTipoFattura.Immediata)
+            Me.Text = If(tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto, "Fattura differita", "Fattura immediata")
             lblTotaleFattura.Text = "Totale " & Me.Text
             YearFattura = 0
             idOrdineRelativo = idOrdine
             idOrdine = 0
-            tipologia = 1
+            tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
             loading = True
             LoadNumerazione()
             loading = False
@@ -250,32 +249,32 @@ Partial Public Class Fattura
                 For Each item As Object In items
                     Dim Row As New DataGridViewRow
                     Row.CreateCells(dgrPagamenti)
-                    Dim UstartColumn As Integer = 0
+                    Dim indiceColonna As Integer = 0
 
                     ' When appending, the id cell stays empty so the rows carry no link to
                     ' existing payment records.
                     If ForzaNuoviInserimento = False Then
-                        Row.Cells(UstartColumn).Value = item.idPagamento
+                        Row.Cells(indiceColonna).Value = item.idPagamento
                     End If
 
                     ' Cells 1 and 2 are left empty; layout is 0 id, 3 date, 4 amount, 5 type name,
                     ' 6 note, 7 paid flag, 8 type id.
-                    UstartColumn += 3
-                    Row.Cells(UstartColumn).Value = Utility.DateOutput(item.data)
-                    UstartColumn += 1
-                    Row.Cells(UstartColumn).Value = Utility.EuroOut(Utility.tryparseDecimal(item.importo, 0), "2")
+                    indiceColonna += 3
+                    Row.Cells(indiceColonna).Value = Utility.DateOutput(item.data)
+                    indiceColonna += 1
+                    Row.Cells(indiceColonna).Value = Utility.EuroOut(Utility.tryparseDecimal(item.importo, 0), "2")
                     If item.saldato Then
                         ' Sums the raw amount, not the formatted text shown in the cell.
                         TotaleSaldato += item.importo
                     End If
-                    UstartColumn += 1
-                    Row.Cells(UstartColumn).Value = item.nome
-                    UstartColumn += 1
-                    Row.Cells(UstartColumn).Value = item.note
-                    UstartColumn += 1
-                    Row.Cells(UstartColumn).Value = Utility.ConvertBitToString(CType(Utility.BoolToInt(item.saldato, 0), Int16))
-                    UstartColumn += 1
-                    Row.Cells(UstartColumn).Value = item.idTipoPagamento
+                    indiceColonna += 1
+                    Row.Cells(indiceColonna).Value = item.nome
+                    indiceColonna += 1
+                    Row.Cells(indiceColonna).Value = item.note
+                    indiceColonna += 1
+                    Row.Cells(indiceColonna).Value = Utility.ConvertBitToString(CType(Utility.BoolToInt(item.saldato, 0), Int16))
+                    indiceColonna += 1
+                    Row.Cells(indiceColonna).Value = item.idTipoPagamento
 
                     dgrPagamenti.Rows.Add(Row)
                 Next

@@ -195,7 +195,7 @@ Partial Public Class Fattura
         dgrProdotti.Columns.Clear()
         Dim align As New DataGridViewCellStyle()
         align.Alignment = DataGridViewContentAlignment.MiddleRight
-        Dim column1 As New DataGridViewTextBoxColumn()
+        Dim column1 As DataGridViewTextBoxColumn
         column1 = New DataGridViewTextBoxColumn
         column1.HeaderText = "IdProdOrdine"
         column1.Visible = False
@@ -349,7 +349,7 @@ Partial Public Class Fattura
         dgrPagamenti.Columns.Clear()
         Dim align As New DataGridViewCellStyle()
         align.Alignment = DataGridViewContentAlignment.MiddleRight
-        Dim column1 As New DataGridViewTextBoxColumn()
+        Dim column1 As DataGridViewTextBoxColumn
         ' fillPagamento relies on this column order: index 3 scadenza, 4 importo, 6 note, 7
         ' saldato, 8 payment type id.
         column1 = New DataGridViewTextBoxColumn

@@ -120,7 +120,7 @@ Partial Public Class Fattura
 
                 ' The key has the form "row type|document id". Part 0 goes to the row-type cell
                 ' and part 1 to the document cell.
-                Dim openJsonBodyFirstSplit() As String = CType(CboDocCliente.SelectedItem, PrivateModels.KeyValuePairString).Key.Split("|"c)
+                Dim partiChiave() As String = CType(CboDocCliente.SelectedItem, PrivateModels.KeyValuePairString).Key.Split("|"c)
                 NewRiga.Cells(indice).Value = "" 'id pordotto
                 indice += 1
                 NewRiga.Cells(indice).Value = "" 'id prodotto attributo?
@@ -143,8 +143,8 @@ Partial Public Class Fattura
                     NewRiga.Cells(10).Value = "" 'id aliquota iva
                 End If
                 NewRiga.Cells(12).Value = txtLordo.Text 'lordo
-                NewRiga.Cells(IndexColDDT).Value = openJsonBodyFirstSplit(1) 'iddddt
-                NewRiga.Cells(IndexColTipoRow).Value = openJsonBodyFirstSplit(0) 'tipo riga
+                NewRiga.Cells(IndexColDDT).Value = partiChiave(1) 'iddddt
+                NewRiga.Cells(IndexColTipoRow).Value = partiChiave(0) 'tipo riga
             Else
 
                 ' The product ids are stored only for search-picked products. Free text leaves the
@@ -227,7 +227,7 @@ Partial Public Class Fattura
 
             RefreshTotali()
 
-            If IdSottoTipoFattura <> 4 Then
+            If IdSottoTipoFattura <> TipoStatoOrdineEntity.Fatturato Then
                 DisabilitaInsertDocumenti(False)
 
                 DisabilitaInsertProdotti(True)
@@ -499,7 +499,7 @@ Partial Public Class Fattura
                 Dim idTipoDocumento As Integer = Utility.TryParse(dgrProdotti.Rows.Item(e.RowIndex).Cells(IndexColDDT).Value, 0)
 
 
-                If (idTipoRowProdotto <> 1 AndAlso idTipoRowProdotto <> 5 AndAlso idTipoRowProdotto <> 4) Then
+                If (idTipoRowProdotto <> RigaDocTypeEntity.Riga AndAlso idTipoRowProdotto <> RigaDocTypeEntity.TestoLibero AndAlso idTipoRowProdotto <> RigaDocTypeEntity.Fatture) Then
 
                     ' Only rows already saved (id above 0) are queued for deletion. New rows have
                     ' id 0.
@@ -564,7 +564,7 @@ Partial Public Class Fattura
 
             Dim percentualeIva As Decimal = Utility.tryparseDecimal(Me.CboIva.SelectedValue, -1)
 
-            If IdSottoTipoFattura = 4 Then
+            If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
                 If percentualeIva > 0 Then
                     ' For example, a gross of 122.00 at 22 gives 100.0000.
                     txt_Imponibile.Text = Utility.EuroOut(Utility.tryparseDecimal(txtLordo.Text, 0) / (1 + percentualeIva / 100), 4)
@@ -619,10 +619,8 @@ Partial Public Class Fattura
         GeneraNumeroFattura()
     End Sub
 
-    Private Sub picAddProduttore_Click(sender As Object, e As EventArgs)
-        Dim CurrentId As Integer = Utility.TryParse(cboNumerazione.SelectedValue, 0)
-
-        Dim IdToload As Integer = CurrentId
+    Private Sub picgestnumerazione_Click(sender As Object, e As EventArgs)
+        Dim IdToload As Integer = Utility.TryParse(cboNumerazione.SelectedValue, 0)
 
 
         Dim frm As New FrmNumerazioneDocumenti
@@ -640,9 +638,9 @@ Partial Public Class Fattura
             ' top of the list so the invoice keeps it.
             If Utility.TryParse(cboNumerazione.SelectedValue, 0) = 0 Then
                 Dim repo = New RepoNumerazioneDocumenti
-                Dim listino = repo.ListaNumerazioneDocumentiAttivi(tipologia)
-                listino.Insert(0, repo.getNumerazioneDocumento(IdToload))
-                cboNumerazione.DataSource = listino
+                Dim listaNumerazioni = repo.ListaNumerazioneDocumentiAttivi(tipologia)
+                listaNumerazioni.Insert(0, repo.getNumerazioneDocumento(IdToload))
+                cboNumerazione.DataSource = listaNumerazioni
                 repo = Nothing
                 Utility.SetDropDownValueNumerazioneDocumenti(cboNumerazione, IdToload)
             End If
@@ -704,24 +702,23 @@ Partial Public Class Fattura
 
 
     Private Sub AddSpese_Click(sender As Object, e As EventArgs)
-        Dim idListino As Integer = Utility.TryParse(Me.CboSpese.SelectedValue, 0)
+        Dim idSpese As Integer = Utility.TryParse(Me.CboSpese.SelectedValue, 0)
         Dim frm As New FrmSpese()
         frm.ShowDialog()
 
-        Dim IdToLoad As Integer = idListino
         LoadSpese()
 
-        Utility.SetDropDownValueSpese(Me.CboSpese, idListino)
-        If (IdToLoad > 0) Then
+        Utility.SetDropDownValueSpese(Me.CboSpese, idSpese)
+        If (idSpese > 0) Then
             ' If the previous charge is no longer among the active ones, it is put back at the top
             ' of the list so the selection keeps it.
             If Utility.TryParse(Me.CboSpese.SelectedValue, 0) = 0 Then
                 Dim repo = New RepoSpese
-                Dim listino = repo.ListaSpeseAttivi()
-                listino.Insert(0, repo.getSpese(IdToLoad))
-                CboSpese.DataSource = listino
+                Dim listaSpese = repo.ListaSpeseAttivi()
+                listaSpese.Insert(0, repo.getSpese(idSpese))
+                CboSpese.DataSource = listaSpese
                 repo = Nothing
-                Utility.SetDropDownValueSpese(Me.CboSpese, IdToLoad)
+                Utility.SetDropDownValueSpese(Me.CboSpese, idSpese)
             End If
         End If
 

@@ -37,7 +37,7 @@ Partial Public Class Fattura
         AddHandler cmdSaveProdotti.Click, AddressOf cmdSaveProdotti_Click
         AddHandler dgrProdotti.CellDoubleClick, AddressOf dgrProdotti_CellDoubleClick
         AddHandler dgrProdotti.CellClick, AddressOf dgrIndirizzi_CellClick
-        AddHandler picgestnumerazione.Click, AddressOf picAddProduttore_Click
+        AddHandler picgestnumerazione.Click, AddressOf picgestnumerazione_Click
         AddHandler AddGruppi.Click, AddressOf AddGruppi_Click
         AddHandler AddSpese.Click, AddressOf AddSpese_Click
     End Sub
@@ -60,11 +60,11 @@ Partial Public Class Fattura
 
             ' Goods travel with transport documents, orders and accompanying invoices only.
             IBPagamenti = True
-            IBSpedizione = tipologia = 6 OrElse tipologia = 7 OrElse IdSottoTipoFattura = 2
+            IBSpedizione = tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto OrElse tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine OrElse IdSottoTipoFattura = PrivateModels.Enum.SottoTipoFattura.Accompagnatoria
             If Not IBSpedizione Then tabExtras.TabPages.Remove(tabSpedizione)
-            pnlTracking.Visible = tipologia = 7
-            pnlDataArrivo.Visible = tipologia = 7
-            pnl_tipodoctrasporto.Visible = tipologia = 6 AndAlso Utility.TryParse(New Setting("VISTIPODDT").getValore(), False)
+            pnlTracking.Visible = tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine
+            pnlDataArrivo.Visible = tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine
+            pnl_tipodoctrasporto.Visible = tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto AndAlso Utility.TryParse(New Setting("VISTIPODDT").getValore(), False)
             Chk_RegimeMinimi.Visible = Utility.TryParse(New Setting("ABIREGCONMIN").getValore(), 0) > 0
             Chk_RegimeMinimi.Checked = Chk_RegimeMinimi.Visible AndAlso Utility.TryParse(New Setting("REGCONMIN").getValore(), False)
 
@@ -107,7 +107,7 @@ Partial Public Class Fattura
                 If IdSottoTipoFattura > 0 Then Me.Text = db.Bas_SottoTipoFattura.Where(Function(c) c.IdSTFattura = IdSottoTipoFattura).Select(Function(c) c.DesSTFattura).FirstOrDefault
             End Using
             lblTotaleFattura.Text = "Totale " & Me.Text
-            If tipologia = 7 Then
+            If tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine Then
                 Pnl_StatoOrdine.Visible = True
                 pnlDataConsegna.Visible = True
                 tabExtras.TabPages.Item(1).Text = "Scadenze"
@@ -133,9 +133,9 @@ Partial Public Class Fattura
 
             ' A stored invoice can be credited, a stored quote confirmed as an order, a stored order
             ' or transport document billed.
-            btnNotaCredito.Visible = tipologia = 1 AndAlso idOrdine > 0
-            btnEmettiOrdine.Visible = tipologia = 3 AndAlso idOrdine > 0
-            btnEmettiFattura.Visible = (tipologia = 6 OrElse tipologia = 7) AndAlso idOrdine > 0
+            btnNotaCredito.Visible = tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita AndAlso idOrdine > 0
+            btnEmettiOrdine.Visible = tipologia = PrivateModels.Enum.TipologiaDocumenti.Preventivo AndAlso idOrdine > 0
+            btnEmettiFattura.Visible = (tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto OrElse tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine) AndAlso idOrdine > 0
             ClearIndirizzo()
             RefreshTotali()
             ClearPagamento()
@@ -220,7 +220,7 @@ Partial Public Class Fattura
             dtDataArrivo.Checked = Not IsDBNull(dr("DataArrivo"))
             If dtDataArrivo.Checked Then dtDataArrivo.Value = dr("DataArrivo")
         End If
-        If tipologia = 7 Then
+        If tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine Then
             _IdStatoOrdineCorrente = Utility.TryParse(dr("IdStOrdineImport"), 0S)
             Utility.SetDropDownValuePair(CboStatoOrdine, _IdStatoOrdineCorrente)
             If Not IsDBNull(dr("DataSca")) Then dtDataConsegna.Value = dr("DataSca")
@@ -312,7 +312,7 @@ Partial Public Class Fattura
         Dim NumDoc As New RepoNumerazioneDocumenti
         ' Credit notes numbered with the invoices (FLGNUMNOTECREDITO off) take the invoices' series,
         ' so that RepoOrdini.getNewProgressivo counts both in one sequence.
-        cboNumerazione.DataSource = NumDoc.ListaNumerazioneDocumentiAttivi(If(tipologia = 2 AndAlso Not NumeraSeparatamenteNCF, 1, tipologia))
+        cboNumerazione.DataSource = NumDoc.ListaNumerazioneDocumentiAttivi(If(tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito AndAlso Not NumeraSeparatamenteNCF, PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita, tipologia))
     End Sub
 
     Sub LoadSpese()
@@ -388,7 +388,7 @@ Partial Public Class Fattura
         If Utility.TryParse(cboIndirizzoFatturazione.SelectedValue, 0) <= 0 Then sErr &= vbCrLf & " - Selezionare indirizzo di fatturazione"
         If IBSpedizione AndAlso Utility.TryParse(cboIndirizzoDestinazione.SelectedValue, 0) <= 0 Then sErr &= vbCrLf & " - Selezionare indirizzo di destinazione"
         If Utility.TryParse(CboSpese.SelectedValue, 0) > 0 AndAlso Utility.TryParse(CboIvaSpese.SelectedValue, -1) = -1 Then sErr &= vbCrLf & " - Selezionare Iva Spese"
-        If tipologia = 7 AndAlso CboStatoOrdine.SelectedItem Is Nothing Then sErr &= vbCrLf & " - Stato Ordine"
+        If tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine AndAlso CboStatoOrdine.SelectedItem Is Nothing Then sErr &= vbCrLf & " - Stato Ordine"
 
         If sErr <> "" Then
             MessageBox.Show("Impossibile procedere a causa dei seguenti motivi:" & sErr, Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -460,7 +460,7 @@ Partial Public Class Fattura
             If IdDDT = 0 OrElse IdDDT = Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColDDT).Value, 0) Then
                 Dim idDettaglio As Integer = Utility.TryParse(dgrProdotti.Rows(i).Cells(0).Value, 0)
                 If idDettaglio > 0 Then ListaDelProdotti.Add(idDettaglio)
-                If tipologia = 1 AndAlso Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, -1) = RigaDocTypeEntity.Fatture Then
+                If tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita AndAlso Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, -1) = RigaDocTypeEntity.Fatture Then
                     ListaBonificaFattAcconto.Add(Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexOrdineOriginarioFAcconto).Value, 0L))
                 End If
                 dgrProdotti.Rows.RemoveAt(i)
@@ -760,7 +760,7 @@ Partial Public Class Fattura
             Dim cellulare = db.IndirizzoCliente.Where(Function(c) c.idIndirizzoCliente = idIndirizzoSpedizione).Select(Function(c) c.Cel).FirstOrDefault
             Dim idLang As Short = Utility.LinguadiRiferimento
             For Each t In db.Bas_EmailTemplateLang.Where(Function(c) c.Id_Template = stato.Id_EmailTemplate.Value AndAlso c.Id_Lang = idLang).ToList
-                Dim richiesta As Boolean = If(t.Id_TipoAzione = 2, stato.Flg_SendEmail, t.Id_TipoAzione = 3 AndAlso stato.Flg_SendSms)
+                Dim richiesta As Boolean = If(t.Id_TipoAzione = GSModel.Enum.TipoAzione.Email, stato.Flg_SendEmail, t.Id_TipoAzione = GSModel.Enum.TipoAzione.Sms AndAlso stato.Flg_SendSms)
                 If Not (If(IdTipoAzione = 0, richiesta, IdTipoAzione = t.Id_TipoAzione)) Then Continue For
                 Dim oggetto As String = Utility.TryParse(t.Oggetto, "")
                 Dim testo As String = Utility.TryParse(t.Testo, "")
@@ -772,9 +772,9 @@ Partial Public Class Fattura
                     .NomeAzione = "Ordine " & txtNumeroFattura.Text & cboNumerazione.Text & ": " & CboStatoOrdine.Text,
                     .IdTipoAzione = t.Id_TipoAzione, .OggettoAzione = oggetto, .TestoAzione = testo,
                     .DataAzione = Date.Now, .DataIns = Date.Now, .IdCliente = idCliente, .IdOrdine = idOrdine,
-                    .Email = If(t.Id_TipoAzione = 2, cliente.email, Nothing),
-                    .Cellulare = If(t.Id_TipoAzione = 3, If(cellulare, cliente.cell), Nothing),
-                    .IdAccountEmail = If(t.Id_TipoAzione = 2, 2S, CType(Nothing, Short?))})
+                    .Email = If(t.Id_TipoAzione = GSModel.Enum.TipoAzione.Email, cliente.email, Nothing),
+                    .Cellulare = If(t.Id_TipoAzione = GSModel.Enum.TipoAzione.Sms, If(cellulare, cliente.cell), Nothing),
+                    .IdAccountEmail = If(t.Id_TipoAzione = GSModel.Enum.TipoAzione.Email, 2S, CType(Nothing, Short?))})
             Next
             db.SaveChanges()
         End Using
