@@ -59,7 +59,7 @@ Partial Public Class FatturaAcquisto
             Me.tabExtras.SelectedIndex = 1
         End If
         Select Case Idtipologia
-            Case 4 'fatture
+            Case TipoFattura.FatturaAcquisto 'fatture
                 ' The return button appears only for an invoice that is already saved.
                 If IdFattura > 0 Then
                     btnEmettiResoFornitore.Visible = True
@@ -71,7 +71,7 @@ Partial Public Class FatturaAcquisto
                 Me.Height = 580
                 pnldestinazione.Visible = False
                 pnlDati.Location = New Point(pnlDati.Location.X, 70)
-            Case 5
+            Case TipoFattura.BollaReso
                 txt_RSRifFattura.Visible = True
                 Me.Text = "Bolla di reso"
                 lblDataFattura.Text = "Data reso"
@@ -117,7 +117,7 @@ Partial Public Class FatturaAcquisto
         End If
 
         ' Only return slips (type 5) require a destination address.
-        If Me.Idtipologia = 5 Then
+        If Me.Idtipologia = TipoFattura.BollaReso Then
             If Me.cboIndirizzoDestinazione.SelectedValue Is Nothing OrElse Me.cboIndirizzoDestinazione.SelectedValue <= 0 Then
                 b += vbNewLine + " - Selezionare indirizzo di destinazione"
             End If

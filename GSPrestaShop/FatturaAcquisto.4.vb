@@ -44,20 +44,18 @@ Partial Public Class FatturaAcquisto
             Dim idtipomovimento As Integer = -1
             Dim Segno As Boolean = False
 
-            causale = ""
-
             ' 4 is a purchase invoice and 5 a return note (see the messages at the end). Any other
             ' value leaves Segno False.
             Select Case Idtipologia
-                Case 5
+                Case TipoFattura.BollaReso
                     Segno = False
                     idtipomovimento = 1
-                Case 4
+                Case TipoFattura.FatturaAcquisto
                     Segno = True
                     idtipomovimento = 1
             End Select
 
-            Dim ListaDelNuoviPagamenti As New List(Of Pagamento)
+            Dim listaNuoviPagamenti As New List(Of Pagamento)
 
             Using db As New GSDataModel
                 Using dbTran = db.Database.BeginTransaction
@@ -83,11 +81,11 @@ Partial Public Class FatturaAcquisto
 
 
                         ' Only return notes carry a destination address.
-                        If Me.Idtipologia = 5 Then
+                        If Me.Idtipologia = TipoFattura.BollaReso Then
                             FatturaToRet.IdIndirizzoSpedizione = Utility.TryParse(cboIndirizzoDestinazione.SelectedValue, 0)
                         End If
 
-                        Dim listaProdotto As New List(Of MovimentoMagazzino)
+                        Dim listaMovimenti As New List(Of MovimentoMagazzino)
                         Dim listalog As New List(Of Log_MovimentiMagazzino)
 
                         ' Cells are read by fixed position: 0 id, 6 quantity, 7 unit price, 8 VAT,
@@ -154,7 +152,7 @@ Partial Public Class FatturaAcquisto
 
                             ' Only rows of type 1 whose product has FlgMovMagazzino = 1 create or
                             ' change stock movements.
-                            If IdColTipoRow = 1 Then
+                            If IdColTipoRow = RigaDocTypeEntity.Riga Then
                                 Dim repoProd As New RepoProdotti
 
                                 Dim prodotto As ProdottiLista = (From c In repoProd.ListaProdottiListe Where c.idProdotto = idProdotto).FirstOrDefault
@@ -184,7 +182,7 @@ Partial Public Class FatturaAcquisto
 
                                         ' Collected here and added to the context only after the
                                         ' payment loop. They are written by the final SaveChanges.
-                                        listaprodotto.Add(movimento)
+                                        listaMovimenti.Add(movimento)
                                         ' The log entry is dated now, not with the document date
                                         ' used on the movement.
                                         listalog.Add(New Log_MovimentiMagazzino With {
@@ -265,7 +263,7 @@ Partial Public Class FatturaAcquisto
 
                                 nuovopagamento = pagamento
 
-                                ListaDelNuoviPagamenti.Add(nuovopagamento)
+                                listaNuoviPagamenti.Add(nuovopagamento)
                             Else
 
                                 With nuovopagamento
@@ -279,8 +277,8 @@ Partial Public Class FatturaAcquisto
                             End If
                         Next
 
-                        db.Pagamento.AddRange(ListaDelNuoviPagamenti)
-                        db.MovimentoMagazzino.AddRange(listaProdotto)
+                        db.Pagamento.AddRange(listaNuoviPagamenti)
+                        db.MovimentoMagazzino.AddRange(listaMovimenti)
 
                         ' Deleted lines are logged with the opposite sign of this document type,
                         ' so the log entry cancels the movement that was removed.
@@ -346,7 +344,7 @@ Partial Public Class FatturaAcquisto
                 Me.ListaDelPagamenti.Clear()
                 Me.ListaDelProdotti.Clear()
             Else
-                If Me.Idtipologia = 4 Then
+                If Me.Idtipologia = TipoFattura.FatturaAcquisto Then
                     MessageBox.Show("Fattura modificata con successo!", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     MessageBox.Show("Bolla di reso modificata con successo!", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)

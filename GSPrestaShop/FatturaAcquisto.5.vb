@@ -22,7 +22,7 @@ Partial Public Class FatturaAcquisto
     Private Sub InsertFattura(IbStampa As Boolean)
         Try
 
-            Dim data As DateTime = Convert.ToDateTime(dtpData.Value)
+            Dim data As DateTime = dtpData.Value
             Dim IdFornitore As Integer = Utility.TryParse(cboProvenienzaFornitore.SelectedValue, 0)
             ' Used as the scadenza of every stock movement. Day and month are both 01, so the
             ' parse gives 1 January 1900 whichever day/month order the culture uses.
@@ -39,7 +39,7 @@ Partial Public Class FatturaAcquisto
             Dim daSaldare As Decimal = Utility.tryparseDecimal(lblDaSaldare.Text, 0)
             Dim saldato As Decimal = Utility.tryparseDecimal(lblSaldato.Text, 0)
 
-            Dim listadelpagamenti As New List(Of Pagamento)
+            Dim listaNuoviPagamenti As New List(Of Pagamento)
             Using db As New GSDataModel
                 ' Every SaveChanges below runs inside this transaction, so header and line rows
                 ' can get database ids early and still be discarded together if a later step
@@ -76,11 +76,10 @@ Partial Public Class FatturaAcquisto
                         ' payments and stock movements all need it as their foreign key.
                         db.SaveChanges()
                         IdFattura = Acquisto.idFatturaAcquisto
-                        Dim listadelMovimenti As New List(Of MovimentoMagazzino)
+                        Dim listaMovimenti As New List(Of MovimentoMagazzino)
                         Dim causale As String = ""
                         Dim TipoMovimento As Integer = -1
                         Dim segno As Boolean
-                        causale = ""
                         ' Purchase invoice and supplier return differ only in segno (True loads
                         ' stock, False unloads it). Any other type keeps segno False and
                         ' TipoMovimento -1.
@@ -125,7 +124,7 @@ Partial Public Class FatturaAcquisto
                             db.SaveChanges()
                             ' Only product rows (IdTipoRow 1) can move stock. Free-text rows (5)
                             ' are stored as invoice lines only.
-                            If IdTipoRow = 1 Then
+                            If IdTipoRow = RigaDocTypeEntity.Riga Then
 
                                 '' carico Magazzino
                                 Dim repoprodotto As RepoProdotti = New RepoProdotti()
@@ -137,7 +136,7 @@ Partial Public Class FatturaAcquisto
                                 ' no stock movement or log row.
                                 If DefaultProduct.FlgMovMagazzino = 1 Then
 
-                                    listadelMovimenti.Add(New MovimentoMagazzino With {
+                                    listaMovimenti.Add(New MovimentoMagazzino With {
                                         .IdFAProdotto = Prodotto.IdFAProdotto,
                                         .DesMovimento = Nomeproodotto,
                                         .idProdotto = DefaultProduct.idProdotto,
@@ -187,14 +186,14 @@ Partial Public Class FatturaAcquisto
                         .note = note1,
                         .id_shop = Acquisto.id_shop
                         }
-                            listadelpagamenti.Add(pagamento)
+                            listaNuoviPagamenti.Add(pagamento)
 
                         Next
 
                         ' Payments and movements are only queued here. The single SaveChanges that
                         ' follows writes them, so they are never half-saved.
-                        db.Pagamento.AddRange(listadelpagamenti)
-                        db.MovimentoMagazzino.AddRange(listadelMovimenti)
+                        db.Pagamento.AddRange(listaNuoviPagamenti)
+                        db.MovimentoMagazzino.AddRange(listaMovimenti)
                         db.Log_MovimentiMagazzino.AddRange(LogListaMovimenti)
 
                         '' se tutto è andato a buon fine
@@ -213,8 +212,7 @@ Partial Public Class FatturaAcquisto
 
 
             ' When saving for printing, the detail lists are reloaded from the database instead of
-            ' showing a confirmation. Me. names the form's queue of deleted payments (a return keeps
-            ' those of its invoice), not the local list of new ones.
+            ' showing a confirmation.
             If IbStampa Then
                 LoadDettaglioProdotti()
                 LoadDettagliPagamenti()
@@ -274,7 +272,7 @@ Partial Public Class FatturaAcquisto
             ' One right-aligned style is shared by all numeric columns.
             Dim lDataGridViewCellStyle As DataGridViewCellStyle = New DataGridViewCellStyle()
             lDataGridViewCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            Dim lDataGridViewTextBoxColumn As DataGridViewTextBoxColumn = New DataGridViewTextBoxColumn
+            Dim lDataGridViewTextBoxColumn As DataGridViewTextBoxColumn
         lDataGridViewTextBoxColumn = New DataGridViewTextBoxColumn
             lDataGridViewTextBoxColumn.HeaderText = "IdFAProdotto"
             lDataGridViewTextBoxColumn.Visible = False
@@ -540,9 +538,9 @@ Partial Public Class FatturaAcquisto
     Sub LoadContoSpese()
         CboContoSpese.DisplayMember = "Value"
         CboContoSpese.ValueMember = "Key"
-        Dim repoNazione As RepoContoSpese = New RepoContoSpese()
-        CboContoSpese.DataSource = repoNazione.ListaContoSpese
-        repoNazione = Nothing
+        Dim repoContoSpese As RepoContoSpese = New RepoContoSpese()
+        CboContoSpese.DataSource = repoContoSpese.ListaContoSpese
+        repoContoSpese = Nothing
     End Sub
 
     Sub LoadPagamenti()

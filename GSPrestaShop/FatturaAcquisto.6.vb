@@ -212,7 +212,7 @@ Partial Public Class FatturaAcquisto
             ' Type 5 is the return slip, as set in btnEmettiResoFornitore_Click. The supplier's
             ' addresses have to be loaded before the saved shipping address can be selected, and
             ' then its text is shown.
-            If Idtipologia = 5 Then
+            If Idtipologia = TipoFattura.BollaReso Then
                 Me.cboProvenienzaFornitore_SelectedIndexChanged(Nothing, Nothing)
                 Utility.SetDropDownValuePair(Me.cboIndirizzoDestinazione, Utility.TryParse(dr("IdIndirizzoSpedizione"), 0))
                 Me.cboIndirizzoDestinazione_SelectedIndexChanged(Nothing, Nothing)
@@ -309,7 +309,7 @@ Partial Public Class FatturaAcquisto
             IdFatturaRelativa = IdFattura
             IdFattura = 0
             txtNumeroFattura.TextAlign = HorizontalAlignment.Right
-            Idtipologia = 5
+            Idtipologia = TipoFattura.BollaReso
             dtpData.Value = DateTime.Now
             LoadNumerazione()
             GeneraNumeroFattura()
@@ -368,7 +368,7 @@ Partial Public Class FatturaAcquisto
 
     Private Sub cboProvenienzaFornitore_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboProvenienzaFornitore.SelectedIndexChanged
         Try
-            If Idtipologia = 5 Then
+            If Idtipologia = TipoFattura.BollaReso Then
                 ' Display and value members are set before the data source so the bound list uses
                 ' them.
                 cboIndirizzoDestinazione.DisplayMember = "Value"
@@ -421,16 +421,15 @@ Partial Public Class FatturaAcquisto
         frm.IdTipologia = Idtipologia
         frm.ShowDialog()
         LoadNumerazione()
-        Dim idNumDoc As Integer = idNumerazione
-        Utility.SetDropDownValueNumerazioneDocumenti(cboNumerazione, idNumDoc)
-        If idNumDoc > 0 Then
+        Utility.SetDropDownValueNumerazioneDocumenti(cboNumerazione, idNumerazione)
+        If idNumerazione > 0 Then
             If Utility.TryParse(cboNumerazione.SelectedValue, 0) = 0 Then
                 Dim repoNumerazioneDocumenti As New RepoNumerazioneDocumenti
                 Dim ListaNumerazioneTipologia As List(Of NumerazioneDocumenti) = repoNumerazioneDocumenti.ListaNumerazioneDocumentiAttivi(Idtipologia)
-                ListaNumerazioneTipologia.Insert(0, repoNumerazioneDocumenti.getNumerazioneDocumento(idNumDoc))
+                ListaNumerazioneTipologia.Insert(0, repoNumerazioneDocumenti.getNumerazioneDocumento(idNumerazione))
                 cboNumerazione.DataSource = ListaNumerazioneTipologia
                 repoNumerazioneDocumenti = Nothing
-                Utility.SetDropDownValueNumerazioneDocumenti(cboNumerazione, idNumDoc)
+                Utility.SetDropDownValueNumerazioneDocumenti(cboNumerazione, idNumerazione)
             End If
         End If
         txt_protocollo.Text = CStr(protocollo)
@@ -453,9 +452,9 @@ Partial Public Class FatturaAcquisto
                 Dim dr As DialogResult = MessageBox.Show("Sicuro di voler procedere con la cancellazione?", Utility.projectName,
                                                             MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 If dr = Windows.Forms.DialogResult.No Then Exit Sub
-                Dim IdTrasfDettaglio As Integer = Utility.TryParse(dgrPagamenti.Rows(e.RowIndex).Cells(0).Value, 0)
-                If IdTrasfDettaglio > 0 Then
-                    ListaDelPagamenti.Add(IdTrasfDettaglio)
+                Dim idPagamento As Integer = Utility.TryParse(dgrPagamenti.Rows(e.RowIndex).Cells(0).Value, 0)
+                If idPagamento > 0 Then
+                    ListaDelPagamenti.Add(idPagamento)
                 End If
                 ' Column 7 holds "Si" for settled payments, and only those amounts (column 4) are
                 ' part of TotaleSaldato.

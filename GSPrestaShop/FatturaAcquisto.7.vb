@@ -90,7 +90,7 @@ Partial Public Class FatturaAcquisto
         ' Modalità, 6 Note, 7 Saldato, 8 IdTipoPagamento. LoadDettagliPagamenti, fillPagamento and
         ' the prefill loops read cells by these indexes, so adding or moving a column means
         ' updating all of them.
-        Dim IdCol As New DataGridViewTextBoxColumn
+        Dim IdCol As DataGridViewTextBoxColumn
         IdCol = New DataGridViewTextBoxColumn
         IdCol.HeaderText = "idPagamento"
         IdCol.Visible = False
@@ -150,7 +150,7 @@ Partial Public Class FatturaAcquisto
         Using DbGS As New GSDataModel
             ' The inner join with TipoPagamento lists only payments whose type exists.
             ' Soft-deleted payments are left out.
-            For Each ProdFat In (From o In DbGS.Pagamento
+            For Each pagamento In (From o In DbGS.Pagamento
                                  Join p In DbGS.TipoPagamento On o.idTipoPagamento Equals p.idTipoPagamento
                                  Where o.idFatturaAcquisto = CDec(IdFattura) AndAlso Not o.softdeleted
                                  Select idPagamento = o.idPagamento, importo = o.importo,
@@ -159,26 +159,26 @@ Partial Public Class FatturaAcquisto
                 Dim dgrRow As New DataGridViewRow
                 dgrRow.CreateCells(dgrPagamenti)
                 Dim ris As Integer = 0
-                dgrRow.Cells(ris).Value = ProdFat.idPagamento
+                dgrRow.Cells(ris).Value = pagamento.idPagamento
                 ' Skips the two icon columns, so the date lands in column 3.
                 ris += 3
-                dgrRow.Cells(ris).Value = DateOutput(ProdFat.data)
+                dgrRow.Cells(ris).Value = DateOutput(pagamento.data)
                 ris += 1
-                dgrRow.Cells(ris).Value = EuroOut(tryparseDecimal(ProdFat.importo), "2")
-                If ProdFat.saldato Then
+                dgrRow.Cells(ris).Value = EuroOut(tryparseDecimal(pagamento.importo), "2")
+                If pagamento.saldato Then
                     ' Only paid payments count here. The prefill loops instead sum every listed
                     ' row in column 4. With a 1000 total, 300 paid and 200 unpaid, the label shows
                     ' 700 due but the amount field is prefilled with 500.
-                    TotaleSaldato += ProdFat.importo
+                    TotaleSaldato += pagamento.importo
                 End If
                 ris += 1
-                dgrRow.Cells(ris).Value = ProdFat.nome
+                dgrRow.Cells(ris).Value = pagamento.nome
                 ris += 1
-                dgrRow.Cells(ris).Value = ProdFat.note
+                dgrRow.Cells(ris).Value = pagamento.note
                 ris += 1
-                dgrRow.Cells(ris).Value = ConvertBitToString(CType(BoolToInt(ProdFat.saldato), Short))
+                dgrRow.Cells(ris).Value = ConvertBitToString(CType(BoolToInt(pagamento.saldato), Short))
                 ris += 1
-                dgrRow.Cells(ris).Value = ProdFat.idTipoPagamento
+                dgrRow.Cells(ris).Value = pagamento.idTipoPagamento
                 dgrPagamenti.Rows.Add(dgrRow)
             Next
         End Using
@@ -203,9 +203,9 @@ Partial Public Class FatturaAcquisto
         ' Index 0 counts as no supplier. The prompt appears only when the user typed text that
         ' matches no entry.
         If cboProvenienzaFornitore.SelectedIndex <= 0 AndAlso cboProvenienzaFornitore.Text <> "" Then
-            Dim sourceRiga As DialogResult = MessageBox.Show("Fornitore non presente, lo si vuole inserire?", Utility.projectName, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+            Dim risposta As DialogResult = MessageBox.Show("Fornitore non presente, lo si vuole inserire?", Utility.projectName, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
             ' Answering No does not cancel validation, and the typed text stays.
-            If sourceRiga = Windows.Forms.DialogResult.No Then
+            If risposta = Windows.Forms.DialogResult.No Then
                 Exit Sub
             Else
                 Dim newForm As New FrmFornitori(True)
