@@ -30,7 +30,7 @@ Public Class FrmEleRecesso
             Dim IdDocumento As Int32 = Utility.TryParse(sender.Tag, 0)
             Dim frmFatture As New Fattura
             frmFatture.idOrdine = 0
-            frmFatture.tipologia = 1
+            frmFatture.tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
             frmFatture.IdSottoTipoFattura = IdDocumento
             frmFatture.ShowDialog()
         Catch ex As Exception
@@ -287,7 +287,7 @@ Public Class FrmEleRecesso
                     Else
                         ' The column's own link cell: Mono adds no row whose cell was replaced.
                         Dim c9 As DataGridViewCell = riga.Cells(idriga)
-                        Dim temp = CType(Collegati, String).Split("|")
+                        Dim temp = Collegati.Split("|")
                         If temp.Length = 1 Then
                             c9.Value = temp(0)
                         Else
@@ -459,7 +459,7 @@ Public Class FrmEleRecesso
 
                 ' With no "?" there is one document, so it opens straight away. MenuClick reads
                 ' the id from the cell's own Tag.
-                Dim temp1 = CType(Collegati, String).Split("?")
+                Dim temp1 = Collegati.Split("?")
                 If temp1.Length = 1 Then
                     MenuClick(dgLista.Rows(e.RowIndex).Cells(c), Nothing)
                     Exit Sub
@@ -469,7 +469,7 @@ Public Class FrmEleRecesso
                 ' The list ends with "?", so the last split piece is empty and is skipped. For
                 ' example, "A!10?B!11?" splits into 3 pieces and the menu gets 2 items.
                 For i As Integer = 0 To temp1.Length - 2
-                    Dim temp = CType(temp1(i), String).Split("!")
+                    Dim temp = temp1(i).Split("!")
                     Dim MItem As New MenuItem(temp(0), AddressOf MenuClick)
                     MItem.Tag = temp(1)
                     MenuDocumenti.MenuItems.Add(MItem)

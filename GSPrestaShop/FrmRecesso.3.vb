@@ -96,7 +96,7 @@ Partial Public Class FrmRecesso
         Try
             For i = 0 To dgrProdotti.RowCount - 1
                 Dim r = dgrProdotti.Rows(i)
-                If Utility.TryParse(r.Cells(IndexColTipoRow).Value, 0) <> 1 AndAlso r.Cells(IndexColDDT).Value = IdDocCliente Then
+                If Utility.TryParse(r.Cells(IndexColTipoRow).Value, 0) <> RigaDocTypeEntity.Riga AndAlso r.Cells(IndexColDDT).Value = IdDocCliente Then
                     r.Cells(IndexStOrdineCollegato).Value = 3
                 End If
             Next

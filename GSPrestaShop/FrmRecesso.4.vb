@@ -366,8 +366,8 @@ Partial Public Class FrmRecesso
                                 End If
                                 ' Only new rows (idProdOrdine 0) get a DDT link, so saving the
                                 ' same document again does not add the link twice. Row type 1 is
-                                ' the deposit row and never gets a link.
-                                If TipoRiga <> 1 Then
+                                ' a product row and never gets a link.
+                                If TipoRiga <> RigaDocTypeEntity.Riga Then
                                     If idProdOrdine = 0 Then
                                         gsdb.Ass_DDT_Fatture.Add(New Ass_DDT_Fatture With {.IdDDT = idDDT, .IdFattura = idOrdine})
                                     End If
@@ -409,7 +409,7 @@ Partial Public Class FrmRecesso
                             End If
                             ' Type 8 is the withdrawal document. Conversation messages are saved
                             ' only for this type.
-                            If tipologia = 8 Then 'Recesso
+                            If tipologia = PrivateModels.Enum.TipologiaDocumenti.Recesso Then 'Recesso
                                 For Each r As DataGridViewRow In dgrConversazioni.Rows
                                     Dim idMessaggio As Integer = Utility.TryParse(r.Cells(2).Value, 0)
                                     Dim TestoMessaggio As String = Utility.TryParse(r.Cells(4).Value, "")
@@ -567,7 +567,7 @@ Partial Public Class FrmRecesso
                             ordine.idCliente = idCliente
                             ordine.idIndirizzoFatturazione = idIndFatt
                             ordine.idIndirizzoSpedizione = IIf(idIndSped = 0, Nothing, idIndSped)
-                            ' This value is replaced at 494, where 0 becomes Nothing.
+                            ' This value is replaced below, where 0 becomes Nothing.
                             ordine.idListino = Listino
                             ordine.note = Note
                             ordine.ImportoSpese = Spese
@@ -617,7 +617,7 @@ Partial Public Class FrmRecesso
                             ' as its foreign key.
                             gsdb.SaveChanges()
                             ' The form field now holds the new key, so a failure after this point
-                            ' must restore it (see 656).
+                            ' must restore it (see the Catch below).
                             idOrdine = ordine.idOrdine
 
                             For Each r As DataGridViewRow In dgrProdotti.Rows
@@ -668,9 +668,9 @@ Partial Public Class FrmRecesso
                                                                                     , .idCliente = idCliente, .idDocumentoVendita = idOrdine, .prezzoVendita = prezzo, .id_shop = Utility.ShopdiRiferimento})
                                 End If
 
-                                ' In this branch every non-deposit row gets a DDT link, because
+                                ' In this branch every non-product row gets a DDT link, because
                                 ' all rows are new.
-                                If TipoRiga <> 1 Then  'diverso da acconto
+                                If TipoRiga <> RigaDocTypeEntity.Riga Then  'diverso da riga prodotto
                                     gsdb.Ass_DDT_Fatture.Add(New Ass_DDT_Fatture With {.IdDDT = idDDT, .IdFattura = idOrdine})
                                 End If
 
@@ -695,7 +695,7 @@ Partial Public Class FrmRecesso
                                 Next
                                 gsdb.Pagamento.AddRange(listapagamenti)
                             End If
-                            If tipologia = 8 Then 'Recesso
+                            If tipologia = PrivateModels.Enum.TipologiaDocumenti.Recesso Then 'Recesso
 
                                 For Each r As DataGridViewRow In dgrConversazioni.Rows
                                     Dim idMessaggio As Integer = Utility.TryParse(r.Cells(2).Value, 0)

@@ -43,7 +43,7 @@ Partial Public Class FrmRecesso
             ' saved as a new document linked to the order.
             idOrdineRelativo = idOrdine
             idOrdine = 0
-            tipologia = 2 ' Nota di Credito
+            tipologia = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito ' Nota di Credito
             IdSottoTipoFattura = Nothing
             LoadNumerazione()
             loading = False
@@ -63,7 +63,7 @@ Partial Public Class FrmRecesso
         ' Restarting from the first row after every removal means no row is skipped when the rows
         ' below shift up. An empty grid skips the loop.
         Do While Not i > ultimaRiga
-            If TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, 0) <> 1 Then
+            If TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, 0) <> RigaDocTypeEntity.Riga Then
                 dgrProdotti.Rows.RemoveAt(i)
                 ultimaRiga = dgrProdotti.Rows.Count - 1
                 i = -1

@@ -168,13 +168,13 @@ Partial Class FrmRecesso
         Dim TotaleFattura As Decimal = tryparseDecimal(txtTotaleFattura.Text, 0)
 
         ' A positive remainder is shown in red. Zero or an overpayment is shown in black.
-        Dim tryeTDaSaldare As Decimal = TotaleFattura - TotaleSaldato
+        Dim DaSaldare As Decimal = TotaleFattura - TotaleSaldato
 
 
-        lblDaSaldare.Text = EuroOut(tryeTDaSaldare, "2")
+        lblDaSaldare.Text = EuroOut(DaSaldare, "2")
         lblSaldato.Text = EuroOut(TotaleSaldato, "2")
 
-        If tryeTDaSaldare > 0 Then
+        If DaSaldare > 0 Then
             lblDaSaldare.ForeColor = System.Drawing.Color.Red
         Else
             lblDaSaldare.ForeColor = System.Drawing.Color.Black
@@ -237,7 +237,7 @@ Partial Class FrmRecesso
                 row.Cells(IndexColTipoRow).Value = "1"
                 ' The stock-movement reason is shown only for products that move stock, and never
                 ' for tipologia 3 or 7.
-                If prod.FlgMovMagazzino = 1 AndAlso (tipologia <> 3 AndAlso tipologia <> 7) Then
+                If prod.FlgMovMagazzino = 1 AndAlso (tipologia <> PrivateModels.Enum.TipologiaDocumenti.Preventivo AndAlso tipologia <> PrivateModels.Enum.TipologiaDocumenti.Ordine) Then
                     lbl_desmovmaga.Visible = True
                     CboCausale.Visible = True
                 End If
@@ -258,7 +258,7 @@ Partial Class FrmRecesso
 
             RefreshTotali()
             cboConformita.Enabled = True
-            If IdSottoTipoFattura <> 4 Then
+            If IdSottoTipoFattura <> TipoStatoOrdineEntity.Fatturato Then
                 DisabilitaInsertDocumenti(False)
                 DisabilitaInsertProdotti(True)
             End If
@@ -326,7 +326,7 @@ Partial Class FrmRecesso
         Dim DatiObbl As String = ""
         Dim ids As Integer = 0
 
-        If IdSottoTipoFattura = 4 Then 'caso di ricosto qualifica cliente
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then 'caso di ricosto qualifica cliente
             If CboDocCliente.Enabled Then
                 ' In subtype 4 only one document can be linked, so the check fails once the grid
                 ' already holds a row.
@@ -496,7 +496,7 @@ Partial Class FrmRecesso
 
                 ' Row types 1 and 4 are removed from the grid directly. Every other type is handed
                 ' to EliminaProdottiDDT by its document id.
-                If IDDettaglio <> 1 AndAlso IDDettaglio <> 4 Then
+                If IDDettaglio <> RigaDocTypeEntity.Riga AndAlso IDDettaglio <> RigaDocTypeEntity.Fatture Then
                     If IdProdotto > 0 Then
                         ListaDelDDT.Add(IdDDT)
                         ListaDelProdotti.Add(IdProdotto)
@@ -542,7 +542,7 @@ Partial Class FrmRecesso
         Dim VisualizzaCausale As Boolean = False
         For index = 0 To dgrProdotti.Rows.Count - 1
             ' The reason is shown only while at least one manual line (type 1) moves stock.
-            If TryParse(dgrProdotti.Rows(index).Cells(IndexColTipoRow).Value, -1) = 1 AndAlso TryParse(dgrProdotti.Rows(index).Cells(IndexColFlgMovMagazzino).Value, -1) = 1 Then
+            If TryParse(dgrProdotti.Rows(index).Cells(IndexColTipoRow).Value, -1) = RigaDocTypeEntity.Riga AndAlso TryParse(dgrProdotti.Rows(index).Cells(IndexColFlgMovMagazzino).Value, -1) = 1 Then
                 VisualizzaCausale = True
                 Exit For
             End If
@@ -567,7 +567,7 @@ Partial Class FrmRecesso
     Private Sub CalcolaImponibileDettaglio_DaLordo(sender As Object, e As EventArgs)
 
         Dim Aliquota As Decimal = tryparseDecimal(CboIva.SelectedValue, -1)
-        If IdSottoTipoFattura = 4 Then
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
             If Aliquota > 0 Then
                 ' Works back from gross to net, e.g. 122.00 at 22 gives 100.00. The price and
                 ' quantity fields are left unchanged.
@@ -599,7 +599,7 @@ Partial Class FrmRecesso
         GeneraNumeroDocumento()
     End Sub
 
-    Private Sub picAddProduttore_Click(sender As Object, e As EventArgs)
+    Private Sub picgestnumerazione_Click(sender As Object, e As EventArgs)
         ' The current numbering is saved before the dialog opens, because LoadNumerazione rebinds
         ' the combo.
         Dim IndexNumerazione As Integer = TryParse(cboNumerazione.SelectedValue, 0)
@@ -609,18 +609,17 @@ Partial Class FrmRecesso
         ' loading stays True while the combo is rebound and is reset only at the end.
         loading = True
         LoadNumerazione()
-        Dim IndexNumerzioneFiscale As Integer = IndexNumerazione
-        SetDropDownValueNumerazioneDocumenti(cboNumerazione, IndexNumerzioneFiscale)
-        If IndexNumerzioneFiscale > 0 Then
+        SetDropDownValueNumerazioneDocumenti(cboNumerazione, IndexNumerazione)
+        If IndexNumerazione > 0 Then
             ' If the saved numbering is no longer in the active list, it is put back at the top so
             ' the document keeps it.
             If TryParse(cboNumerazione.SelectedValue, 0) = 0 Then
                 Dim repoN As New RepoNumerazioneDocumenti
                 Dim listanumerazioni = repoN.ListaNumerazioneDocumentiAttivi(CShort(tipologia))
-                listanumerazioni.Insert(0, repoN.getNumerazioneDocumento(IndexNumerzioneFiscale))
+                listanumerazioni.Insert(0, repoN.getNumerazioneDocumento(IndexNumerazione))
                 cboNumerazione.DataSource = listanumerazioni
                 repoN = Nothing
-                SetDropDownValueNumerazioneDocumenti(cboNumerazione, IndexNumerzioneFiscale)
+                SetDropDownValueNumerazioneDocumenti(cboNumerazione, IndexNumerazione)
             End If
         End If
 
@@ -654,25 +653,23 @@ Partial Class FrmRecesso
     End Sub
 
     Private Sub AddSpese_Click(sender As Object, e As EventArgs)
-        ' Despite the variable name, this holds the charge id selected in CboSpese.
-        Dim IndexTipologiaIva As Integer = TryParse(CboSpese.SelectedValue, 0)
+        Dim IdSpesa As Integer = TryParse(CboSpese.SelectedValue, 0)
         Dim frm = New FrmSpese
         frm.ShowDialog()
-        Dim TipologiaIvaId As Integer = IndexTipologiaIva
 
         LoadSpese()
 
-        SetDropDownValueSpese(CboSpese, TipologiaIvaId)
-        If TipologiaIvaId > 0 Then
+        SetDropDownValueSpese(CboSpese, IdSpesa)
+        If IdSpesa > 0 Then
             ' If the saved charge is no longer among the active ones, it is put back at the top so
             ' the selection survives.
             If TryParse(CboSpese.SelectedValue, 0) = 0 Then
                 Dim repoN As New RepoSpese
-                Dim listaTipologieIva = repoN.ListaSpeseAttivi
-                listaTipologieIva.Insert(0, repoN.getSpese(TipologiaIvaId))
-                CboSpese.DataSource = listaTipologieIva
+                Dim listaSpese = repoN.ListaSpeseAttivi
+                listaSpese.Insert(0, repoN.getSpese(IdSpesa))
+                CboSpese.DataSource = listaSpese
                 repoN = Nothing
-                SetDropDownValueSpese(CboSpese, TipologiaIvaId)
+                SetDropDownValueSpese(CboSpese, IdSpesa)
             End If
         End If
     End Sub

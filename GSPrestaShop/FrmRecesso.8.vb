@@ -166,7 +166,7 @@ Partial Public Class FrmRecesso
         ' added and the comparison below fails.
         If dgrPagamenti.Rows.Count = 0 AndAlso TotDoc <> 0 Then
             txtImportoPagamento.Text = txtTotaleFattura.Text
-            chkSaldato.Checked = (IdSottoTipoFattura = 4)
+            chkSaldato.Checked = (IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato)
             cmdSavePagamento_Click(Nothing, Nothing)
         End If
 
@@ -194,7 +194,7 @@ Partial Public Class FrmRecesso
 #Region "Click Add in Tabelle"
     Private Sub picAddVettore_Click(sender As Object, e As EventArgs) Handles picAddVettore.Click
         Dim F As New FrmTabelle
-        F.Tabella = 15
+        F.Tabella = Utility.Tabella.Vettore
         F.ShowDialog()
         ' The list is reloaded after the dialog closes so entries added there appear. The same
         ' applies to the handlers below.
@@ -202,28 +202,28 @@ Partial Public Class FrmRecesso
     End Sub
     Private Sub picAddCausale_Click(sender As Object, e As EventArgs) Handles picAddCausale.Click
         Dim F As New FrmTabelle
-        F.Tabella = 4
+        F.Tabella = Utility.Tabella.CausaliTrasporto
         F.ShowDialog()
         LoadCausaliTrasporto()
     End Sub
 
     Private Sub picAddPorto_Click(sender As Object, e As EventArgs) Handles picAddPorto.Click
         Dim F As New FrmTabelle
-        F.Tabella = 10
+        F.Tabella = Utility.Tabella.PortoTrasporto
         F.ShowDialog()
         LoadPorto()
     End Sub
 
     Private Sub picAddIncaricato_Click(sender As Object, e As EventArgs) Handles picAddIncaricato.Click
         Dim F As New FrmTabelle
-        F.Tabella = 6
+        F.Tabella = Utility.Tabella.IncaricatoTrasporto
         F.ShowDialog()
         LoadIncaricatoTrasporto()
     End Sub
 
     Private Sub picAddAspBeni_Click(sender As Object, e As EventArgs) Handles picAddAspBeni.Click
         Dim F As New FrmTabelle
-        F.Tabella = 2
+        F.Tabella = Utility.Tabella.AspettoBeni
         F.ShowDialog()
         LoadAspettoBeni()
     End Sub
@@ -308,7 +308,7 @@ Partial Public Class FrmRecesso
 
                     ' A bonifica row for an origin order already in the grid is skipped, so the
                     ' same advance is not deducted twice.
-                    If IdTipologiaRow = 4 Then
+                    If IdTipologiaRow = RigaDocTypeEntity.Fatture Then
                         'Controllo che non sia gia inserita la bonafica per l'ordine di origine
                         Dim Presente As Boolean = False
                         For i As Integer = 0 To dgrProdotti.Rows.Count - 1
@@ -332,7 +332,7 @@ Partial Public Class FrmRecesso
                     row2.Cells(indexcol).Value = "" 'codice
                     indexcol += 1
                     row2.Cells(indexcol).Value = "" 'pic
-                    If IdSottoTipoFattura = 3 OrElse IdTipologiaRow = 4 Then
+                    If IdSottoTipoFattura = TipoStatoOrdineEntity.Spedito OrElse IdTipologiaRow = RigaDocTypeEntity.Fatture Then
                         row2.Cells(4).Value = New Bitmap(My.Resources.trasparente22)
                     End If
                     indexcol = 6
@@ -420,8 +420,8 @@ esci:
             If IdDDT = 0 OrElse IdDDT = Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColDDT).Value, 0) Then
                 Dim idDettaglio = Utility.TryParse(dgrProdotti.Rows(i).Cells(0).Value, 0)
                 If idDettaglio > 0 Then ListaDelProdotti.Add(idDettaglio)
-                If tipologia = 1 Then
-                    If Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, -1) = 4 Then 'E' una bonifica
+                If tipologia = PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita Then
+                    If Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexColTipoRow).Value, -1) = RigaDocTypeEntity.Fatture Then 'E' una bonifica
                         ListaBonificaFattAcconto.Add(Utility.TryParse(dgrProdotti.Rows(i).Cells(IndexOrdineOriginarioFAcconto).Value, 0))
                     End If
                 End If
@@ -451,7 +451,7 @@ esci:
             idfattrif = Utility.TryParse(DirectCast(CboDocCliente.SelectedItem, GestionaleSempliceDataModels.PrivateModels.KeyValuePairString).Key.Split("|")(4), "")
             ' For the acconto subtype no lines are loaded. Only the advance payment amount of the
             ' document is copied into txtLordo.
-            If IdSottoTipoFattura = 4 Then
+            If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
                 'Acconto
                 Using myDB As New GSDataModel
                     Dim objordine = (From c In myDB.Pagamento Where c.idOrdine = IdDocumento And c.FlgAcconto = 1).FirstOrDefault

@@ -15,7 +15,7 @@ Partial Public Class FrmRecesso
         AddHandler cboCliente.Validating, AddressOf cboCliente_Validating
         AddHandler dtpData.ValueChanged, AddressOf dtpData_ValueChanged
         AddHandler cboNumerazione.SelectedIndexChanged, AddressOf cboNumerazione_SelectedIndexChanged
-        AddHandler picgestnumerazione.Click, AddressOf picAddProduttore_Click
+        AddHandler picgestnumerazione.Click, AddressOf picgestnumerazione_Click
         AddHandler txtQta.TextChanged, AddressOf txtQta_TextChanged
         AddHandler txtSconto.TextChanged, AddressOf txtSconto_TextChanged
         AddHandler txt_importoSpese.TextChanged, AddressOf txt_importoSpese_TextChanged
@@ -134,7 +134,7 @@ Partial Public Class FrmRecesso
             CheckorApply = False
             If dgrProdotti.Rows.Count = 0 Then CheckorApply = True
             For Each rw As DataGridViewRow In dgrProdotti.Rows
-                If TryParse(rw.Cells(IndexColTipoRow).Value, 1) <> 1 Then
+                If TryParse(rw.Cells(IndexColTipoRow).Value, 1) <> RigaDocTypeEntity.Riga Then
                     CheckorApply = True
                     Exit For
                 End If
@@ -144,7 +144,7 @@ Partial Public Class FrmRecesso
     End Sub
 
     Private Sub DisabilitaInsertProdotti(CheckorApply As Boolean)
-        If IdSottoTipoFattura = 3 Then CheckorApply = False
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Spedito Then CheckorApply = False
         If CheckorApply Then
 
             CheckorApply = True
@@ -548,7 +548,7 @@ Partial Public Class FrmRecesso
                 SetDropDownValuePair(cboIndirizzoFatturazione, ind.Key)
                 ' The destination is preset to the default address only for tipologia 6 or
                 ' sub-type 2. In other cases only the billing address is preset.
-                If tipologia = 6 OrElse IdSottoTipoFattura = 2 Then SetDropDownValuePair(cboIndirizzoDestinazione, ind.Key)
+                If tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto OrElse IdSottoTipoFattura = 2 Then SetDropDownValuePair(cboIndirizzoDestinazione, ind.Key)
 
             End If
             cliRep = Nothing

@@ -35,10 +35,10 @@ Partial Public Class FrmRecesso
                 ' When duplicating, only type 1 rows are copied, and their transport document id
                 ' is reset to 0.
                 If Duplica Then
-                    If cTipoRiga <> 1 Then
+                    If cTipoRiga <> RigaDocTypeEntity.Riga Then
                         Continue For
                     End If
-                    If cTipoRiga = 1 Then
+                    If cTipoRiga = RigaDocTypeEntity.Riga Then
                         IdDDT = 0
                     End If
                 End If
@@ -50,7 +50,7 @@ Partial Public Class FrmRecesso
                 ' A transparent bitmap in the delete image column hides the delete icon for this
                 ' row: for subtype 3 and on rows of type 4, as when the lines are imported, and on
                 ' the heading rows (type 6) of the documents taken.
-                If (IdSottoTipoFattura = 3 OrElse cTipoRiga = 6) OrElse cTipoRiga = 4 Then
+                If (IdSottoTipoFattura = TipoStatoOrdineEntity.Spedito OrElse cTipoRiga = RigaDocTypeEntity.RigaNotaOrdine) OrElse cTipoRiga = RigaDocTypeEntity.Fatture Then
                     dgRow.Cells(4).Value = New Bitmap(My.Resources.trasparente22)
                 Else
                 End If
@@ -62,9 +62,9 @@ Partial Public Class FrmRecesso
                 ' Under subtype 4 every row shows quantity, price and amounts whatever its type.
                 ' Otherwise types 6 and 7 leave quantity and price blank and get no amounts, while
                 ' type 4 leaves them blank but still gets taxable and total.
-                If IdSottoTipoFattura <> 4 Then
+                If IdSottoTipoFattura <> TipoStatoOrdineEntity.Fatturato Then
                     Select Case cTipoRiga
-                        Case 4   'operazione
+                        Case RigaDocTypeEntity.Fatture   'operazione
                             ind += 1
                             dgRow.Cells(ind).Value = ""
                             ind += 1
@@ -91,12 +91,12 @@ Partial Public Class FrmRecesso
                             Else
                                 dgRow.Cells(12).Value = EuroOut(tryparseDecimal(dr.Item("Lordo"), 0), 2)
                             End If
-                        Case 7  'footer,commento
+                        Case RigaDocTypeEntity.RigaCommento  'footer,commento
                             ind += 1
                             dgRow.Cells(ind).Value = ""
                             ind += 1
                             dgRow.Cells(ind).Value = ""
-                        Case 6   'descrizione in linea 
+                        Case RigaDocTypeEntity.RigaNotaOrdine   'descrizione in linea 
                             ind += 1
                             dgRow.Cells(ind).Value = ""
                             ind += 1
@@ -188,7 +188,7 @@ Partial Public Class FrmRecesso
         End If
         ' Subtypes other than 4 disable inserting products and documents, even when no row was
         ' loaded.
-        If IdSottoTipoFattura <> 4 Then
+        If IdSottoTipoFattura <> TipoStatoOrdineEntity.Fatturato Then
             DisabilitaInsertProdotti(True)
             DisabilitaInsertDocumenti(True)
         End If
@@ -330,7 +330,7 @@ Partial Public Class FrmRecesso
         ' Subtype 4 lists documents rather than products, so it uses a wider description column
         ' and hides quantity, price and discount. This matches the load path, which treats every
         ' subtype 4 row the same way.
-        If IdSottoTipoFattura = 4 Then
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
             colprodordo.HeaderText = "Documento"
             colprodordo.Width = 430
         Else
@@ -347,20 +347,20 @@ Partial Public Class FrmRecesso
         colquant = New DataGridViewTextBoxColumn
         colquant.HeaderText = "Q.ta"
         colquant.DefaultCellStyle = dgvStyleAlignDelta
-        If IdSottoTipoFattura = 4 Then colquant.Visible = False
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then colquant.Visible = False
         colquant.Width = 40
         dgrProdotti.Columns.Add(colquant)
         Dim colprezzo As New DataGridViewTextBoxColumn
         colprezzo = New DataGridViewTextBoxColumn
         colprezzo.HeaderText = "Prezzo"
-        If IdSottoTipoFattura = 4 Then colprezzo.Visible = False
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then colprezzo.Visible = False
         colprezzo.DefaultCellStyle = dgvStyleAlignDelta
         colprezzo.Width = 75
         dgrProdotti.Columns.Add(colprezzo)
         Dim colSconto As New DataGridViewTextBoxColumn
         colSconto = New DataGridViewTextBoxColumn
         colSconto.HeaderText = "Sconto %"
-        If IdSottoTipoFattura = 4 Then colSconto.Visible = False
+        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then colSconto.Visible = False
         colSconto.DefaultCellStyle = dgvStyleAlignDelta
         colSconto.Width = 60
         dgrProdotti.Columns.Add(colSconto)
@@ -500,7 +500,7 @@ Partial Public Class FrmRecesso
         colsaldato.HeaderText = "Saldato"
         colsaldato.DefaultCellStyle = dgvStyleAlignDelta
         ' The settled column is hidden when tipologia is 7.
-        colsaldato.Visible = If(tipologia = 7, False, True)
+        colsaldato.Visible = If(tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine, False, True)
         colsaldato.Width = 60
         dgrPagamenti.Columns.Add(colsaldato)
 
