@@ -103,7 +103,7 @@ Public Class FrmAzioni
                 cmdSaveIndirizzi.Enabled = False
             Else
                 ' Outcome and completion date can be edited only for type 1.
-                If cboTipologia.SelectedValue = 1 Then
+                If cboTipologia.SelectedValue = GSModel.Enum.TipoAzione.Promemoria Then
                     txtEsitoAzione.Enabled = True
                     dtDataEvasione.Enabled = True
                 Else
@@ -301,7 +301,7 @@ Public Class FrmAzioni
             Dim dataazinet As DateTime = New DateTime(dtDataAzione.Value.Year, dtDataAzione.Value.Month, dtDataAzione.Value.Day, dtDataAzione.Value.Hour, dtDataAzione.Value.Minute, 0)
             Dim testo As String
             ' Type 2 saves the complete HTML from the editor; other types save the plain text.
-            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = 2 Then
+            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = GSModel.Enum.TipoAzione.Email Then
                 testo = Utility.TryParse(HtmlEditor1.BodyHtmlComplete, "")
             Else
                 testo = Utility.TryParse(txtTesto.Text, "")
@@ -557,7 +557,7 @@ Public Class FrmAzioni
             If Utility.TryParse(txtNome.Text, "") = "" Then msg += vbCrLf & " - Fornire un nome per l'Azione"
 
             ' With no item selected the cast throws. The error is shown and False is returned.
-            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key <> 2 Then
+            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key <> GSModel.Enum.TipoAzione.Email Then
                 If Utility.TryParse(txtTesto.Text, "") = "" Then msg += vbCrLf & " - Fornire un testo per il messaggio"
             Else
                 If Utility.TryParse(HtmlEditor1.BodyHtmlComplete, "") = "" Then msg += vbCrLf & " - Fornire un testo per il messaggio"
@@ -588,7 +588,7 @@ Public Class FrmAzioni
     Private Sub cboTipologia_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboTipologia.SelectedIndexChanged
 
         Try
-            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = 2 Then
+            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = GSModel.Enum.TipoAzione.Email Then
                 txtOggetto.Enabled = True
                 txtTesto.Visible = False
                 HtmlEditor1.Visible = True
@@ -605,7 +605,7 @@ Public Class FrmAzioni
                 txtOggetto.Text = ""
             End If
 
-            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = 3 Then
+            If CType(cboTipologia.SelectedItem, KeyPairValues(Of Byte)).Key = GSModel.Enum.TipoAzione.Sms Then
                 ' Type 3 text is capped at 1000 characters; all others at 8000, as in the
                 ' designer.
                 txtTesto.MaxLength = 1000

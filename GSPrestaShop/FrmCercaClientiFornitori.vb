@@ -41,7 +41,7 @@ Public Class FrmCercaClientiFornitori
     Private Sub LoadGriglia()
         Try
             dgLista.Rows.Clear()
-            For Each d In Destinatari().Where(Function(x) (IDTipoAzione <> 2 OrElse x.Email <> "") AndAlso (IDTipoAzione <> 3 OrElse x.Cellulare <> ""))
+            For Each d In Destinatari().Where(Function(x) (IDTipoAzione <> GSModel.Enum.TipoAzione.Email OrElse x.Email <> "") AndAlso (IDTipoAzione <> GSModel.Enum.TipoAzione.Sms OrElse x.Cellulare <> ""))
                 Dim i As Integer = dgLista.Rows.Add(Selezionato(d) IsNot Nothing, If(d.IsCliente, Trim(d.Cognome & " " & d.Nome & " " & d.RagSoc), d.RagSoc), d.Email, d.Cellulare)
                 dgLista.Rows(i).Tag = d
             Next

@@ -90,30 +90,30 @@ Public Class FrmCercaTestiAzioni
 
         Dim dataTableRic As New DataSet
 
-        Dim sqlQueryAziende As New SqlClient.SqlDataAdapter("Sel_TestoAzioniPaging", CurrentSession.DbConnection)
+        Dim sqlQueryTesti As New SqlClient.SqlDataAdapter("Sel_TestoAzioniPaging", CurrentSession.DbConnection)
 
-        sqlQueryAziende.SelectCommand.CommandType = CommandType.StoredProcedure
-        sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@intPage", Val(lbl_npage.Text))
-        sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@intPageSize", 50)
+        sqlQueryTesti.SelectCommand.CommandType = CommandType.StoredProcedure
+        sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@intPage", Val(lbl_npage.Text))
+        sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@intPageSize", 50)
         ' Column Tags use "|" as the separator, for example "DataAzione|DESC" becomes "DataAzione
         ' DESC".
-        sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@OrderBY", Utility.TryParse(orderBy, "").Replace("|", " "))
+        sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@OrderBY", Utility.TryParse(orderBy, "").Replace("|", " "))
         ' An unchecked picker sends DBNull instead of its displayed date.
         If dtpDataDal.Checked Then
-            sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@DataDal", dtpDataDal.Value)
+            sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@DataDal", dtpDataDal.Value)
         Else
-            sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@DataDal", DBNull.Value)
+            sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@DataDal", DBNull.Value)
         End If
 
         If dtpDataAl.Checked Then
-            sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@DataAl", dtpDataAl.Value)
+            sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@DataAl", dtpDataAl.Value)
         Else
-            sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@DataAl", DBNull.Value)
+            sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@DataAl", DBNull.Value)
         End If
-        sqlQueryAziende.SelectCommand.Parameters.AddWithValue("@selCLiFor", filtroCliFor)
+        sqlQueryTesti.SelectCommand.Parameters.AddWithValue("@selCLiFor", filtroCliFor)
 
 
-        sqlQueryAziende.Fill(dataTableRic)
+        sqlQueryTesti.Fill(dataTableRic)
 
         dgLista.Rows.Clear()
         If Not dataTableRic Is Nothing Then

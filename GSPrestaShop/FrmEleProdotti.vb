@@ -62,7 +62,7 @@ Public Class FrmEleProdotti
 
             Dim Filtri As New GSModel.Prodotti.DTOListaProdottiFiltri
             With Filtri
-                .IdLingua = CInt(Utility.LinguadiRiferimento)
+                .IdLingua = Utility.LinguadiRiferimento
                 .IdShop = Utility.ShopdiRiferimento
                 .NPagina = GsGrid.NumeroPagina
                 .SizePagina = IIf(Pagesize = -1, GsGrid.RecordPerPagina, Pagesize)

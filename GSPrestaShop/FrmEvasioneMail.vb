@@ -27,7 +27,7 @@ Public Class FrmEvasioneMail
                 Dim account = db.Bas_AccountEmail.Find(3S)
                 txtOggetto.Text = account.Oggetto
                 txtTesto.Text = account.Testo
-                Dim q = db.ProdottoOrdine.Include("Ordine1").Include("Prodotto.Fornitore").Where(Function(p) p.Ordine1.tipologia = 7 AndAlso p.Prodotto.idFornitore.HasValue)
+                Dim q = db.ProdottoOrdine.Include("Ordine1").Include("Prodotto.Fornitore").Where(Function(p) p.Ordine1.tipologia = PrivateModels.Enum.TipologiaDocumenti.Ordine AndAlso p.Prodotto.idFornitore.HasValue)
                 If Selezione Then
                     Dim ids = FrmEleEvasione.ListaMailEvasione
                     q = q.Where(Function(p) ids.Contains(p.IdProdOrdine))

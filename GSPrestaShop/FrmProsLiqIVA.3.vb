@@ -79,9 +79,7 @@ Partial Public Class FrmProsLiqIVA
         If dgrAcquisti.Columns.Count = 0 Then Exit Sub
 
 
-        ' The selected year is read into _TipoDocumento and later matched against AnnoPartLiqIva
-        ' in the settings lookups.
-        Dim _TipoDocumento As Integer = Utility.TryParse(cboAnno.SelectedValue, 0)
+        Dim _Anno As Integer = Utility.TryParse(cboAnno.SelectedValue, 0)
         Dim _Partizione As Integer = Utility.TryParse(cboPartizione.SelectedValue, 0)
 
         Dim _SegnoImporto As String = Utility.TryParse(cboSegnoImporto.Text, "")
@@ -97,7 +95,7 @@ Partial Public Class FrmProsLiqIVA
         Else
             ' Without a date range, both year and partition are required. Leaving here before the
             ' grids are cleared keeps the previous results on screen.
-            If _TipoDocumento = 0 OrElse _Partizione = 0 Then Exit Sub
+            If _Anno = 0 OrElse _Partizione = 0 Then Exit Sub
         End If
         dgrVendite.Rows.Clear()
         dgrAcquisti.Rows.Clear()
@@ -190,7 +188,7 @@ Partial Public Class FrmProsLiqIVA
         Using DbPrincipalContext = New GSDataModel
             ' Each setting is keyed by code, year and partition. A missing row means 0%, and in
             ' date-range mode the lookups still use whatever year and partition are selected.
-            Dim dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "MAG" AndAlso c.AnnoPartLiqIva = _TipoDocumento AndAlso c.IdPartLiqIva = _Partizione)
+            Dim dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "MAG" AndAlso c.AnnoPartLiqIva = _Anno AndAlso c.IdPartLiqIva = _Partizione)
             If dato_Liq_iva Is Nothing Then
                 lnk_Magg.Text = "Maggiorazione ( 0%)"
                 PercMaggiorazione = 0
@@ -201,7 +199,7 @@ Partial Public Class FrmProsLiqIVA
                 PercMaggiorazione = dato_Liq_iva.Importo
             End If
 
-            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "PROR" AndAlso c.AnnoPartLiqIva = _TipoDocumento AndAlso c.IdPartLiqIva = _Partizione)
+            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "PROR" AndAlso c.AnnoPartLiqIva = _Anno AndAlso c.IdPartLiqIva = _Partizione)
             If dato_Liq_iva Is Nothing Then
                 lnkProrata.Text = "Pro rata ( 0%)"
                 PercProRata = 0
@@ -210,7 +208,7 @@ Partial Public Class FrmProsLiqIVA
                 PercProRata = dato_Liq_iva.Importo
             End If
 
-            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "SALDOACC" AndAlso c.AnnoPartLiqIva = _TipoDocumento AndAlso c.IdPartLiqIva = _Partizione)
+            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "SALDOACC" AndAlso c.AnnoPartLiqIva = _Anno AndAlso c.IdPartLiqIva = _Partizione)
             If dato_Liq_iva Is Nothing Then
                 lblAcconto.Text = Utility.EuroOut(0, 2)
 
@@ -219,7 +217,7 @@ Partial Public Class FrmProsLiqIVA
             End If
 
 
-            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "SALPR" AndAlso c.AnnoPartLiqIva = _TipoDocumento AndAlso c.IdPartLiqIva = _Partizione)
+            dato_Liq_iva = DbPrincipalContext.Dat_LiquidazioneIVA.FirstOrDefault(Function(c) c.CodicePartLiqIva = "SALPR" AndAlso c.AnnoPartLiqIva = _Anno AndAlso c.IdPartLiqIva = _Partizione)
             If dato_Liq_iva Is Nothing Then
                 SaldoPrecedente = 0
                 lblSaldoPrec.Text = Utility.EuroOut(0, 2)

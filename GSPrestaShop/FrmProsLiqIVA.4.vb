@@ -78,8 +78,8 @@ Partial Public Class FrmProsLiqIVA
                 ' The per-rate totals are read from the fourth result set of the procedure.
                 If dtlvendite.Tables(3).Rows.Count > 0 Then
                     For Each rvendita As DataRow In dtlvendite.Tables(3).Rows
-                        tblAliquoteVendite.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(rvendita("iva"), Decimal.Zero), "2").ToString())
-                        tblImpostaSubVend.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(rvendita("impostaSub"), Decimal.Zero), "2").ToString())
+                        tblAliquoteVendite.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(rvendita("iva"), Decimal.Zero), "2"))
+                        tblImpostaSubVend.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(rvendita("impostaSub"), Decimal.Zero), "2"))
                         ' The three lists are parallel: the same index is the same rate in all of
                         ' them, so every insert must touch all three. Sales rates show "0,00"
                         ' purchase VAT until a purchase row at that rate is found.
@@ -116,18 +116,18 @@ Partial Public Class FrmProsLiqIVA
                 Dim index As Integer = 0
                 For Each racq As DataRow In dtlacquisti.Tables(3).Rows
                     sumimpostaSubAcq = Utility.EuroOut(Utility.tryparseDecimal(racq("ivatot"), Decimal.Zero), "2")
-                    index = tblAliquoteVendite.IndexOf(Utility.EuroOut(Utility.tryparseDecimal(racq("iva"), Decimal.Zero), "2").ToString())
+                    index = tblAliquoteVendite.IndexOf(Utility.EuroOut(Utility.tryparseDecimal(racq("iva"), Decimal.Zero), "2"))
                     If index >= 0 Then
                         ' Assignment, not addition: the purchase amount for a rate replaces the
                         ' placeholder.
-                        tblimpostaSubAcq(index) = Utility.EuroOut(Utility.tryparseDecimal(racq("impostaSub"), Decimal.Zero), "2").ToString()
+                        tblimpostaSubAcq(index) = Utility.EuroOut(Utility.tryparseDecimal(racq("impostaSub"), Decimal.Zero), "2")
 
                     Else
                         ' The loop above left i equal to the list count, so this Insert appends.
                         ' Rates found only in purchases go at the end, with "-" in the sales
                         ' column.
-                        tblAliquoteVendite.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(racq("iva"), Decimal.Zero), "2").ToString())
-                        tblimpostaSubAcq.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(racq("impostaSub"), Decimal.Zero), "2").ToString())
+                        tblAliquoteVendite.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(racq("iva"), Decimal.Zero), "2"))
+                        tblimpostaSubAcq.Insert(i, Utility.EuroOut(Utility.tryparseDecimal(racq("impostaSub"), Decimal.Zero), "2"))
                         tblImpostaSubVend.Insert(i, "-")
 
                         i = i + 1

@@ -388,7 +388,6 @@ Partial Public Class FrmProsLiqIVA
         Try
             Dim DataProgessivo As String
             Dim Progressivo As Integer
-            Dim ProgEffettivo As Integer
 
             Dim ds As New DataSet
             Dim da As New SqlClient.SqlDataAdapter("dbo.Sel_DatExportZucchetti", CurrentSession.DbConnection)
@@ -409,9 +408,7 @@ Partial Public Class FrmProsLiqIVA
             ' caller.
             Progressivo = CInt(Microsoft.VisualBasic.Right(DataProgessivo, 2))
             If Progressivo = 99 Then Progressivo = 0
-            ProgEffettivo = Progressivo + 1
-
-            Return ProgEffettivo
+            Return Progressivo + 1
         Catch ex As Exception
             Throw ex
         End Try
@@ -511,9 +508,9 @@ Partial Public Class FrmProsLiqIVA
                 cboNumerazione.Visible = True
                 cboNumerazione.DisplayMember = "NameNumDoc"
                 cboNumerazione.ValueMember = "IdNumDoc"
-                Dim rControls As New RepoNumerazioneDocumenti
-                cboNumerazione.DataSource = rControls.ListaNumerazioneDocumentiAttivi(TipoDoc)
-                rControls = Nothing
+                Dim repoNumerazione As New RepoNumerazioneDocumenti
+                cboNumerazione.DataSource = repoNumerazione.ListaNumerazioneDocumentiAttivi(TipoDoc)
+                repoNumerazione = Nothing
             Else
                 cboNumerazione.Visible = False
                 ' Hiding the list also clears its choice, so no numbering filter stays applied.
