@@ -139,12 +139,12 @@ Public Class Stampa
         FT.AddLineBreak()
 
         ' VAT number and tax code lines are printed only when set, and in upper case.
-        If Utility.TryParse(piva.getValore, "") <> "" Then
+        If piva.getValore <> "" Then
             FT.AddText("P.Iva: " & piva.getValore.ToUpper)
             FT.AddLineBreak()
         End If
 
-        If Utility.TryParse(cf.getValore, "") <> "" Then
+        If cf.getValore <> "" Then
             FT.AddText("C.F.:" & cf.getValore.ToUpper)
             FT.AddLineBreak()
         End If
@@ -152,17 +152,17 @@ Public Class Stampa
 
         ' An empty phone prints nothing. Phone and fax share one line, and the break follows only
         ' the fax, so without a fax the e-mail continues on the phone line.
-        If Utility.TryParse(tel.getValore, "") = "" Then
+        If tel.getValore = "" Then
         Else
             FT.AddText("Tel: " & tel.getValore & " ")
 
         End If
-        If Utility.TryParse(fax.getValore, "") <> "" Then
+        If fax.getValore <> "" Then
             FT.AddText(" Fax: " & fax.getValore & " ")
             FT.AddLineBreak()
         End If
 
-        If Utility.TryParse(mail.getValore, "") <> "" Then
+        If mail.getValore <> "" Then
             FT.AddText("E-mail: " & mail.getValore)
 
         End If
@@ -386,28 +386,28 @@ Public Class Stampa
 
         ' A type with no case here, such as 4, prints only the "Tipo Documento" label.
         Select Case idtipologia
-            Case 1 'fattura fiscale1
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita 'fattura fiscale1
 
                 Select Case idtipofattura
-                    Case 1
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Immediata
                         FT.AddText("Fattura Fiscale ")
-                    Case 2
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Accompagnatoria
                         FT.AddText("Fattura Accompagnatoria ")
-                    Case 3
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Differita
                         FT.AddText("Fattura Differita ")
-                    Case 4
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Acconto
                         FT.AddText("Fattura d'Acconto")
                 End Select
-            Case 2 'Nota di Credito
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.NotadiCredito 'Nota di Credito
                 FT.AddText("Nota di Credito " & dr("FatturaRif"))
 
-            Case 3 'preventivo
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Preventivo 'preventivo
                 FT.AddText("Preventivo ")
-            Case 5 'reso
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.ResoFornitore 'reso
                 FT.AddText("Bolla di Reso " & dr("FatturaRif"))
-            Case 6 'DDT
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto 'DDT
                 FT.AddText("Documento di Trasporto " & Utility.TryParse(dr("TipoDDT"), ""))
-            Case 7 'ordi cliente
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Ordine 'ordi cliente
                 FT.AddText("Ordine Cliente ")
         End Select
 
@@ -910,20 +910,20 @@ Public Class Stampa
         Ccol.Cells(2).AddParagraph("Tot. Imposta")
 
         Select Case idtipologia
-            Case 1
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
                 Ccol.Cells(4).AddParagraph("Totale Fattura")
 
-            Case 2
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.NotadiCredito
                 Ccol.Cells(4).AddParagraph("Totale Nota")
 
-            Case 3
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Preventivo
                 Ccol.Cells(4).AddParagraph("Totale Preventico")
 
-            Case 5
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.ResoFornitore
                 Ccol.Cells(4).AddParagraph("Totale Bolla")
-            Case 6
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto
                 Ccol.Cells(4).AddParagraph("Totale DDT")
-            Case 7
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Ordine
 
                 Ccol.Cells(4).AddParagraph("Totale Ordine")
         End Select

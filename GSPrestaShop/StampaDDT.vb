@@ -13,7 +13,7 @@ Imports GestionaleSempliceDataModels
 Public Class StampaDDT
 
 
-    Dim idTipologiaDoc As Integer = 6 'Ddt
+    Dim idTipologiaDoc As Integer = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto 'Ddt
 
     'variabili per posizione foglio
     Dim Yrow As Double = 30

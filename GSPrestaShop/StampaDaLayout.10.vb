@@ -115,19 +115,19 @@ Partial Public Class StampaDaLayout
         Dim NomeCampo As String = ""
         ' Codes 4, 8, 9 and any other unlisted code fall back to the generic label.
         Select Case idtipologia
-            Case 1
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita
                 NomeCampo = "Totale Fattura"
-            Case 2
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.NotadiCredito
                 NomeCampo = "Totale Nota"
-            Case 3
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Preventivo
                 NomeCampo = "Totale Preventivo"
-            Case 5
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.ResoFornitore
                 NomeCampo = "Totale Bolla"
-            Case 6
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto
                 NomeCampo = "Totale DDT"
-            Case 7
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Ordine
                 NomeCampo = "Totale Ordine"
-            Case 10
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.RicevutaFiscale
                 NomeCampo = "Totale Ricevuta"
             Case Else
                 NomeCampo = "Totale Documento"

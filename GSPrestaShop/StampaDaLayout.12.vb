@@ -298,16 +298,15 @@ Partial Public Class StampaDaLayout
 
         Dim rowData As Row = tableData.AddRow
         Dim cellData = rowData.Cells(0)
-        ' The Porto names are reused here, but this paragraph holds the start date and time.
-        Dim paraPorto As Paragraph = cellData.AddParagraph()
-        Dim labelPorto As FormattedText = paraPorto.AddFormattedText(Utility.TryParseDefault(drL("Etichetta"), "Data e ora di inizio trasporto"))
-        labelPorto.Style = "Intestazione"
-        paraPorto.AddLineBreak()
+        Dim paraData As Paragraph = cellData.AddParagraph()
+        Dim labelData As FormattedText = paraData.AddFormattedText(Utility.TryParseDefault(drL("Etichetta"), "Data e ora di inizio trasporto"))
+        labelData.Style = "Intestazione"
+        paraData.AddLineBreak()
 
-        paraPorto.Style = "Descrizione"
+        paraData.Style = "Descrizione"
         ' The date and time are formatted separately and joined with one space, giving the date
         ' followed by the time.
-        paraPorto.AddText(Utility.DateOutput(dr("DataOraIniTrasp")) & " " & Utility.OraOutput(dr("DataOraIniTrasp")))
+        paraData.AddText(Utility.DateOutput(dr("DataOraIniTrasp")) & " " & Utility.OraOutput(dr("DataOraIniTrasp")))
 
 
         renderer.PrepareDocument()

@@ -20,7 +20,7 @@ Partial Public Class StampaDaLayout
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
         Dim ypos As String = Utility.TryParse(drL("PosY"), "")
         Dim xwidth As String = Utility.TryParse(drL("Width"), "")
-        Dim ywidth As String = Utility.TryParse(drL("height"), "")
+        Dim altezza As String = Utility.TryParse(drL("height"), "")
         Dim borderTabella As String = Utility.TryParse(drL("Borders"), "")
         ' Label style. It is based on Heading1, so any property not set here is inherited from
         ' that built-in style.
@@ -89,7 +89,7 @@ Partial Public Class StampaDaLayout
         ' The row keeps exactly the layout height, so long text cannot make the box grow past its
         ' space on the page.
         tabella.Rows.HeightRule = RowHeightRule.Exactly
-        tabella.Rows.Height = ywidth
+        tabella.Rows.Height = altezza
         ' A single column as wide as the box. RenderObject below is given the same width, so the
         ' table fills the render area.
         tabella.AddColumn(xwidth)
@@ -119,7 +119,7 @@ Partial Public Class StampaDaLayout
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
         Dim ypos As String = Utility.TryParse(drL("PosY"), "")
         Dim xwidth As String = Utility.TryParse(drL("Width"), "")
-        Dim ywidth As String = Utility.TryParse(drL("height"), "")
+        Dim altezza As String = Utility.TryParse(drL("height"), "")
         Dim borderTabella As String = Utility.TryParse(drL("Borders"), "")
         Dim st1 As Style = document.AddStyle("Intestazione", "Heading1")
         st1.Font.Name = Utility.TryParseDefault(drL("LabelFontName"), "Verdana")
@@ -176,7 +176,7 @@ Partial Public Class StampaDaLayout
 
         tabella.Rows.VerticalAlignment = Tables.VerticalAlignment.Top
         tabella.Rows.HeightRule = RowHeightRule.Exactly
-        tabella.Rows.Height = ywidth
+        tabella.Rows.Height = altezza
         tabella.AddColumn(xwidth)
         Dim ddr As Row = tabella.AddRow()
         Dim paragrafo As Paragraph = ddr.Cells(0).AddParagraph()
@@ -201,7 +201,7 @@ Partial Public Class StampaDaLayout
         Dim xpos As String = Utility.TryParse(drL("PosX"), "")
         Dim ypos As String = Utility.TryParse(drL("PosY"), "")
         Dim xwidth As String = Utility.TryParse(drL("Width"), "")
-        Dim ywidth As String = Utility.TryParse(drL("height"), "")
+        Dim altezza As String = Utility.TryParse(drL("height"), "")
         Dim borderTabella As String = Utility.TryParse(drL("Borders"), "")
         Dim st1 As Style = document.AddStyle("Intestazione", "Heading1")
         st1.Font.Name = Utility.TryParseDefault(drL("LabelFontName"), "Verdana")
@@ -258,7 +258,7 @@ Partial Public Class StampaDaLayout
 
         tabella.Rows.VerticalAlignment = Tables.VerticalAlignment.Top
         tabella.Rows.HeightRule = RowHeightRule.Exactly
-        tabella.Rows.Height = ywidth
+        tabella.Rows.Height = altezza
         tabella.AddColumn(xwidth)
         Dim ddr As Row = tabella.AddRow()
         Dim paragrafo As Paragraph = ddr.Cells(0).AddParagraph()

@@ -254,27 +254,27 @@ Partial Public Class StampaDaLayout
         par.Style = "Descrizione"
 
         Select Case idtipologia
-            Case 1 'fattura
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita 'fattura
                 Select Case idtipofattura
-                    Case 1
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Immediata
                         par.AddText("Fattura Fiscale ")
-                    Case 2
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Accompagnatoria
                         par.AddText("Fattura Accompagnatoria ")
-                    Case 3
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Differita
                         par.AddText("Fattura Differita ")
-                    Case 4
+                    Case GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Acconto
                         par.AddText("Fattura di Acconto ")
                 End Select
-            Case 2 'nota credito
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.NotadiCredito 'nota credito
                 ' Credit notes and return notes show the referenced invoice after the type.
                 par.AddText("Nota di Credito " & dr("FatturaRif"))
-            Case 3 'preventivo
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Preventivo 'preventivo
                 par.AddText("Preventivo ")
-            Case 5 'Bolla di Reso
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.ResoFornitore 'Bolla di Reso
                 par.AddText("Bolla di Reso " & dr("FatturaRif"))
-            Case 6 'DDT
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto 'DDT
                 par.AddText("Documento di Trasporto " + GSBLL.Utility.TryParse(dr("TipoDDT"), ""))
-            Case 7 'Ordine Cliente
+            Case GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Ordine 'Ordine Cliente
                 par.AddText("Ordine Cliente ")
             Case Else
         End Select

@@ -44,14 +44,13 @@ Partial Public Class StampaDaLayout
 
         Dim totalRowProdotti As Integer
         Dim myrownum As Integer = 0
-        Dim multiply As Short = 0
         ' Height is read as the number before the first "m", with the dot turned into a comma
         ' before parsing. A height with no "m" makes Left throw.
-        Dim multiply_ As Double = Utility.TryParse(Left(myRowLayoutDett("Height"), myRowLayoutDett("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim multiply_ele As Double = Utility.TryParse(Left(myRowsLayoutDett("Height"), myRowsLayoutDett("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
+        Dim altezzaArea As Double = Utility.TryParse(Left(myRowLayoutDett("Height"), myRowLayoutDett("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
+        Dim altezzaRiga As Double = Utility.TryParse(Left(myRowsLayoutDett("Height"), myRowsLayoutDett("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
         ' Rows per page are the area height divided by the row height, rounded down, minus one.
         ' For example 150mm / 5mm = 30, so 29 rows.
-        Dim maxRowxPage As Short = Math.Floor(multiply_ / multiply_ele) - 1
+        Dim maxRowxPage As Short = Math.Floor(altezzaArea / altezzaRiga) - 1
         Dim myrow As MigraDocCore.DocumentObjectModel.Tables.Row = Nothing
         If Not dsProdotti Is Nothing AndAlso dsProdotti.Tables.Count > 0 Then
             totalRowProdotti = dsProdotti.Tables(0).Rows.Count
@@ -97,10 +96,10 @@ Partial Public Class StampaDaLayout
                     If dsLayout.Tables(0).Select("idModulo = " & 4).Length > 0 Then
                         ' The shipping address is printed for document type 5 always, and for
                         ' other types only when indSpedizione is not empty.
-                        If Utility.TryParse(dr("indSpedizione"), "") <> "" And idtipologia <> 5 Then
+                        If Utility.TryParse(dr("indSpedizione"), "") <> "" And idtipologia <> PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 4)(0)
                             StampaIndirizzoCessionario(dr, myRowLayout, gfx)
-                        ElseIf idtipologia = 5 Then
+                        ElseIf idtipologia = PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 4)(0)
                             StampaIndirizzoCessionario(dr, myRowLayout, gfx)
                         End If
@@ -185,7 +184,7 @@ Partial Public Class StampaDaLayout
                 Dim testoToArray() As String = testoquery.Split(vbNewLine)
                 Dim sz As PdfSharpCore.Drawing.XSize
 
-                Dim linee_testo As Double
+                Dim larghezzaTesto As Double
                 Dim mywidthcolonna As Double = 0
                 Dim partialLineeElement As Integer = 0
                 Dim totalLinees As Integer = 0
@@ -195,15 +194,15 @@ Partial Public Class StampaDaLayout
                     sz = tm.MeasureString(s, MigraDocCore.DocumentObjectModel.UnitType.Millimeter)
                     'divido la width delel singola colonna per diviso la larghezza del testo sulla pagina
 
-                    linee_testo = Utility.tryparseDouble(sz.Width, 0)
+                    larghezzaTesto = Utility.tryparseDouble(sz.Width, 0)
 
-                    If linee_testo > 0 Then
+                    If larghezzaTesto > 0 Then
                         ' Lines = ceiling(text width × 1.1 / column width). The 10% is slack over
                         ' the measured width. For example, 95mm of text in a 60mm column gives
                         ' 104.5 / 60 = 1.74, so 2 lines.
                         mywidthcolonna = DeterminaMaxWidth(mytab)
                         'attenzione modificato il 15/02/2012: ceiling al posto di Round
-                        partialLineeElement = Math.Ceiling((linee_testo * 1.1) / (mywidthcolonna))
+                        partialLineeElement = Math.Ceiling((larghezzaTesto * 1.1) / (mywidthcolonna))
                     End If
 
                     totalLinees += partialLineeElement
@@ -241,10 +240,10 @@ Partial Public Class StampaDaLayout
                         StampaIntestazioneCessionario(dr, myRowLayout, gfx)
                     End If
                     If dsLayout.Tables(0).Select("idModulo = " & 4).Length > 0 Then
-                        If Utility.TryParse(dr("indSpedizione"), "") <> "" And idtipologia <> 5 Then
+                        If Utility.TryParse(dr("indSpedizione"), "") <> "" And idtipologia <> PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 4)(0)
                             StampaIndirizzoCessionario(dr, myRowLayout, gfx)
-                        ElseIf idtipologia = 5 Then
+                        ElseIf idtipologia = PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                             Dim myRowLayout As DataRow = dsLayout.Tables(0).Select("idModulo = " & 4)(0)
                             StampaIndirizzoCessionario(dr, myRowLayout, gfx)
                         End If

@@ -86,7 +86,7 @@ Partial Public Class StampaDaLayout
         ' Height must contain an "m" (e.g. "25mm"), or Left gets a negative length and throws. The
         ' number is cut off before the first "m", and a dot becomes a comma, so "6.5mm" is read as
         ' "6,5".
-        Dim DesEtichetta = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
+        Dim AltezzaBox = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
         ' The label row is 2mm taller than the label font. With the default "6mm" the row is 8mm.
         Dim LabelSize = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2.0
 
@@ -102,7 +102,7 @@ Partial Public Class StampaDaLayout
         ' The value row gets the rest of the layout height, so both rows together fill exactly
         ' Height. For example, Height "25mm" with font "6mm" gives rows of 8mm and 17mm. If Height
         ' is less than the label row, the result is negative.
-        row.Height = TryParse(DesEtichetta - LabelSize, "") & "mm"
+        row.Height = TryParse(AltezzaBox - LabelSize, "") & "mm"
         ' An unknown or empty type falls back to two decimals, the same output as "euro" and
         ' "euro2".
         Select Case drL("TipoEtichetta")
@@ -197,7 +197,7 @@ Partial Public Class StampaDaLayout
 
         ' Same parsing as the taxable total: the text before the first "m", with a dot turned into
         ' a comma.
-        Dim DesEtichetta = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
+        Dim AltezzaBox = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
         Dim LabelSize = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2.0
 
         row.Height = TryParse(LabelSize, "") & "mm"
@@ -210,7 +210,7 @@ Partial Public Class StampaDaLayout
         row.Style = "Descrizione"
         ' The value row takes Height minus the label row, so a short Height leaves it little or no
         ' room.
-        row.Height = TryParse(DesEtichetta - LabelSize, "") & "mm"
+        row.Height = TryParse(AltezzaBox - LabelSize, "") & "mm"
         Select Case drL("TipoEtichetta")
             Case "decimal"
                 row.Cells(0).AddParagraph(clearString(tryparseDecimal(dr("TotaleIva"), 0)))

@@ -185,33 +185,33 @@ Partial Public Class StampaDaLayout
         Box.AddLineBreak()
         Box.AddText("Cap: " & cap.getValore)
         Box.AddLineBreak()
-        If TryParse(piva.getValore, "") <> "" Then
+        If piva.getValore <> "" Then
             Box.AddText("P.Iva: " & piva.getValore.ToUpper)
             Box.AddLineBreak()
         End If
-        If TryParse(cf.getValore, "") <> "" Then
+        If cf.getValore <> "" Then
             Box.AddText("C.F.:" & cf.getValore.ToUpper)
             Box.AddLineBreak()
         End If
         ' Telephone and fax share one line. The line break comes only after the fax, so without a
         ' fax the next item follows on the same line.
-        If TryParse(tel.getValore, "") <> "" Then
+        If tel.getValore <> "" Then
             Box.AddText("Tel: " & tel.getValore & " ")
         End If
-        If TryParse(fax.getValore, "") <> "" Then
+        If fax.getValore <> "" Then
             Box.AddText(" Fax: " & fax.getValore & " ")
             Box.AddLineBreak()
         End If
-        If TryParse(mail.getValore, "") <> "" Then
+        If mail.getValore <> "" Then
             Box.AddText("E-mail: " & mail.getValore)
             Box.AddLineBreak()
         End If
-        If TryParse(web.getValore, "") <> "" Then
+        If web.getValore <> "" Then
             Box.AddText("Web: " & web.getValore)
             Box.AddLineBreak()
         End If
         ' Extra heading text goes last, with no break after it.
-        If TryParse(Testo.getValore, "") <> "" Then
+        If Testo.getValore <> "" Then
             Box.AddText(Testo.getValore)
         End If
         renderer.PrepareDocument()

@@ -79,7 +79,7 @@ Public Class StampaDocumentiDaLayout
             ' For type 5 the invoice subtype is not read, and the field keeps whatever value it
             ' already had: 0 on a new instance, or the value from an earlier call on the same
             ' instance.
-            If IdTipologia <> 5 Then
+            If IdTipologia <> PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                 Dim sr = dsTes.Tables(0).Rows(0)
                 Me.idTipoFattura = Utility.TryParse(sr("IdSTFattura"), 0)
             End If
@@ -163,11 +163,11 @@ Public Class StampaDocumentiDaLayout
                 If drs.Length > 0 Then
                     ' Outside type 5, the address block prints only when a shipping address is
                     ' present. For type 5 it always prints.
-                    If Utility.TryParse(dr0("indSpedizione"), "") <> "" And IdTipologia <> 5 Then
+                    If Utility.TryParse(dr0("indSpedizione"), "") <> "" And IdTipologia <> PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                         dr = drs(0)
                         sd.StampaIndirizzoCessionario(dr0, dr, mygfx)
                     Else
-                        If IdTipologia = 5 Then
+                        If IdTipologia = PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                             dr = drs(0)
                             sd.StampaIndirizzoCessionario(dr0, dr, mygfx)
                         End If
@@ -404,7 +404,7 @@ Public Class StampaDocumentiDaLayout
                 Next
 
                 'ANNOTAZIONE TASSAZIONE MINIMI
-                If IdTipologia <> 5 Then
+                If IdTipologia <> PrivateModels.Enum.TipologiaDocumenti.ResoFornitore Then
                     ' The tax-regime note needs a regime id above 0 and non-blank print text, and
                     ' never prints for type 5.
                     If Utility.TryParse(dr0("IdRegime"), 0) > 0 And Utility.TryParse(dr0("TestoStampa"), "").Trim <> "" Then

@@ -154,7 +154,7 @@ Public Class StampaFattura
                 Ds.StampaIntestazioneCedente(dr, mygfx, XmargineS + wlogo + 10, Yrow, wIntCed)
                 Ds.StampaIntestazioneCessionario(dr, mygfx, 30, 150, wIntCes)
 
-                If Utility.TryParse(dr.Item("IdSTFattura"), 0) = 2 Then
+                If Utility.TryParse(dr.Item("IdSTFattura"), 0) = PrivateModels.Enum.SottoTipoFattura.Accompagnatoria Then
                     ' When IdSTFattura is 2, the shipping address is printed beside the customer
                     ' block and the transport block is printed at the bottom.
                     Ds.StampaIndirizzoCessionario(dr, mygfx, 305, 150, wIntCes)
@@ -172,7 +172,7 @@ Public Class StampaFattura
                     Ds.StampaRegimeMinimi(mygfx, XmargineS, 665, mygfx.PageSize.Width)
                 End If
 
-                If Utility.TryParse(dr.Item("IdSTFattura"), 0) = 2 Then
+                If Utility.TryParse(dr.Item("IdSTFattura"), 0) = PrivateModels.Enum.SottoTipoFattura.Accompagnatoria Then
                     ' The transport block starts 130 points above the bottom edge and spans the
                     ' width between the two margins.
                     Ds.StampaTrasporto(dr, mygfx, XmargineS, mygfx.PageSize.Height - 100 - 30, mygfx.PageSize.Width - XmargineD - XmargineS)

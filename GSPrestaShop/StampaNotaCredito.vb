@@ -16,7 +16,7 @@ Public Class StampaNotaCredito
     ''' <summary>
     ''' This is only a default. StampaDocumento overwrites it with its IdTipologia argument.
     ''' </summary>
-    Dim idTipologia As Integer = 2
+    Dim idTipologia As Integer = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito
 
     Dim Yrow As Double = 30
     Property numeroPagina As Integer = 1

@@ -16,7 +16,7 @@ Public Class StampaOrdine
     ''' This is only a default. StampaDocumento overwrites it with its IdTipologia argument before
     ''' any drawing.
     ''' </summary>
-    Dim idTipologia As Integer = 7
+    Dim idTipologia As Integer = PrivateModels.Enum.TipologiaDocumenti.Ordine
     Dim idTipoFattura As Integer = 0
 
     Dim Yrow As Double = 30

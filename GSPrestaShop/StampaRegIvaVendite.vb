@@ -289,9 +289,9 @@ Public Class StampaRegIvaVendite
                         imponibile = Utility.tryparseDecimal(dr("imponibilesub"), 0)
                     End If
 
-                    row1.Cells(0).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(imponibile, 0), "2"))
+                    row1.Cells(0).AddParagraph(Utility.EuroOutSimbolo(imponibile, "2"))
                     row1.Cells(1).AddParagraph(Utility.EuroOut(Utility.tryparseDecimal(dr("iva"), 0), "2") & " : " & dr("nome"))
-                    row1.Cells(2).AddParagraph(Utility.EuroOutSimbolo(Utility.tryparseDecimal(imposta, 0), "2"))
+                    row1.Cells(2).AddParagraph(Utility.EuroOutSimbolo(imposta, "2"))
                 End If
             Next
             row1 = tab.AddRow()
