@@ -23,7 +23,7 @@ Public Class Benvenuto
             For Each tipo In New BLLBasTipoAzioni().getListaPerDropDown().Where(Function(t) t.Key <> 0)
                 For Each az In azioni.getAzioniOrdiernedaEseguire(tipo.Key)
                     Dim riga As New DataGridViewRow
-                    riga.CreateCells(dgrAzioni, az.DataAzione, tipo.Value, az.NomeAzione, az.OggettoAzione, If(tipo.Key = 3, az.Cellulare, az.Email))
+                    riga.CreateCells(dgrAzioni, az.DataAzione, tipo.Value, az.NomeAzione, az.OggettoAzione, If(tipo.Key = GSModel.Enum.TipoAzione.Sms, az.Cellulare, az.Email))
                     dgrAzioni.Rows.Add(riga)
                 Next
             Next

@@ -29,7 +29,7 @@ Public Class CloudBackup
     ''' </summary>
     Sub New()
         Dim [set] As New Setting("CLOUDBACKUP")
-        Dim t As String = Utility.TryParse([set].getValore, "")
+        Dim t As String = [set].getValore
         If t = "" Then Exit Sub
         Dim l() As String = t.Split(Char.Parse(";"))
 

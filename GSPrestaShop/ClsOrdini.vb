@@ -100,7 +100,7 @@ Public Class ClsOrdini
         Try
             ' Type 2 goes through EliminaNotadiCredito, which also writes stock movements. All
             ' other types are deleted by Del_DocumentiAttivi.
-            If IdTipoDocumento = 2 Then
+            If IdTipoDocumento = PrivateModels.Enum.TipologiaDocumenti.NotadiCredito Then
                 EliminaNotadiCredito(idOrdine)
 
             Else

@@ -83,7 +83,7 @@ Public Class GeneraXML
     ''' Walks through transmission, supplier, customer and general document data in that order.
     ''' Optional blocks depend on the flag fields.
     ''' </summary>
-    Public Sub ek()
+    Public Sub ComponiXmlFatturaPA()
         Dim rigaXML As String = ""
         'intestazione
         rigaXML = "<FatturaElettronicaHeader>"

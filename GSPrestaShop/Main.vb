@@ -103,15 +103,15 @@ Public Class Main
     End Sub
 
     Private Sub FatturaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FatturaToolStripMenuItem.Click
-        NuovoDocumento(1, 1)
+        NuovoDocumento(GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita, GestionaleSempliceDataModels.PrivateModels.Enum.SottoTipoFattura.Immediata)
     End Sub
 
     Private Sub PreventivoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PreventivoToolStripMenuItem.Click
-        NuovoDocumento(3, 0)
+        NuovoDocumento(GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Preventivo, 0)
     End Sub
 
     Private Sub OrdineClienteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OrdineClienteToolStripMenuItem.Click
-        NuovoDocumento(7, 0)
+        NuovoDocumento(GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.Ordine, 0)
     End Sub
 
     Private Sub ProdottiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProdottiToolStripMenuItem.Click

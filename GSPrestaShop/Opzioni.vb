@@ -20,7 +20,7 @@ Public Class Opzioni
             ListaImpostazioni = objSetting.getAllKeys
             For Each obj As Impostazioni In ListaImpostazioni
                 Dim valore As String = obj.valore.ToString
-                Dim chiave As String = obj.chiave.ToString
+                Dim chiave As String = obj.chiave
                 Select Case chiave
                     Case "FLGNUMNOTECREDITO"
                         chk_numNotecredito.Checked = Convert.ToBoolean(valore)

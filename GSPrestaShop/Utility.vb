@@ -201,7 +201,7 @@ Public Module Utility
     Public Sub AggiungiEmailRecesso(mail As String, cliente As GSModel.Clienti.DTOCliente, oggetto As String, strDoc As String)
         Using db As New GSDataModel
             Dim account = db.Bas_AccountEmail.Where(Function(c) c.IdAccount = 7).First
-            db.Dat_Azioni.Add(New Dat_Azioni With {.NomeAzione = "Recesso " & strDoc, .IdTipoAzione = 2,
+            db.Dat_Azioni.Add(New Dat_Azioni With {.NomeAzione = "Recesso " & strDoc, .IdTipoAzione = GSModel.Enum.TipoAzione.Email,
                 .OggettoAzione = (TryParse(account.Oggetto, "") & " " & oggetto).Trim, .TestoAzione = TryParse(account.Testo, ""),
                 .DataAzione = Date.Now, .DataIns = Date.Now, .Email = mail, .IdCliente = cliente.idCliente, .IdAccountEmail = 7S})
             db.SaveChanges()

@@ -29,7 +29,7 @@ Namespace Scheduler
                 System.Threading.Thread.Sleep(5000)
                 Dim azbl As New BLLAzioni
 
-                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(2)
+                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Email)
                 Dim Job As IJobDetail = JobBuilder.Create(Of Email).WithIdentity("qrzemailjob", "emailgroup").Build()
 
                 Dim setOfTriggers = New HashSet(Of ITrigger)

@@ -25,7 +25,7 @@ Namespace Scheduler
                 ' The setting is read once per run, before the pause, and the same value is copied
                 ' into every trigger.
                 Dim setting_smsoauth As New Setting("SMSOAUTH")
-                Dim SmsOauth As String = Utility.TryParse(setting_smsoauth.getValore, "")
+                Dim SmsOauth As String = setting_smsoauth.getValore
 
                 'Evito che 2 job concorrenti interferiscano fra loro
                 Call sched.PauseJob(New JobKey("qrzsmsjob", "smsgroup"))
@@ -34,7 +34,7 @@ Namespace Scheduler
                 System.Threading.Thread.Sleep(5000)
                 Dim azbl As New BLLAzioni
 
-                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(3)
+                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Sms)
                 Dim setOfTriggers = New HashSet(Of ITrigger)
 
                 Dim Job As IJobDetail = JobBuilder.Create(Of Sms).WithIdentity("qrzsmsjob", "smsgroup").Build()
