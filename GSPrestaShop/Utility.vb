@@ -210,7 +210,7 @@ Public Module Utility
 #End Region
 
 #Region "Trial limits"
-    ' Until the product is activated (License.Validagg above zero, the check frmRecesso.2.vb makes)
+    ' Until the product is activated (License.Validagg above zero, the check FrmRecesso.Caricamento.vb makes)
     ' each of these tables may hold fewer than License.UpTo rows; the screens disable "Nuovo" then.
     Public Function CountClienti() As Boolean
         Return SottoLimite("SELECT COUNT(*) FROM Cliente", Nothing)
@@ -345,7 +345,7 @@ Public Module Utility
 End Module
 
 Namespace Global.GSBLL
-    ''' <summary>StampaDaLayout.2.vb calls two of the helpers above as GSBLL.Utility; they hand on.</summary>
+    ''' <summary>StampaDaLayout.IndirizzoTipoNote.vb calls two of the helpers above as GSBLL.Utility; they hand on.</summary>
     Public Module Utility
         Public Function TryParse(Of T)(value As Object, def As T) As T
             Return GSPrestaShop.Utility.TryParse(value, def)

@@ -1,7 +1,7 @@
 namespace SupportUtility
 {
     /// <summary>
-    /// The members GSPrestaShop frmAccount.4.vb calls as SupportUtility.Utility.
+    /// The members GSPrestaShop FrmAccount.TestMail.vb calls as SupportUtility.Utility.
     /// </summary>
     public static class Utility
     {

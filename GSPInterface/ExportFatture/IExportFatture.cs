@@ -4,7 +4,7 @@ namespace GSPInterface.ExportFatture
 {
     /// <summary>
     /// The invoice export plug-in as GSPrestaShop loads it (LoadAssembly.vb) and calls it
-    /// (FrmProsLiqIVA.5.vb): writes the export of the invoices in ds and returns the file path.
+    /// (FrmProsLiqIVA.StampeEExport.vb): writes the export of the invoices in ds and returns the file path.
     /// </summary>
     public interface IExportFatture
     {
