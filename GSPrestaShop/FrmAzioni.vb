@@ -334,7 +334,7 @@ Public Class FrmAzioni
                         dataaz.DesEsitoAzione = Utility.TryParse(txtEsitoAzione.Text, "")
 
                         '************SE DATA MODIFICABILE 
-                        If cboTipologia.SelectedValue = 2 Then
+                        If cboTipologia.SelectedValue = GSModel.Enum.TipoAzione.Email Then
                             ' Grid rows are matched to stored attachments by IdAllegato. Rows
                             ' added in this session have no id in column 0, so they become new
                             ' entities. Percorso is stored relative: action 57 with file a.pdf
@@ -415,7 +415,7 @@ Public Class FrmAzioni
                             Dim count As Integer = 0
                             ' For type 1 with no recipients, one entry with IdDest 0 is added. It
                             ' produces a row with neither IdCliente nor IdFornitore.
-                            If listadestinatari.Count = 0 AndAlso Utility.TryParse(cboTipologia.SelectedValue, 0) = 1 Then
+                            If listadestinatari.Count = 0 AndAlso Utility.TryParse(cboTipologia.SelectedValue, 0) = GSModel.Enum.TipoAzione.Promemoria Then
                                 listadestinatari.Add(New ClsDestinatariAzione With {.IdDest = 0})
                             End If
                             For Each c In listadestinatari
@@ -431,7 +431,7 @@ Public Class FrmAzioni
                                     .Email = Utility.TryParse(c.Email, "")
                                     .Cellulare = Utility.TryParse(c.Cellulare, "")
 
-                                    If Utility.TryParse(cboTipologia.SelectedValue, 0) = 2 Then
+                                    If Utility.TryParse(cboTipologia.SelectedValue, 0) = GSModel.Enum.TipoAzione.Email Then
                                         ' Type 2 always gets account 2; other types have no
                                         ' account.
                                         .IdAccountEmail = 2
@@ -463,7 +463,7 @@ Public Class FrmAzioni
                                 idazione = dataaz.IdAzione
 
                                 '************SE DATA MODIFICABILE 
-                                If cboTipologia.SelectedValue = 2 Then
+                                If cboTipologia.SelectedValue = GSModel.Enum.TipoAzione.Email Then
                                     If dgrAllegati.Rows.Count > 0 Then
                                         'Se ho allegati
                                         For Each row As DataGridViewRow In dgrAllegati.Rows
@@ -564,7 +564,7 @@ Public Class FrmAzioni
             End If
 
             ' Only type 1 may be saved without recipients.
-            If Utility.TryParse(cboTipologia.SelectedValue, 0) <> 1 Then
+            If Utility.TryParse(cboTipologia.SelectedValue, 0) <> GSModel.Enum.TipoAzione.Promemoria Then
                 If listadestinatari.Count < 1 Then msg += vbCrLf & " - Selezionare almeno un Destinatario"
             End If
             If Not msg.Equals("") Then

@@ -548,7 +548,7 @@ Partial Public Class FrmRecesso
                 SetDropDownValuePair(cboIndirizzoFatturazione, ind.Key)
                 ' The destination is preset to the default address only for tipologia 6 or
                 ' sub-type 2. In other cases only the billing address is preset.
-                If tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto OrElse IdSottoTipoFattura = 2 Then SetDropDownValuePair(cboIndirizzoDestinazione, ind.Key)
+                If tipologia = PrivateModels.Enum.TipologiaDocumenti.DocumentodiTrasporto OrElse IdSottoTipoFattura = PrivateModels.Enum.SottoTipoFattura.Accompagnatoria Then SetDropDownValuePair(cboIndirizzoDestinazione, ind.Key)
 
             End If
             cliRep = Nothing

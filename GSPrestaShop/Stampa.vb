@@ -417,7 +417,7 @@ Public Class Stampa
 
         ' Invoices take the notes label from the DesRifFattura setting when it is set; every other
         ' type uses "Note".
-        If idtipologia = 1 Then
+        If idtipologia = GestionaleSempliceDataModels.PrivateModels.Enum.TipologiaDocumenti.FatturadiVendita Then
             Dim DesRif As New Setting("DesRifFattura")
             If DesRif.getValore = "" Then
                 tst = FT.AddFormattedText("Note ")
