@@ -3,8 +3,8 @@ using System.Data;
 namespace GSPInterface.ExportFatture
 {
     /// <summary>
-    /// The invoice export plug-in as 006 loads it (LoadAssembly.vb) and calls it
-    /// (FrmProsLiqIVA.5.vb): writes the export of the invoices in ds and returns the file path.
+    /// The invoice export plug-in as GSPrestaShop loads it (LoadAssembly.vb) and calls it
+    /// (FrmProsLiqIVA.StampeEExport.vb): writes the export of the invoices in ds and returns the file path.
     /// </summary>
     public interface IExportFatture
     {

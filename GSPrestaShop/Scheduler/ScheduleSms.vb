@@ -1,0 +1,71 @@
+Imports GSBLL.Azioni
+Imports GSModel.Azioni
+Imports Quartz
+Imports Quartz.Collection
+Imports Quartz.Impl
+
+Namespace Scheduler
+    ''' <summary>
+    ''' Works like the e-mail job, but each trigger also carries the OAuth setting.
+    ''' </summary>
+    Public Class ScheduleSms
+        Implements IJob
+
+        Private schedFact As ISchedulerFactory
+        Private sched As IScheduler
+
+        Public Sub New()
+            schedFact = New StdSchedulerFactory()
+            sched = schedFact.GetScheduler().Result
+        End Sub
+
+        Public Async Function Execute(context As IJobExecutionContext) As Task Implements IJob.Execute
+            Try
+
+                ' The setting is read once per run, before the pause, and the same value is copied
+                ' into every trigger.
+                Dim setting_smsoauth As New Setting("SMSOAUTH")
+                Dim SmsOauth As String = setting_smsoauth.getValore
+
+                'Evito che 2 job concorrenti interferiscano fra loro
+                Call sched.PauseJob(New JobKey("qrzsmsjob", "smsgroup"))
+
+
+                System.Threading.Thread.Sleep(5000)
+                Dim azbl As New BLLAzioni
+
+                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Sms)
+                Dim setOfTriggers = New HashSet(Of ITrigger)
+
+                Dim Job As IJobDetail = JobBuilder.Create(Of Sms).WithIdentity("qrzsmsjob", "smsgroup").Build()
+                For Each azSend As DTOAzioneSend In listaEsecuzioni
+
+                    Dim trigger As ITrigger = TriggerBuilder.Create() _
+                                        .WithIdentity("smstrigger" & azSend.IdAzione.ToString, "smsgroup") _
+                                        .ForJob(Job) _
+                                        .StartAt(azSend.DataAzione) _
+                                        .UsingJobData("idazione", azSend.IdAzione) _
+                                        .UsingJobData("smsOAuth", SmsOauth) _
+                                        .Build()
+                    setOfTriggers.Add(trigger)
+                    ' The action is marked as soon as its trigger is built, before the batch
+                    ' reaches the scheduler.
+                    azbl.PresaInCarico(azSend.IdAzione)
+
+                Next
+
+                ' True replaces any job or trigger already stored under the same key, so a
+                ' repeated action does not fail as a duplicate.
+                sched.ScheduleJob(Job, setOfTriggers, True)
+                azbl = Nothing
+            Catch ex As Exception
+
+            Finally
+                ' Runs even when reading the setting or scheduling throws.
+                Call sched.ResumeJob(New JobKey("qrzsmsjob", "smsgroup"))
+            End Try
+
+        End Function
+
+    End Class
+End Namespace
