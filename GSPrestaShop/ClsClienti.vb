@@ -29,7 +29,7 @@ Public Class ClsClienti
 
     End Sub
     ''' <summary>
-    ''' Loads one customer. Fields are filled only when the procedure returns a table; otherwise
+    ''' Loads one customer. Fields are filled only when the procedure returns a row; otherwise
     ''' only type defaults remain, including IdCliente = 0.
     ''' </summary>
     Public Sub New(ByVal idcliente As Integer)
@@ -39,7 +39,7 @@ Public Class ClsClienti
             da.SelectCommand.CommandType = CommandType.StoredProcedure
             da.SelectCommand.Parameters.AddWithValue("@IdCliente", idcliente)
             da.Fill(ds)
-            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 Then
+            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 Dim r As DataRow = ds.Tables(0).Rows(0)
                 ' IdCliente is copied from the argument, not read from the row.
                 Me.IdCliente = idcliente
