@@ -9,7 +9,7 @@ Public Class ClsOrdini
             da.SelectCommand.CommandType = CommandType.StoredProcedure
             da.SelectCommand.Parameters.AddWithValue("@idOrdine", idOrdine)
             da.Fill(ds)
-            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 Then
+            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 Return ds.Tables(0).Rows(0)
             Else : Return Nothing
             End If
