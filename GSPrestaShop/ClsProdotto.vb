@@ -39,7 +39,7 @@ Public Class ClsProdotto
     End Sub
     ''' <summary>
     ''' Loads one product in the given language and shop. Fields are filled only when the procedure
-    ''' returns a table; otherwise they keep their type defaults.
+    ''' returns a table with a row; otherwise they keep their type defaults.
     ''' </summary>
     Public Sub New(ByVal idProdotto As Integer, ByVal IdLang As Integer, ByVal idShop As Integer)
         Try
@@ -50,7 +50,7 @@ Public Class ClsProdotto
             da.SelectCommand.Parameters.AddWithValue("@IdLang", IdLang)
             da.SelectCommand.Parameters.AddWithValue("@IdShop", idShop)
             da.Fill(ds)
-            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 Then
+            If Not ds Is Nothing AndAlso ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 ' The key is taken from the argument. No idProdotto column is read from the row.
                 Me.idProdotto = idProdotto
                 Dim r As DataRow = ds.Tables(0).Rows(0)
