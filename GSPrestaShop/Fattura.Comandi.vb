@@ -9,9 +9,9 @@ Partial Public Class Fattura
             If SalvaModifiche(False) Then
                 Dim LicenzaAbilitata As Boolean = True
                 Using ctx As GSDataModel = New GSDataModel
-                    ' If no account with IdAccount 1 exists, FirstOrDefault returns Nothing and
-                    ' reading FlgAbilitaInvio throws, which the Catch reports.
-                    LicenzaAbilitata = ctx.Bas_AccountEmail.Where(Function(c) c.IdAccount = 1).FirstOrDefault.FlgAbilitaInvio
+                    ' If no account with IdAccount 1 exists, sending is treated as not enabled.
+                    Dim account = ctx.Bas_AccountEmail.Where(Function(c) c.IdAccount = 1).FirstOrDefault
+                    LicenzaAbilitata = account IsNot Nothing AndAlso account.FlgAbilitaInvio
                 End Using
 
                 ' Only these document types offer the email dialog, and only when sending is
