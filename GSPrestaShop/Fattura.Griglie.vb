@@ -45,11 +45,11 @@ Partial Public Class Fattura
                 Dim tipoSconto As String
                 Dim valoreSconto As Decimal
                 ' A percentage discount wins over the flat amount whenever sconto is above zero.
-                ' The percentage is taken of the unit price only. For example, prezzo 50 and
-                ' sconto 10 give valoreSconto 5, so with qta 3 the imponibile is 50 * 3 - 5 = 145.
+                ' The percentage is taken of the price times the quantity. For example, prezzo 50,
+                ' qta 3 and sconto 10 give valoreSconto 15, so the imponibile is 50 * 3 - 15 = 135.
                 If sconto > 0 Then
                     tipoSconto = "%"
-                    valoreSconto = prezzo * sconto / 100
+                    valoreSconto = prezzo * Utility.tryparseDecimal(row("qta"), 0) * sconto / 100
                 Else
                     tipoSconto = "€"
                     valoreSconto = ImportoSconto
