@@ -21,6 +21,9 @@ Partial Public Class FatturaAcquisto
             txtQta.Text = "1,00"
             CalcolaImponibileDettaglio()
         Catch ex As Exception
+            txtPrezzo.Text = ""
+            cboIva.SelectedIndex = -1
+            mostraErrore(ex)
         End Try
     End Sub
 
