@@ -385,18 +385,18 @@ Public Class FrmAzioni
                                 dectx.Dat_AllegatiAzione.Remove(dectx.Dat_AllegatiAzione.Where(Function(c) c.IdAllegato = NomeFile).FirstOrDefault)
                             Next
 
-                            For Each Percorso As String In ListaPercorsoAllegati
-                                If IO.File.Exists(Percorso) Then
-                                    My.Computer.FileSystem.DeleteFile(Percorso)
-                                End If
-                            Next
-
                             ListaDelAllegati.Clear()
-                            ListaPercorsoAllegati.Clear()
                         End If
 
 
                         dectx.SaveChanges()
+
+                        For Each Percorso As String In ListaPercorsoAllegati
+                            If IO.File.Exists(Percorso) Then
+                                My.Computer.FileSystem.DeleteFile(Percorso)
+                            End If
+                        Next
+                        ListaPercorsoAllegati.Clear()
 
                         Me.Cursor = Cursors.Default
                         MessageBox.Show("Azione modificata con successo!", Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -502,17 +502,16 @@ Public Class FrmAzioni
                                 count += 1
                             Next
 
+                            ' Persists the attachment rows added for the last recipient, which
+                            ' have not been saved yet, before the commit.
+                            dectx.SaveChanges()
+                            dbContextTransaction.Commit()
+
                             For Each NomeFile In ListaInsAllegati
                                 If IO.File.Exists(foldertemp & NomeFile) = True Then
                                     IO.File.Delete(foldertemp & NomeFile)
                                 End If
                             Next
-                            ListaInsAllegati.Clear()
-
-                            ' Persists the attachment rows added for the last recipient, which
-                            ' have not been saved yet, before the commit.
-                            dectx.SaveChanges()
-                            dbContextTransaction.Commit()
 
                             ListaDelAllegati.Clear()
                             ListaInsAllegati.Clear()
