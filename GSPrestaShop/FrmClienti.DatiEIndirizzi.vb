@@ -114,6 +114,7 @@ Partial Public Class FrmClienti
                 cmdNuovo.Visible = False
             End If
         Catch ex As Exception
+            mostraErrore(ex)
         End Try
 
     End Sub
@@ -138,7 +139,7 @@ Partial Public Class FrmClienti
                 .DataSource = _source
             End With
         Catch ex As Exception
-
+            mostraErrore(ex)
         End Try
     End Sub
 
