@@ -360,7 +360,7 @@ Partial Public Class FrmClienti
             End If
 
         Catch ex As Exception
-
+            Utility.mostraErrore(ex)
         End Try
 
     End Sub
