@@ -82,7 +82,7 @@ Public Class FrmEleEvasione
             LoadGriglia()
 
         Catch ex As Exception
-
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 
