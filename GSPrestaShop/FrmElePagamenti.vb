@@ -184,9 +184,10 @@ Public Class FrmElePagamenti
                 FatturaAcquisto.FromPagamenti = True
                 FatturaAcquisto.ShowDialog()
             End If
-            Me.Cursor = Cursors.Default
         Catch ex As Exception
             Utility.mostraErrore(ex)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 End Class
