@@ -93,8 +93,9 @@ Public Class FrmEleProdotti
     Private Sub dgLista_CellDoubleClick(sender As Object, e As ZalmeLia.ZalmeLiaArgs) Handles GsGrid.CellDoubleClick
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim frm As New FrmProdotti With {.IdProdotto = Utility.TryParse(GsGrid.DGGridView.Rows(e.RowIndex).Cells(0).Value, 0)}
-            frm.ShowDialog()
+            Using frm As New FrmProdotti With {.IdProdotto = Utility.TryParse(GsGrid.DGGridView.Rows(e.RowIndex).Cells(0).Value, 0)}
+                frm.ShowDialog()
+            End Using
 
         Catch ex As Exception
             Utility.mostraErrore(ex)
