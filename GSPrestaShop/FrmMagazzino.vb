@@ -763,7 +763,7 @@ Public Class FrmMagazzino
             print.StampaDocumento(data)
 
         Catch ex As Exception
-
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 
@@ -784,7 +784,7 @@ Public Class FrmMagazzino
             End If
 
         Catch ex As Exception
-
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 
