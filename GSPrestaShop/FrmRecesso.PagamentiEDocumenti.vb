@@ -82,7 +82,7 @@ Partial Public Class FrmRecesso
             End If
 
         Catch ex As Exception
-
+            mostraErrore(ex)
         End Try
     End Sub
 
@@ -442,8 +442,8 @@ esci:
 
 
     Private Sub CboDDT_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboDocCliente.SelectedIndexChanged
+        Dim IdDocumento As Long
         Try
-            Dim IdDocumento As Long
             ' A missing selection or key "0" does nothing.
             If CboDocCliente.SelectedItem Is Nothing OrElse DirectCast(CboDocCliente.SelectedItem, KeyValuePairString).Key = "0" Then Exit Sub
             IdDocumento = Utility.TryParse(DirectCast(CboDocCliente.SelectedItem, GestionaleSempliceDataModels.PrivateModels.KeyValuePairString).Key.Split("|")(1), 0)
@@ -478,7 +478,8 @@ esci:
             txt_FattRif.Text = NumeroDocumento
 
         Catch ex As Exception
-
+            If IdSottoTipoFattura <> TipoStatoOrdineEntity.Fatturato AndAlso IdDocumento > 0 Then EliminaProdottiDDT(IdDocumento)
+            mostraErrore(ex)
         End Try
 
     End Sub
