@@ -28,7 +28,12 @@ Public Class FrmRepMagazzino
     ''' controls, so search text edited without pressing Cerca is applied here too.
     ''' </summary>
     Private Sub GsGrid_ReloadGriglia() Handles GSGrid.ReloadGrigliaPaginazione
-        LoadGriglia()
+        Try
+            LoadGriglia()
+        Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            Utility.mostraErrore(ex)
+        End Try
     End Sub
     ''' <summary>
     ''' The Key of each item is what SelectedValue returns to EseguiQuery.
@@ -208,6 +213,7 @@ Public Class FrmRepMagazzino
         ' Until InitGriglia has built the columns there is nothing to fill, so a paging reload
         ' that fires before Load returns here without querying.
         If dg.Columns.Count = 0 Then
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
 
