@@ -183,7 +183,7 @@ Public Class GeneraXML
         rigaXML = "  <CAP>" + capUff + "</CAP>"
         rigaXML = "  <Comune>" + cittaUff + "</Comune>"
         rigaXML = "  <Provincia>" + provinciaUff + "</Provincia>"
-        rigaXML = "  <Nazione>" + paese.ToUpper + "</Nazione>"
+        rigaXML = "  <Nazione>" + paeseUff.ToUpper + "</Nazione>"
         rigaXML = " </Sede>"
         rigaXML = "</CessionarioCommittente>"
         'FINE CESSIONARIO COMMITTENTE
@@ -200,10 +200,12 @@ Public Class GeneraXML
         rigaXML = "  <Data>" + dataDoc.ToUpper + "</Data>"
         rigaXML = "  <Numero>" + numDoc.ToUpper + "</Numero>"
         ' Causale is split into two elements of at most 200 characters each: Left takes characters
-        ' 1–200 and Mid takes everything from character 201 on. A 450-character reason gives 200 +
-        ' 250; one of 120 characters gives 120 + an empty second element.
+        ' 1–200 and Mid takes characters 201–400, written only when the reason is longer than 200.
+        ' A 450-character reason gives 200 + 200; one of 120 characters gives a single element.
         rigaXML = "  <Causale>" + Left(causaleDoc.ToUpper, 200) + "</Causale>"
-        rigaXML = "  <Causale>" + Mid(causaleDoc.ToUpper, 201) + "</Causale>"
+        If Len(causaleDoc) > 200 Then
+            rigaXML = "  <Causale>" + Mid(causaleDoc.ToUpper, 201, 200) + "</Causale>"
+        End If
         If flgImpostaBollo = True Then
             rigaXML = "  <DatiBollo>"
             rigaXML = "   <BolloVirtuale></BolloVirtuale>"
@@ -220,11 +222,11 @@ Public Class GeneraXML
             rigaXML = "  </DatiCassaPrevidenziale>"
         End If
         If flgScontoMaggio Then
-            rigaXML = "  <ScontoMaggiorazione>>"
+            rigaXML = "  <ScontoMaggiorazione>"
             rigaXML = "   <Tipo></Tipo>"
             rigaXML = "   <Percentuale></Percentuale>"
             rigaXML = "   <Importo></Importo>"
-            rigaXML = "  </ScontoMaggiorazione>>"
+            rigaXML = "  </ScontoMaggiorazione>"
         End If
         rigaXML = "  <ImportoTotaleDocumento></ImportoTotaleDocumento>"
         rigaXML = " </DatiGeneraliDocumento>"
