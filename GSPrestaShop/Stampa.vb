@@ -1349,8 +1349,8 @@ Public Class Stampa
     End Function
 
     Private Function clearString(str As String) As String
-        Dim S As String = str.Replace("\r\n", " ")
-        S = S.Replace("\t", " ")
+        Dim S As String = str.Replace("\r\n", " ").Replace(vbCrLf, " ")
+        S = S.Replace("\t", " ").Replace(vbCr, " ").Replace(vbLf, " ")
         S = S.Replace(vbTab, " ")
         Return S
     End Function
