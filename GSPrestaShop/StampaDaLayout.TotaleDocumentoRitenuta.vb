@@ -136,12 +136,12 @@ Partial Public Class StampaDaLayout
         ' A label stored in the layout takes precedence, and NomeCampo is passed as the fallback.
         r.Cells(0).AddParagraph(TryParseDefault(drL("Etichetta"), NomeCampo))
 
-        ' Only the text before the first "m" is parsed, so Height and LabelFontSize are expected
+        ' Only the text before the first "m" is parsed, so Height is expected
         ' to carry an "mm" unit. A dot becomes a comma first, so "6.5mm" is read as "6,5".
         Dim height1 As Double = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
         ' The heading row is the label font size plus 2 mm. For example, LabelFontSize "6mm" gives
         ' 8.
-        Dim height11 As Double = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim height11 As Double = style1.Font.Size.Millimeter + 2
         r.Height = TryParse(height11, "") & "mm"
         ' A GrigliaTabella value of 1 draws a line between the label and the value.
         If TryParse(drL("GrigliaTabella"), 0) = 1 Then r.Borders.Bottom.Visible = True Else r.Borders.Bottom.Visible = False
@@ -282,7 +282,7 @@ Partial Public Class StampaDaLayout
         r.Cells(1).AddParagraph("Totale Dovuto")
 
         Dim height1 As Double = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim height11 As Double = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim height11 As Double = style1.Font.Size.Millimeter + 2
         r.Height = TryParse(height11, "") & "mm"
         If TryParse(drL("GrigliaTabella"), 0) = 1 Then r.Borders.Bottom.Visible = True Else r.Borders.Bottom.Visible = False
         r = table.AddRow()
