@@ -132,12 +132,12 @@ Partial Public Class StampaDaLayout
                 row.HeadingFormat = True
                 row.Style = "Intestazione"
                 row.Cells(0).AddParagraph(Utility.TryParseDefault(drL("Etichetta"), "Pagamenti"))
-                ' Height and LabelFontSize must have a unit that starts with "m". Only the
+                ' Height must have a unit that starts with "m". Only the
                 ' number before the first "m" is used, and "." becomes "," for a comma-decimal
                 ' parse. For example, "25.5mm" gives 25.5.
                 Dim ht As Double = Utility.TryParse(Left(drL("Height"), drL("Height").ToString().IndexOf("m")).Replace(".", ","), 0.0)
                 ' The heading row is the label font size plus 2mm. With "6mm" that is 8mm.
-                Dim lh As Double = Utility.TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString().IndexOf("m")).Replace(".", ","), 0.0) + 2
+                Dim lh As Double = Style.Font.Size.Millimeter + 2
                 row.Height = Utility.TryParse(lh, "") & "mm"
 
 
