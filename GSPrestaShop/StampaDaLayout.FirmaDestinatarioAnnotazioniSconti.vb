@@ -266,7 +266,7 @@ Partial Public Class StampaDaLayout
         ' "m", IndexOf returns -1 and Left raises an exception.
         Dim valueHeight As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
         ' The label row is the label font size plus 2 mm, so "6mm" gives 8.
-        Dim labelHeight As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim labelHeight As Double = ElementStyle.Font.Size.Millimeter + 2
         row.Height = Utility.TryParse(labelHeight, "") & "mm"
         ' The rule under the heading is drawn only when GrigliaTabella parses to 1. Any other or
         ' unreadable value leaves it off.
