@@ -152,14 +152,13 @@ Partial Public Class StampaDaLayout
         par.AddText(appo)
         par.AddLineBreak()
 
-        ' PrepareDocument must run before RenderObject. Any exception from either is caught and
-        ' dropped here, so this box is left off the page and the caller carries on. The other two
-        ' methods let the exception propagate.
+        ' PrepareDocument must run before RenderObject. Any exception from either is rethrown to
+        ' the caller, as the other two methods let the exception propagate.
         Try
             renderer.PrepareDocument()
             renderer.RenderObject(gfx, PosX, PosY, Width, table)
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
