@@ -289,17 +289,17 @@ Partial Public Class StampaDaLayout
                         ' Rows this line wraps to, with 10% slack on the measured width: 95mm of
                         ' text in a 50mm column gives Ceiling(104.5 / 50) = 3.
                         estremoInferiore = CInt(Math.Ceiling(size * 1.1 / newWidth))
+                        estremoInferioreSopraSoglia += estremoInferiore
                     End If
-                    estremoInferioreSopraSoglia += estremoInferiore
                 Next
 
                 ' Minus one because the product's first row was already counted when contSF was
                 ' incremented at the top of the loop.
-                contSF += estremoInferioreSopraSoglia - 1
+                contSF += Math.Max(estremoInferioreSopraSoglia, 1) - 1
                 If contSF > maxSF Then
                     'SE LA PRIMA RIGA SUPERA IL LIMITE DELLA PAGINA ALLORA LA CONSIDERO GIÀ NELLA PAGINA SUCCESSIVA E NON NELLA PAGINA CORRENTE
                     PagineTot += 1
-                    contSF = 1
+                    contSF = Math.Max(estremoInferioreSopraSoglia, 1)
                 End If
 
             Next

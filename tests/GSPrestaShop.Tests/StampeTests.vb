@@ -247,6 +247,15 @@ Public Class StampeTests
         Assert.Contains("Ritiro in negozio", pagine(1))
         Assert.Contains("Articolo numero 30", pagine(1))
         Assert.Contains("€ 366,00", pagine(1))
+        ' A name wrapping over more rows than the first page has left goes whole to the second,
+        ' where its rows push the last lines to a third page, and the page count says so.
+        id = Documento(7, "4/2026/A", New Date(2026, 3, 16), 1, 1, DBNull.Value, 0D, 0D, 0D, DBNull.Value, DBNull.Value)
+        For i = 1 To 41
+            Riga(id, "ART-" & i, If(i = 20, String.Join(" ", Enumerable.Repeat("Poltrona reclinabile in velluto", 12)), "Articolo numero " & i), 1, 10, 0, 22, 10)
+        Next
+        pagine = Stampa(id, 7, "Ordine 4.pdf").Split(ChrW(12))
+        Assert.Contains("Articolo numero 41", pagine(2))
+        Assert.Contains("3 di 3", pagine(2))
     End Sub
 
     ''' <summary>
