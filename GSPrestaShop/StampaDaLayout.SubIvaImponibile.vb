@@ -161,9 +161,9 @@ Partial Public Class StampaDaLayout
         ' kept and "." becomes ",", giving "40,5". With no "m", IndexOf returns -1 and Left
         ' rejects the negative length.
         Dim ALtezzaTestata As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        ' The label row is the label font size in mm plus 2, so "6mm" gives 8. The raw column is
-        ' read here, not the "6mm" default used for the style.
-        Dim ALtezzadescrizione As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        ' The label row is the label font size of the style in mm plus 2, so "6mm" gives 8, also
+        ' when the column is empty and the style takes its "6mm" default.
+        Dim ALtezzadescrizione As Double = style.Font.Size.Millimeter + 2
         row1.Height = Utility.TryParse(ALtezzadescrizione, "") & "mm"
 
         ' Only GrigliaTabella = 1 draws the line under the label. Any other value draws no line.
@@ -285,7 +285,7 @@ Partial Public Class StampaDaLayout
         row1.Cells(0).AddParagraph(Utility.TryParseDefault(drL("Etichetta"), "Imponibile"))
 
         Dim ALtezzaTestata As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim ALtezzadescrizione As Double = Utility.TryParse(Microsoft.VisualBasic.Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim ALtezzadescrizione As Double = style.Font.Size.Millimeter + 2
         row1.Height = Utility.TryParse(ALtezzadescrizione, "") & "mm"
 
         If Utility.TryParse(drL("GrigliaTabella"), 0) = 1 Then
@@ -319,6 +319,7 @@ Partial Public Class StampaDaLayout
                 Case Else
                     par.AddText(Utility.EuroOutSimbolo(Utility.tryparseDecimal(dr1("SubImponibile"), 0), 4))
             End Select
+            SubImponibile += Utility.tryparseDecimal(dr1("SubImponibile"), 0)
 
             par.AddLineBreak()
         Next
