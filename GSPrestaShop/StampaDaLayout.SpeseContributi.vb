@@ -112,9 +112,9 @@ Partial Public Class StampaDaLayout
         ' Box height is the text before the first "m" of Height, with dots turned into commas, so
         ' the value must carry its unit, e.g. "30mm" or "30.5mm".
         Dim altezzaLabeltxt As Double = Utility.TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        ' Heading row height is the label font size plus 2 mm, e.g. "6mm" gives 8. It reads the
-        ' raw column, not the "6mm" default used for the style.
-        Dim altezzaRigaLabel As Double = Utility.TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        ' Heading row height is the label font size of the style plus 2 mm, e.g. "6mm" gives 8,
+        ' also when the column is empty and the style takes its "6mm" default.
+        Dim altezzaRigaLabel As Double = stTitolo.Font.Size.Millimeter + 2
 
         row.Height = Utility.TryParse(altezzaRigaLabel, "") + "mm"
 
@@ -235,7 +235,7 @@ Partial Public Class StampaDaLayout
         row.Cells(0).AddParagraph(Utility.TryParse(dr("ContributiDes"), "") & ": " & Utility.EuroOut(CType(dr("ContributiVal"), Decimal), "2") & "%")
 
         Dim altezzaLabeltxt As Double = Utility.TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim altezzaRigaLabel As Double = Utility.TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim altezzaRigaLabel As Double = stTitolo.Font.Size.Millimeter + 2
 
         row.Height = Utility.TryParse(altezzaRigaLabel, "") + "mm"
 
