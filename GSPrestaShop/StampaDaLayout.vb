@@ -35,7 +35,7 @@ Partial Public Class StampaDaLayout
         Dim paragrafo As Paragraph = section.AddParagraph()
         Dim img As Shapes.Image = paragrafo.AddImage(ImmaginePdf.DaFile(immagine))
         ' The bitmap is opened only to read its pixel size, and it is disposed after rendering.
-        Dim b As New Bitmap(immagine)
+        Using b As New Bitmap(immagine)
         ' The pixel ratio picks the sizing side. A wide image gets only a width, and the locked
         ' aspect ratio sets its height. A tall or square image gets the height, and its width is
         ' worked out from that height. Example: a 300x600 bitmap gives a ratio of 0.5, so H = 40
@@ -54,7 +54,7 @@ Partial Public Class StampaDaLayout
         ' This must run before RenderObject, which draws from the prepared document.
         renderer.PrepareDocument()
         renderer.RenderObject(gfx, X, Y, TryParse(img.Width, ""), img)
-        b.Dispose()
+        End Using
     End Sub
 
     ''' <summary>
@@ -74,7 +74,7 @@ Partial Public Class StampaDaLayout
         ' If the file is missing, nothing is drawn and no error is raised.
         If System.IO.File.Exists(Percorso) = True Then
             Dim img As Shapes.Image = paragrafo.AddImage(ImmaginePdf.DaFile(Percorso))
-            Dim b As New Bitmap(Percorso)
+            Using b As New Bitmap(Percorso)
             Dim prop As Double = b.Width / b.Height
             ' The Borders column doubles as a flag here. PROPORZIONINO, in any case, stretches the
             ' image to both the layout width and height, ignoring its own ratio.
@@ -94,7 +94,7 @@ Partial Public Class StampaDaLayout
             End If
             renderer.PrepareDocument()
             renderer.RenderObject(gfx, posx, posy, TryParse(img.Width, ""), img)
-            b.Dispose()
+            End Using
         End If
     End Sub
     ''' <summary>
