@@ -127,11 +127,11 @@ Public Class StampaDocumentiDaLayout
                 Dim dr0 As DataRow = dsTes.Tables(0).Rows(0)
                 Dim sd As New StampaDaLayout
 
-                ' When the logo file exists, the layout must contain a module 1 row. It is taken
-                ' with (0) without a length check, and a missing row ends the whole print in the
-                ' error message.
-                If File.Exists(immagine) Then
-                    dr = dsLay.Tables(0).Select("idModulo = " & 1)(0)
+                ' The logo prints when the logo file exists and the layout contains a module 1
+                ' row. Otherwise the section is skipped.
+                Dim drsLogo() As DataRow = dsLay.Tables(0).Select("idModulo = " & 1)
+                If File.Exists(immagine) AndAlso drsLogo.Length > 0 Then
+                    dr = drsLogo(0)
                     sd.StampaLogoCedente(mygfx, Utility.TryParse(dr("PosX"), ""), Utility.TryParse(dr("PosY"), ""), Utility.TryParse(dr("Width"), ""), Utility.TryParse(dr("Height"), ""))
                 End If
 
