@@ -98,11 +98,12 @@ Partial Public Class StampaDaLayout
         row.Cells(0).AddParagraph(Utility.TryParseDefault(drL.Item("Etichetta"), "Imposta"))
 
         ' The number is the text before the first "m", with "." turned into "," so the decimal
-        ' parses; both Height and LabelFontSize are expected to carry a unit starting with "m".
+        ' parses; Height is expected to carry a unit starting with "m".
         ' Example: Height "40mm" gives 40.
         Dim stHeight1 = Utility.TryParse(Microsoft.VisualBasic.Left(drL.Item("Height"), drL.Item("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        ' The heading row gets the label font size plus 2, so "6mm" gives an 8mm heading.
-        Dim stHeight2 = Utility.TryParse(Microsoft.VisualBasic.Left(drL.Item("LabelFontSize"), drL.Item("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        ' The heading row gets the label font size of the style plus 2, so "6mm" gives an 8mm
+        ' heading.
+        Dim stHeight2 = intestazione.Font.Size.Millimeter + 2
         row.Height = Utility.TryParse(stHeight2, "") & "mm"
         ' GrigliaTabella = 1 draws a line between heading and body.
         If Utility.TryParse(drL.Item("GrigliaTabella"), 0) = 1 Then
@@ -175,6 +176,7 @@ Partial Public Class StampaDaLayout
                     End If
 
             End Select
+            If Utility.TryParse(drProdotti("FLGFCI"), 0) <> 1 Then Imposta += Utility.tryparseDecimal(drProdotti("SubImposta"), 0)
             ' The break keeps each line's value on its own text line.
             paragraph.AddLineBreak()
 
@@ -268,7 +270,7 @@ Partial Public Class StampaDaLayout
         row.Cells(0).AddParagraph(Utility.TryParseDefault(drL.Item("Etichetta"), "Dettagli Fiscali"))
 
         Dim stHeight1 = Utility.TryParse(Microsoft.VisualBasic.Left(drL.Item("Height"), drL.Item("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim stHeight2 = Utility.TryParse(Microsoft.VisualBasic.Left(drL.Item("LabelFontSize"), drL.Item("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2
+        Dim stHeight2 = intestazione.Font.Size.Millimeter + 2
         row.Height = Utility.TryParse(stHeight2, "") & "mm"
         If Utility.TryParse(drL.Item("GrigliaTabella"), 0) = 1 Then
             row.Borders.Bottom.Visible = True

@@ -87,8 +87,9 @@ Partial Public Class StampaDaLayout
         ' number is cut off before the first "m", and a dot becomes a comma, so "6.5mm" is read as
         ' "6,5".
         Dim AltezzaBox = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        ' The label row is 2mm taller than the label font. With the default "6mm" the row is 8mm.
-        Dim LabelSize = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2.0
+        ' The label row is 2mm taller than the label font of the style. With the default "6mm" the
+        ' row is 8mm.
+        Dim LabelSize = styleLabel.Font.Size.Millimeter + 2.0
 
         row.Height = TryParse(LabelSize, "") & "mm"
 
@@ -198,7 +199,7 @@ Partial Public Class StampaDaLayout
         ' Same parsing as the taxable total: the text before the first "m", with a dot turned into
         ' a comma.
         Dim AltezzaBox = TryParse(Left(drL("Height"), drL("Height").ToString.IndexOf("m")).Replace(".", ","), 0.0)
-        Dim LabelSize = TryParse(Left(drL("LabelFontSize"), drL("LabelFontSize").ToString.IndexOf("m")).Replace(".", ","), 0.0) + 2.0
+        Dim LabelSize = styleLabel.Font.Size.Millimeter + 2.0
 
         row.Height = TryParse(LabelSize, "") & "mm"
 
