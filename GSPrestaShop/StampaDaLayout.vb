@@ -310,12 +310,12 @@ Partial Public Class StampaDaLayout
             Box.AddText(etichetta)
         End If
         Box.AddLineBreak()
-        ' Any rendering exception is swallowed, and the box is simply left off the page.
+        ' Any rendering exception is rethrown to the caller.
         Try
             renderer.PrepareDocument()
             renderer.RenderObject(gfx, posx, posy, Width, table)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
