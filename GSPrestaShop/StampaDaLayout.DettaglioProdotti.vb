@@ -203,14 +203,13 @@ Partial Public Class StampaDaLayout
                         mywidthcolonna = DeterminaMaxWidth(mytab)
                         'attenzione modificato il 15/02/2012: ceiling al posto di Round
                         partialLineeElement = Math.Ceiling((larghezzaTesto * 1.1) / (mywidthcolonna))
+                        totalLinees += partialLineeElement
                     End If
-
-                    totalLinees += partialLineeElement
                 Next
 
                 ' A name that wraps to N lines takes N table rows: one with the values, plus N-1
-                ' blank rows added after the cells.
-                myrownum = myrownum + totalLinees - 1
+                ' blank rows added after the cells. An empty name still takes its one row.
+                myrownum = myrownum + Math.Max(totalLinees, 1) - 1
 
                 ' The wrapped product would overflow the page. The row just added stays empty in
                 ' the old table and closes it with a bottom border. The product's values go into a
