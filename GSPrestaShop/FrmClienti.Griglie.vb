@@ -16,7 +16,7 @@ Partial Public Class FrmClienti
         Try
             LoadCbo.LoadNazioni(CboNazione)
         Catch ex As Exception
-            MessageBox.Show("Errore nel caricamento delle nazioni: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            mostraErrore(ex)
         End Try
     End Sub
     Public Sub LoadComuni()
