@@ -581,27 +581,27 @@ Partial Public Class Fattura
 
                 Dim importoImponibilePercentuale As Decimal
 
-                ' If the quantity can't be parsed it is taken as 1. A quantity that parses as 0
-                ' makes the division below raise an exception, which is rethrown.
+                ' If the quantity can't be parsed it is taken as 1. A quantity that parses as 0,
+                ' or a 100% discount, makes the division below raise an exception, which is
+                ' rethrown.
                 Dim Qta As Decimal = Utility.tryparseDecimal(txtQta.Text, 1)
 
                 Dim Lordo As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0)
-                Dim DapagareSconto As Decimal
-                If (Me.opt_ScontoPercentuale.Checked = True) Then
-                    ' In this direction a percentage discount is computed on the gross, not on the
-                    ' price.
-                    DapagareSconto = Lordo * (Utility.tryparseDecimal(Me.txtSconto.Text, 0) / 100)
-                Else
-                    DapagareSconto = Utility.tryparseDecimal(Me.txtSconto.Text, 0)
-                End If
 
-                ' The discount is added back, so the price before discount gives the typed gross.
-                ' For example, a gross of 122.00 at 22 with no discount and quantity 2 gives
+                ' The taxable amount is the gross without VAT, as CalcolaImponibileDettaglio gives
+                ' it. For example, a gross of 122.00 at 22 with no discount and quantity 2 gives
                 ' 100.0000 taxable and a price of 50.0000.
-                importoImponibilePercentuale = (Lordo / (1 + Math.Max(percentualeIva, 0) / 100)) + DapagareSconto
+                importoImponibilePercentuale = Lordo / (1 + Math.Max(percentualeIva, 0) / 100)
 
                 txt_Imponibile.Text = Utility.EuroOut(importoImponibilePercentuale, 4)
-                txtPrezzo.Text = Utility.EuroOut(importoImponibilePercentuale / Qta, 4)
+                ' The discount is taken off each unit price, as in CalcolaImponibileDettaglio, so
+                ' it is put back per unit: gross 164.70 at 22 with 10% and quantity 3 gives
+                ' 135.0000 taxable and a price of 50.0000.
+                If (Me.opt_ScontoPercentuale.Checked = True) Then
+                    txtPrezzo.Text = Utility.EuroOut(importoImponibilePercentuale / (Qta * (1 - Utility.tryparseDecimal(Me.txtSconto.Text, 0) / 100)), 4)
+                Else
+                    txtPrezzo.Text = Utility.EuroOut(importoImponibilePercentuale / Qta + Utility.tryparseDecimal(Me.txtSconto.Text, 0), 4)
+                End If
 
             End If
 

@@ -146,6 +146,24 @@ Public Class FatturaTests
     End Sub
 
     <Fact>
+    Public Sub Lordo_DaIlPrezzoCheColoScontoRidaLoStessoLordo()
+        Using timer = ChiudiMessaggi()
+            Dim frm = Apri(1)
+            Controllo(Of CheckBox)(frm, "chk_testolibero").Checked = True
+            Controllo(Of ComboBox)(frm, "CboIva").SelectedValue = 22D
+            Controllo(Of TextBox)(frm, "txtQta").Text = "3"
+            Controllo(Of RadioButton)(frm, "opt_ScontoPercentuale").Checked = True
+            Controllo(Of TextBox)(frm, "txtSconto").Text = "10"
+            Controllo(Of TextBox)(frm, "txtLordo").Text = "164,70"
+            Invoca(frm, "CalcolaImponibileDettaglio_DaLordo", Nothing, EventArgs.Empty)
+            ' 3 x 50,00 less 10% is 135,00, and 164,70 with VAT at 22%.
+            Assert.Equal(135D, Utility.tryparseDecimal(Controllo(Of TextBox)(frm, "txt_Imponibile").Text, 0))
+            Assert.Equal(50D, Utility.tryparseDecimal(Controllo(Of TextBox)(frm, "txtPrezzo").Text, 0))
+            frm.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SalvaSenzaCliente_MostraIlMessaggioENonSalva()
         Dim prima As Integer
         Using db As New GSDataModel
