@@ -891,6 +891,7 @@ Partial Public Class Fattura
             salvato = True
             ListaDelProdotti.Clear()
             ListaDelPagamenti.Clear()
+            ListaDelDDT.Clear()
             ListMovimentiMagazzinoLog.Clear()
 
             ' Through My.Forms, a list form that is not open gets a default instance created
