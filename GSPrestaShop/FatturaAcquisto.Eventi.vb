@@ -224,6 +224,7 @@ Partial Public Class FatturaAcquisto
             LoadDettaglioProdotti()
             Me.RefreshSaldipagamento()
         Catch ex As Exception
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 
@@ -330,6 +331,7 @@ Partial Public Class FatturaAcquisto
             cboProvenienzaFornitore_SelectedIndexChanged(Nothing, Nothing)
             btnEmettiResoFornitore.Visible = False
         Catch ex As Exception
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 

@@ -233,6 +233,25 @@ Public Class FattureAcquistoTests
     End Sub
 
     <Fact>
+    Public Sub Riapri_UnaFatturaCheNonSiCaricaMostraLErrore()
+        Dim id As Integer = SalvaFattura("FR-210")
+        Using db As New GSDataModel
+            db.FatturaAcquisto.Find(CLng(id)).IdNumDoc = 9999
+            db.SaveChanges()
+        End Using
+        Using timer = Rispondi()
+            messaggi.Clear()
+            Dim frm = Apri(id, 4)
+            Dim limite = Now.AddSeconds(5)
+            Do Until messaggi.Count > 0 OrElse Now > limite
+                Application.DoEvents()
+            Loop
+            Assert.NotEmpty(messaggi)
+            frm.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Reso_DaUnaFattura_StampatoESalvato_ScaricaIlMagazzino()
         Dim id As Integer = SalvaFattura("FR-300")
         Dim idReso As Integer
