@@ -711,6 +711,8 @@ Public Class FrmGruppiFatturazione
                         ctx.SaveChanges()
                         DbTransaction.Commit()
                     Catch ex As Exception
+                        ' The rolled-back group no longer exists, so the form stays in insert mode.
+                        IdGruppoSel = Nothing
                         DbTransaction.Rollback()
                         Throw
                     End Try
@@ -722,7 +724,7 @@ Public Class FrmGruppiFatturazione
             ClearForm()
             LoadListaGruppi()
         Catch ex As Exception
-            Throw
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 
@@ -789,7 +791,7 @@ Public Class FrmGruppiFatturazione
             ClearForm()
             LoadListaGruppi()
         Catch ex As Exception
-
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 

@@ -232,6 +232,35 @@ Public Class FatturaEmissioneTests
     End Sub
 
     <Fact>
+    Public Sub Gruppi_UnSalvataggioNonRiuscitoMostraLErrore_PoiIlGruppoSiInserisce()
+        Using t = Rispondi(), frm As New FrmGruppiFatturazione
+            frm.Show()
+            Dim gruppi = C(Of DataGridView)(frm, "dgrListaGruppi")
+            Dim righe = C(Of DataGridView)(frm, "dgrListaProdotti")
+            C(Of TextBox)(frm, "txtNomeGruppo").Text = "Fuori misura"
+            C(Of ComboBox)(frm, "CboProdotto").SelectedValue = CLng(idPenna)
+            ' More than the 10 digits of a line's quantity: its group is not stored either.
+            C(Of TextBox)(frm, "txtQta").Text = "100000000"
+            Clic(frm, "cmdSaveIndirizzi")
+            Clic(frm, "cmdSave")
+            Assert.NotEqual("Gruppo creato con successo!", messaggi.Last)
+            righe.Rows(0).Cells(7).Value = 2D
+            Clic(frm, "cmdSave")
+            Assert.Equal("Gruppo creato con successo!", messaggi.Last)
+            ' The same on a change of the stored group.
+            ClicCella(gruppi, 3, gruppi.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) "Fuori misura".Equals(c.Value))).Index, True)
+            righe.Rows(0).Cells(7).Value = 100000000D
+            Dim avvisi = messaggi.Count
+            Clic(frm, "cmdSave")
+            Assert.Equal(avvisi + 1, messaggi.Count)
+            Assert.NotEqual("Gruppo modificato con successo!", messaggi.Last)
+        End Using
+        Using db As New GSDataModel
+            Assert.Equal({2D}, db.Bas_GruppiFatturazioneProdotti.Where(Function(r) r.Bas_GruppiFatturazione.DesGruppoFat = "Fuori misura").Select(Function(r) r.qta).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Gruppi_CreaApreModificaEliminaSenzaToccareGliAltri()
         Using db As New GSDataModel
             db.Bas_GruppiFatturazione.RemoveRange(db.Bas_GruppiFatturazione)
