@@ -22,7 +22,9 @@ Public Class FrmSincroMaga
             ' worker ends at once without syncing.
             If int_son > 0 AndAlso str_son <> "" Then
                 While bwVikRental.CancellationPending = False
-                    Sincronizza()
+                    ' Runs on the UI thread, as a click on the button would, and is skipped while a
+                    ' run is already in progress there (the button is then disabled).
+                    Me.Invoke(New MethodInvoker(Sub() If btnsincornizza.Enabled Then Sincronizza()))
 
                     ' The interval is in minutes, so 15 gives 900000 ms. CancellationPending is
                     ' checked only after the sleep ends, so a cancel can take up to a full
@@ -30,6 +32,8 @@ Public Class FrmSincroMaga
                     Thread.Sleep(int_son * 60000)
 
                 End While
+                ' Tells RunWorkerCompleted that the loop ended on a cancel.
+                e.Cancel = True
             End If
 
         Catch ex As Exception
@@ -38,6 +42,15 @@ Public Class FrmSincroMaga
             Utility.mostraErrore(ex)
         End Try
 
+    End Sub
+    Private Sub bwVikRental_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs)
+        Try
+            ' The box was unchecked and checked again while the worker was busy: the worker could
+            ' not be started then, so it starts again now.
+            If e.Cancelled AndAlso chk_ImportAuto.Checked Then bwVikRental.RunWorkerAsync()
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
     End Sub
     Private Sub Sincronizza()
         Try
@@ -176,10 +189,8 @@ Public Class FrmSincroMaga
 
                 bwVikRental.WorkerSupportsCancellation = True
                 bwVikRental.WorkerReportsProgress = True
-                ' Sincronizza runs on the worker thread and touches controls. This turns off the
-                ' check that would otherwise throw on those calls.
-                Control.CheckForIllegalCrossThreadCalls = False
                 AddHandler bwVikRental.DoWork, AddressOf bwVikRental_DoWork
+                AddHandler bwVikRental.RunWorkerCompleted, AddressOf bwVikRental_RunWorkerCompleted
                 Dim set1 As New Setting("INTSINCROMAGA")
                 ' On a DropDownList this selects the matching item and raises
                 ' SelectedIndexChanged, which saves the same value again.
@@ -399,6 +410,7 @@ Public Class FrmSincroMaga
                 ' CancelAsync only sets the flag. The loop stops after its current sleep ends.
                 bwVikRental.CancelAsync()
             Else
+                ' A busy worker that was cancelled is started again by RunWorkerCompleted.
                 If Not bwVikRental.IsBusy() Then
                     bwVikRental.RunWorkerAsync()
                 End If

@@ -198,7 +198,10 @@ Public Class NegozioTests
         Call New Setting("INTSINCROMAGA", "10").save()
         Call New Setting("ATTIVASINCROMAGA", "True").save()
         Movimento(1, 0, 1, 0)
+        Dim fili As New List(Of Integer)
         Using frm As New FrmSincroMaga
+            ' The state the plug-in reports is shown from the screen's own thread.
+            AddHandler Controllo(Of Label)(frm, "lbl_import").TextChanged, Sub() fili.Add(Threading.Thread.CurrentThread.ManagedThreadId)
             frm.Show()
             ' The first automatic run goes at once and ends giving back the controls; then the worker
             ' waits its ten minutes.
@@ -216,9 +219,39 @@ Public Class NegozioTests
             auto.Checked = False
         End Using
         Assert.Empty(messaggi)
+        Assert.All(fili, Sub(id) Assert.Equal(Threading.Thread.CurrentThread.ManagedThreadId, id))
         Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Log_MovimentiMagazzino")))
         Assert.Equal(14, Giacenza(1, 0))
         Assert.Equal(15, Giacenza(3, 0))
+    End Sub
+
+    <Fact>
+    Public Sub SincronizzazioneAutomatica_TolteERimessaMentreAttende_RiprendeAlGiroDopo()
+        LoadAssembly.LoadAssemblyImportPrestaShop().Sincronizza(False)
+        Call New Setting("INTSINCROMAGA", "1").save()
+        Call New Setting("ATTIVASINCROMAGA", "True").save()
+        Movimento(1, 0, 1, 0)
+        Using frm As New FrmSincroMaga
+            frm.Show()
+            Dim auto = Controllo(Of CheckBox)(frm, "chk_ImportAuto")
+            Dim fine As Date = Date.Now.AddSeconds(60)
+            Do Until (CInt(Sql("SELECT COUNT(*) FROM Log_MovimentiMagazzino")) = 0 AndAlso auto.Enabled) OrElse Date.Now > fine
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Loop
+            ' Taken off and put back while the worker waits its minute: the next round still goes.
+            auto.Checked = False
+            auto.Checked = True
+            Movimento(3, 0, 5, 0)
+            fine = Date.Now.AddSeconds(100)
+            Do Until CInt(Sql("SELECT COUNT(*) FROM Log_MovimentiMagazzino")) = 0 OrElse Date.Now > fine
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Loop
+            auto.Checked = False
+        End Using
+        Assert.Empty(messaggi)
+        Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Log_MovimentiMagazzino")))
     End Sub
 
 End Class
