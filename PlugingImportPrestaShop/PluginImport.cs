@@ -248,12 +248,12 @@ namespace PlugingImportPrestaShop
             int Quantita = 1;
             int nPezzi = 100;
             var statoOrd = new Dat_StoricoImport();
+            // A call made while an import or sync is already running returns at once, with no
+            // error and no status message, and leaves the running flag to the run that set it.
+            if (this._ElaborazioneInCorso)
+                return;
             try
             {              
-                // A call made while an import or sync is already running returns at once, with no
-                // error and no status message.
-                if (this._ElaborazioneInCorso)
-                    return;
                 _ElaborazioneInCorso = true;
                 _StopElaborazione = false;
 
@@ -1710,10 +1710,10 @@ namespace PlugingImportPrestaShop
             // returns without work.
             getConnectionToPrestaShop();
             _StopElaborazione = false;
+            if (this._ElaborazioneInCorso)
+                return;
             try
             {
-                if (this._ElaborazioneInCorso)
-                    return;
                 _ElaborazioneInCorso = true;
                 using (Sincronizza s = new Sincronizza(_rundalKey, _urlwebservice))
                 {

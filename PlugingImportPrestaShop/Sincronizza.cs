@@ -476,7 +476,8 @@ namespace PlugingImportPrestaShop
                             {
 
                                 sbr.Append(sepa+f.Name);
-                                sbrvalues.Append(sepa+"'" + item.GetType().GetProperty(f.Name).GetValue(item, null).ToString().Replace("'","''") + "'");
+                                var valore = item.GetType().GetProperty(f.Name).GetValue(item, null);
+                                sbrvalues.Append(sepa + (valore == null ? "NULL" : "'" + valore.ToString().Replace("'","''") + "'"));
                                 sepa = ",";
 
 
@@ -505,7 +506,8 @@ namespace PlugingImportPrestaShop
                                 if (f.Name.Equals("id_lang")) continue;
                                 sbr.Append(sepa+f.Name);
                                 sbr.Append("=");
-                                sbr.Append("'" + item.GetType().GetProperty(f.Name).GetValue(item, null).ToString().Replace("'", "''") + "'");
+                                var valore = item.GetType().GetProperty(f.Name).GetValue(item, null);
+                                sbr.Append(valore == null ? "NULL" : "'" + valore.ToString().Replace("'", "''") + "'");
                                 sepa = ",";
 
 

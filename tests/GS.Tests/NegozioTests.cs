@@ -149,11 +149,14 @@ namespace GS.Tests
             using (var negozio = new Negozio())
             {
                 var plugin = new PluginImport();
+                // A product without a short description, when it is added and when it is updated.
+                negozio.Cambia(d => d["prodotti"].First(p => (int)p["id_product"] == 1)["description_short"] = JValue.CreateNull());
                 plugin.Sincronizza(false);
                 negozio.Cambia(d =>
                 {
                     d["prodotti"].First(p => (int)p["id_product"] == 4)["price"] = "13.500000";
                     d["prodotti"].First(p => (int)p["id_product"] == 4)["name"] = "Cappellino estivo";
+                    d["prodotti"].First(p => (int)p["id_product"] == 4)["description_short"] = JValue.CreateNull();
                 });
                 plugin.Sincronizza(false);
 
@@ -164,6 +167,9 @@ namespace GS.Tests
                     Assert.Equal(13.5m, prodotti[3].prezzo);
                     long id4 = prodotti[3].idProdotto;
                     Assert.Equal("Cappellino estivo", db.WPS_product_lang.Single(l => l.id_product == id4).name);
+                    Assert.Null(db.WPS_product_lang.Single(l => l.id_product == id4).description_short);
+                    long id1 = prodotti[0].idProdotto;
+                    Assert.Null(db.WPS_product_lang.Single(l => l.id_product == id1).description_short);
                     // Each product keeps its category through the second run.
                     var abbigliamento = db.WPS_category.Single(c => c.WPS_id_category == 3).id_category;
                     Assert.Equal(abbigliamento, prodotti[0].idCategoria);

@@ -50,5 +50,15 @@ namespace GS.Tests
 
             Assert.Equal(1234, s.RecordTotali);
         }
+
+        [Fact]
+        public void Import_called_while_a_run_is_going_leaves_it_marked_as_running()
+        {
+            var plugin = new PluginImport();
+            var inCorso = typeof(PluginImport).GetField("_ElaborazioneInCorso", BindingFlags.NonPublic | BindingFlags.Instance);
+            inCorso.SetValue(plugin, true);
+            plugin.Import("", new System.DateTime(2024, 1, 1));
+            Assert.True((bool)inCorso.GetValue(plugin));
+        }
     }
 }
