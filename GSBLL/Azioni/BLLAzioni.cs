@@ -58,9 +58,8 @@ namespace GSBLL.Azioni
         {
             try
             {
-                // Only an empty string gets the default sort; a null orderby is passed through
-                // unchanged.
-                if (orderby =="")
+                // An empty or null orderby gets the default sort.
+                if (string.IsNullOrEmpty(orderby))
                 {
                     orderby = "o.dataAzione";
                 }

@@ -21,6 +21,7 @@ Namespace Scheduler
         End Sub
 
         Public Async Function Execute(context As IJobExecutionContext) As Task Implements IJob.Execute
+            Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = New List(Of DTOAzioneSend)
             Try
 
                 'Evito che 2 job concorrenti  interferiscano fra loro
@@ -29,7 +30,7 @@ Namespace Scheduler
                 System.Threading.Thread.Sleep(5000)
                 Dim azbl As New BLLAzioni
 
-                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Email)
+                listaEsecuzioni = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Email)
                 Dim Job As IJobDetail = JobBuilder.Create(Of Email).WithIdentity("qrzemailjob", "emailgroup").Build()
 
                 Dim setOfTriggers = New HashSet(Of ITrigger)
@@ -50,10 +51,15 @@ Namespace Scheduler
 
                 ' True replaces any job or trigger already stored under the same key, so a
                 ' repeated action does not fail as a duplicate.
-                sched.ScheduleJob(Job, setOfTriggers, True)
+                Await sched.ScheduleJob(Job, setOfTriggers, True)
                 azbl = Nothing
             Catch ex As Exception
-
+                ' As the Email job does on an error: the error is recorded on each action and its
+                ' claim released, so a later run takes it again.
+                Dim azblErrore As New BLLAzioni
+                For Each azSend As DTOAzioneSend In listaEsecuzioni
+                    azblErrore.RegistraErroreAzioni(azSend.IdAzione, ex.Message)
+                Next
             Finally
                 ' Runs even when fetching or scheduling throws.
                 Call sched.ResumeJob(New JobKey("qrzemailjob", "emailgroup"))

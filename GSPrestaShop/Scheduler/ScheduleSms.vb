@@ -20,6 +20,7 @@ Namespace Scheduler
         End Sub
 
         Public Async Function Execute(context As IJobExecutionContext) As Task Implements IJob.Execute
+            Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = New List(Of DTOAzioneSend)
             Try
 
                 ' The setting is read once per run, before the pause, and the same value is copied
@@ -34,7 +35,7 @@ Namespace Scheduler
                 System.Threading.Thread.Sleep(5000)
                 Dim azbl As New BLLAzioni
 
-                Dim listaEsecuzioni As ICollection(Of DTOAzioneSend) = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Sms)
+                listaEsecuzioni = azbl.getAzioniOrdiernedaEseguire(GSModel.Enum.TipoAzione.Sms)
                 Dim setOfTriggers = New HashSet(Of ITrigger)
 
                 Dim Job As IJobDetail = JobBuilder.Create(Of Sms).WithIdentity("qrzsmsjob", "smsgroup").Build()
@@ -56,10 +57,15 @@ Namespace Scheduler
 
                 ' True replaces any job or trigger already stored under the same key, so a
                 ' repeated action does not fail as a duplicate.
-                sched.ScheduleJob(Job, setOfTriggers, True)
+                Await sched.ScheduleJob(Job, setOfTriggers, True)
                 azbl = Nothing
             Catch ex As Exception
-
+                ' As the Sms job does on an error: the error is recorded on each action and its
+                ' claim released, so a later run takes it again.
+                Dim azblErrore As New BLLAzioni
+                For Each azSend As DTOAzioneSend In listaEsecuzioni
+                    azblErrore.RegistraErroreAzioni(azSend.IdAzione, ex.Message)
+                Next
             Finally
                 ' Runs even when reading the setting or scheduling throws.
                 Call sched.ResumeJob(New JobKey("qrzsmsjob", "smsgroup"))

@@ -219,6 +219,25 @@ Public Class AzioniTests
     End Sub
 
     <Fact>
+    Public Sub ListaAzioniPaging_SenzaOrdineNeFiltro_OrdinaPerData()
+        Dim nota = NuovaAzione(1, "Nota", "senza ordine", idCliente:=dati.IdClienti(0))
+        Assert.Contains(nota.IdAzione, New BLLAzioni().ListaAzioniPaging(1, 1000, Nothing, Nothing, Nothing, Nothing, -1, Nothing).Select(Function(a) a.IdAzione))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleEmail_SchedulerFermo_LAzioneTornaDaFareConLErrore()
+        Dim email = NuovaAzione(2, "Email", "Mai accodata", idCliente:=dati.IdClienti(0), email:="rossi@clienti.example")
+        Dim job As New GSPrestaShop.Scheduler.ScheduleEmail()
+        Call New Quartz.Impl.StdSchedulerFactory().GetScheduler().Result.Shutdown(False).Wait()
+        job.Execute(Nothing).Wait()
+        Using db As New GSDataModel
+            Dim azione = db.Dat_Azioni.AsNoTracking().Single(Function(a) a.IdAzione = email.IdAzione)
+            Assert.Null(azione.DataPreCarico)
+            Assert.NotNull(azione.DesEsitoAzione)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Scheduler_InviaEmailConAllegatoESms_UnAccountDisabilitatoLasciaLAzioneDaRifare()
         Dim email = NuovaAzione(2, "Email", "<p>Offerta</p>", idCliente:=dati.IdClienti(0), email:="rossi@clienti.example")
         Allega(email.IdAzione, "volantino.pdf")
