@@ -171,7 +171,7 @@ Public Class GeneraXML
         ' flgPersonaFisicaUff chooses the customer's form, separately from the supplier's
         ' flgPersonaFisica.
         If flgPersonaFisicaUff = False Then
-            rigaXML = "   <Denominazione>" + denominazione + "</Denominazione>"
+            rigaXML = "   <Denominazione></Denominazione>"
         Else
             rigaXML = "   <Nome></Nome>"
             rigaXML = "   <Cognome></Cognome>"

@@ -242,8 +242,8 @@ Public Class StampaDocumentiDaLayout
                 drs = dsLay.Tables(0).Select("idModulo = " & 17)
                 If drs.Length > 0 Then
                     dr = drs(0)
-                    ' If module 17 is absent, the taxable subtotal stays 0 and so does the taxable
-                    ' total printed by module 19.
+                    ' If module 17 is absent, the taxable subtotal stays 0. Module 19 prints the
+                    ' header's stored TotaleImponibile, not this value.
                     subImponibile = sd.StampaSubImponibile(IdTipologia, dr0, dr, dsPro, mygfx)
                 End If
                 'SUB_IMPOSTA
@@ -251,8 +251,8 @@ Public Class StampaDocumentiDaLayout
                 drs = dsLay.Tables(0).Select("idModulo = " & 18)
                 If drs.Length > 0 Then
                     dr = drs(0)
-                    ' If module 18 is absent, the tax subtotal stays 0 and so does the tax total
-                    ' printed by module 20.
+                    ' If module 18 is absent, the tax subtotal stays 0. Module 20 prints the
+                    ' header's stored TotaleIva, not this value.
                     subIva = sd.StampaSubImposta(IdTipologia, dr0, dr, dsPro, mygfx)
                 End If
                 drs = dsLay.Tables(0).Select("idModulo = " & 39)
@@ -306,11 +306,9 @@ Public Class StampaDocumentiDaLayout
                 drs = dsLay.Tables(0).Select("idModulo = " & 22)
                 If drs.Length > 0 Then
                     dr = drs(0)
-                    ' The printed total is subIva + subImponibile + totSpese + totContributi, and
-                    ' each part stays 0 when its layout module is missing or its data is empty.
-                    ' For example, 100 taxable + 22 VAT + 10 costs + 0 contributions prints 132,
-                    ' but the same order without module 18 in the layout prints 110. The
-                    ' withholding amount from module 41 is never added here.
+                    ' The printed total is the header's stored TotaleOrdine, whichever modules the
+                    ' layout has. The sum passed here (subIva + subImponibile + totSpese +
+                    ' totContributi) is not printed.
                     sd.StampaTotaleDocumento(IdTipologia, dr0, dr, subIva + subImponibile + totSpese + totContributi, mygfx)
                 End If
 
