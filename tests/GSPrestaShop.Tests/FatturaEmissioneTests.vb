@@ -204,6 +204,48 @@ Public Class FatturaEmissioneTests
     End Sub
 
     <Fact>
+    Public Sub FatturaDAcconto_ToltoLOrdineStampaESalvaDiNuovo()
+        Dim idOrdine, idFattura As Integer
+        Using db As New GSDataModel
+            Dim ordine = db.Ordine.Add(New Ordine With {.tipologia = 7, .numero = 90, .Protocollo = "90/2026/A", .dataOrdine = Today, .idCliente = idCliente, .id_shop = 1})
+            db.SaveChanges()
+            db.Pagamento.Add(New Pagamento With {.idOrdine = ordine.idOrdine, .importo = 20D, .FlgAcconto = 1, .data = Today})
+            db.SaveChanges()
+            idOrdine = CInt(ordine.idOrdine)
+        End Using
+        Using Rispondi()
+            Dim frm = Apri(1, 0, 4)
+            C(Of ComboBox)(frm, "cboCliente").SelectedValue = idCliente
+            Dim documenti = C(Of ComboBox)(frm, "CboDocCliente")
+            documenti.SelectedItem = documenti.Items.Cast(Of Object).First(Function(i) CStr(CallByName(i, "Key", CallType.Get)).StartsWith("6|" & idOrdine & "|"))
+            C(Of ComboBox)(frm, "CboIva").SelectedValue = 22D
+            Clic(frm, "cmdSaveProdotti")
+            Clic(frm, "cmdSave")
+            Assert.True(frm.IsDisposed)
+            Using db As New GSDataModel
+                idFattura = CInt(db.Ordine.Max(Function(o) o.idOrdine))
+                Assert.True(db.Ass_DDT_Fatture.Any(Function(a) a.IdDDT = idOrdine AndAlso a.IdFattura = idFattura))
+            End Using
+            ' The order taken away and a line written instead; printing saves and leaves it open.
+            frm = Apri(1, idFattura, 4)
+            ClicCella(C(Of DataGridView)(frm, "dgrProdotti"), 4, 0)
+            C(Of CheckBox)(frm, "chk_testolibero").Checked = True
+            C(Of TextBox)(frm, "txt_testoLibero").Text = "Anticipo"
+            C(Of ComboBox)(frm, "CboIva").SelectedValue = 0D
+            C(Of TextBox)(frm, "txtPrezzo").Text = "20"
+            C(Of TextBox)(frm, "txtQta").Text = "1"
+            Clic(frm, "cmdSaveProdotti")
+            Clic(frm, "cmdPrint")
+            Clic(frm, "cmdSave")
+            Assert.True(frm.IsDisposed)
+        End Using
+        Using db As New GSDataModel
+            Assert.False(db.Ass_DDT_Fatture.Any(Function(a) a.IdFattura = idFattura))
+            Assert.Equal({"Anticipo"}, db.ProdottoOrdine.Where(Function(r) r.idOrdine = idFattura).Select(Function(r) r.nome).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RimandaEmailESms_AccodanoDiNuovoLAvvisoDelloStato()
         Dim idSpedito, idPagato As Integer
         Using Rispondi()
