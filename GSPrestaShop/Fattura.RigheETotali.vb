@@ -583,7 +583,7 @@ Partial Public Class Fattura
 
                 ' If the quantity can't be parsed it is taken as 1. A quantity that parses as 0,
                 ' or a 100% discount, makes the division below raise an exception, which is
-                ' rethrown.
+                ' shown to the user.
                 Dim Qta As Decimal = Utility.tryparseDecimal(txtQta.Text, 1)
 
                 Dim Lordo As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0)
@@ -607,7 +607,7 @@ Partial Public Class Fattura
 
 
         Catch ex As Exception
-            Throw
+            Utility.mostraErrore(ex)
         End Try
     End Sub
 

@@ -86,19 +86,23 @@ Partial Public Class FatturaAcquisto
     ''' Example: gross 122, VAT 22, quantity 4 gives net 100.0000 and price 25.0000.
     ''' </summary>
     Private Sub CalcolaImponibileDettaglio_DaLordo(sender As Object, e As EventArgs)
-        'scorpora iva
-        If Utility.TryParse(txtLordo.Text, "") = "" Then
-            txt_Imponibile.Text = ""
-            txtPrezzo.Text = ""
-            Exit Sub
-        End If
-        Dim iva As Decimal = Utility.tryparseDecimal(cboIva.SelectedValue, -1)
-        Dim qta As Decimal = Utility.tryparseDecimal(txtQta.Text, 1)
-        ' A quantity of 0 makes this division throw, and this handler has no Try. No VAT chosen
-        ' (-1) counts as 0.
-        Dim imponibile As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(iva, 0) / 100))
-        txt_Imponibile.Text = Utility.EuroOut(imponibile, "4")
-        txtPrezzo.Text = Utility.EuroOut(imponibile / qta, "4")
+        Try
+            'scorpora iva
+            If Utility.TryParse(txtLordo.Text, "") = "" Then
+                txt_Imponibile.Text = ""
+                txtPrezzo.Text = ""
+                Exit Sub
+            End If
+            Dim iva As Decimal = Utility.tryparseDecimal(cboIva.SelectedValue, -1)
+            Dim qta As Decimal = Utility.tryparseDecimal(txtQta.Text, 1)
+            ' A quantity of 0 makes the price's division throw, and the error is shown. No VAT
+            ' chosen (-1) counts as 0.
+            Dim imponibile As Decimal = Utility.tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(iva, 0) / 100))
+            txt_Imponibile.Text = Utility.EuroOut(imponibile, "4")
+            txtPrezzo.Text = Utility.EuroOut(imponibile / qta, "4")
+        Catch ex As Exception
+            Utility.mostraErrore(ex)
+        End Try
     End Sub
 
     Private Sub txtPrezzo_Enter(sender As Object, e As EventArgs) Handles txtPrezzo.Enter

@@ -566,26 +566,30 @@ Partial Class FrmRecesso
 
     Private Sub CalcolaImponibileDettaglio_DaLordo(sender As Object, e As EventArgs)
 
-        Dim Aliquota As Decimal = tryparseDecimal(CboIva.SelectedValue, -1)
-        If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
-            If Aliquota > 0 Then
-                ' Works back from gross to net, e.g. 122.00 at 22 gives 100.00. The price and
-                ' quantity fields are left unchanged.
-                txt_Imponibile.Text = EuroOut(tryparseDecimal(txtLordo.Text, 0) / (1 + (Aliquota / 100)))
+        Try
+            Dim Aliquota As Decimal = tryparseDecimal(CboIva.SelectedValue, -1)
+            If IdSottoTipoFattura = TipoStatoOrdineEntity.Fatturato Then
+                If Aliquota > 0 Then
+                    ' Works back from gross to net, e.g. 122.00 at 22 gives 100.00. The price and
+                    ' quantity fields are left unchanged.
+                    txt_Imponibile.Text = EuroOut(tryparseDecimal(txtLordo.Text, 0) / (1 + (Aliquota / 100)))
+                Else
+                    txt_Imponibile.Text = txtLordo.Text
+                End If
             Else
-                txt_Imponibile.Text = txtLordo.Text
+                ' Quantity falls back to 1 only when the text is unparsable; no VAT chosen counts
+                ' as 0. A quantity of 0 makes the price's division throw, and the error is shown.
+                Dim Qta As Decimal = tryparseDecimal(txtQta.Text, 1)
+                Dim Imponibile As Decimal = tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(Aliquota, 0) / 100))
+                txt_Imponibile.Text = EuroOut(Imponibile)
+
+                ' Unit price is recovered from the net before the discount. For example, gross 244.00
+                ' at 22 with a 20% discount and quantity 2 gives net 200.00 and price 125.00.
+                txtPrezzo.Text = EuroOut(Imponibile / (Qta * (1 - (tryparseDecimal(txtSconto.Text, 0) / 100))))
             End If
-        Else
-            ' Quantity falls back to 1 only when the text is unparsable; no VAT chosen counts as 0.
-            Dim Qta As Decimal = tryparseDecimal(txtQta.Text, 1)
-            Dim Imponibile As Decimal = tryparseDecimal(txtLordo.Text, 0) / (1 + (Math.Max(Aliquota, 0) / 100))
-            txt_Imponibile.Text = EuroOut(Imponibile)
-
-            ' Unit price is recovered from the net before the discount. For example, gross 244.00
-            ' at 22 with a 20% discount and quantity 2 gives net 200.00 and price 125.00.
-            txtPrezzo.Text = EuroOut(Imponibile / (Qta * (1 - (tryparseDecimal(txtSconto.Text, 0) / 100))))
-        End If
-
+        Catch ex As Exception
+            mostraErrore(ex)
+        End Try
     End Sub
 
     Private Sub dtpData_ValueChanged(sender As Object, e As EventArgs)

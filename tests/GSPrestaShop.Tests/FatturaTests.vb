@@ -159,6 +159,10 @@ Public Class FatturaTests
             ' 3 x 50,00 less 10% is 135,00, and 164,70 with VAT at 22%.
             Assert.Equal(135D, Utility.tryparseDecimal(Controllo(Of TextBox)(frm, "txt_Imponibile").Text, 0))
             Assert.Equal(50D, Utility.tryparseDecimal(Controllo(Of TextBox)(frm, "txtPrezzo").Text, 0))
+            ' With a quantity of 0 there is no price: the error is shown, not thrown out of the box.
+            Controllo(Of TextBox)(frm, "txtQta").Text = "0"
+            Invoca(frm, "CalcolaImponibileDettaglio_DaLordo", Nothing, EventArgs.Empty)
+            Assert.Single(messaggi)
             frm.Dispose()
         End Using
     End Sub

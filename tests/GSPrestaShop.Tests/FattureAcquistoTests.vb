@@ -155,6 +155,11 @@ Public Class FattureAcquistoTests
             Controllo(Of TextBox)(frm, "txt_testoLibero").Text = "Imballo e trasporto"
             Controllo(Of ComboBox)(frm, "CboContoSpese").SelectedValue = CLng(idContoTrasporto)
             Controllo(Of ComboBox)(frm, "cboIva").SelectedValue = 22D
+            ' A gross amount with a quantity of 0 gives no price: the error is shown.
+            Controllo(Of TextBox)(frm, "txtQta").Text = "0"
+            Controllo(Of TextBox)(frm, "txtLordo").Text = "14,64"
+            Invoca(frm, "CalcolaImponibileDettaglio_DaLordo", Nothing, EventArgs.Empty)
+            Assert.Single(messaggi)
             Controllo(Of TextBox)(frm, "txtPrezzo").Text = "12"
             Controllo(Of TextBox)(frm, "txtQta").Text = "1"
             Controllo(Of Button)(frm, "cmdSaveIndirizzi").PerformClick()

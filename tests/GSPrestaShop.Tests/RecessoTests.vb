@@ -183,6 +183,15 @@ Public Class RecessoTests
             End Using
             Assert.Equal("7/2026/A del 02/03/2026", rifFattura)
         End Using
+        ' A line's gross amount with a quantity of 0 gives no price: the error is shown.
+        Using timer = ChiudiMessaggi()
+            Dim frm As New FrmRecesso With {.tipologia = 8}
+            frm.Show()
+            Controllo(Of TextBox)(frm, "txtQta").Text = "0"
+            Controllo(Of TextBox)(frm, "txtLordo").Text = "12,20"
+            Invoca(frm, "CalcolaImponibileDettaglio_DaLordo", Nothing, EventArgs.Empty)
+            Assert.Single(messaggi)
+        End Using
     End Sub
 
     <Fact>
