@@ -647,6 +647,11 @@ namespace PlugingImportPrestaShop
                                             foreach (var ind in _lstIndirizzi)
                                             {
                                                 ind.idCliente = _cliente.idCliente;
+                                                // When EstraiIDComune found or made the city
+                                                // (idComune), the object built for that lookup is
+                                                // not saved again with the address.
+                                                if (ind.idComune > 0)
+                                                    ind.Comune = null;
                                                 // An address already imported, matched by the shop
                                                 // address id, keeps its local key, so AddOrUpdate
                                                 // updates it instead of duplicating it.

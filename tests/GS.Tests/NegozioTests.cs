@@ -119,6 +119,8 @@ namespace GS.Tests
                     var indirizzi = db.IndirizzoCliente.Where(i => i.idCliente == bianchi.idCliente).ToList();
                     Assert.Equal("Via Appia 40", indirizzi.Single(i => i.idIndirizzoCliente == ordini[1].idIndirizzoFatturazione).indirizzo);
                     Assert.Equal("Corso Francia 8", indirizzi.Single(i => i.idIndirizzoCliente == ordini[1].idIndirizzoSpedizione).indirizzo);
+                    // A new address's city is stored once: the one the import looked up or made.
+                    Assert.Equal(db.Comune.Single(c => c.Nome == "Roma" && c.CAP == "00183").IDComune, indirizzi.Single(i => i.idIndirizzoCliente == ordini[1].idIndirizzoFatturazione).idComune);
                 }
                 // The order without a billing city is reported and left to the shop.
                 Assert.Contains(storico, s => s.NumeroOrdine == "104" && s.StatoOrdine == "Comune di fatturazione mancante");
