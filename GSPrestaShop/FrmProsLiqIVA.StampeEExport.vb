@@ -91,10 +91,12 @@ Partial Public Class FrmProsLiqIVA
             End If
 
         Catch ex As Exception
-            ' Only messages carrying the "###" marker are shown, with the marker removed. All
-            ' other errors end the print silently.
+            ' Messages carrying the "###" marker are shown with the marker removed; any other
+            ' error, such as a file that can't be written, is shown as it is.
             If ex.Message.IndexOf("###") > -1 Then
                 MessageBox.Show(Replace(ex.Message, "###", ""), Utility.projectName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                Utility.mostraErrore(ex)
             End If
         Finally
             Me.Cursor = Cursors.Default

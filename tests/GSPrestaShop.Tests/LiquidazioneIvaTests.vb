@@ -253,6 +253,13 @@ Public Class LiquidazioneIvaTests
         Assert.Contains("Lampada da tavolo", pagine(1))
         Assert.Contains("Nota di Credito", pagine(2))
         Assert.Contains("Abbuono su divano", pagine(2))
+        ' A period without documents gives a PDF that can't be saved: the error is told, not dropped.
+        messaggi.Clear()
+        Using t = Rispondi(), frm = Apri()
+            Controllo(Of ComboBox)(frm, "cboPartizione").SelectedValue = 15L
+            Voce(frm, "DocumentiPerCommercialistaToolStripMenuItem").PerformClick()
+        End Using
+        Assert.Contains("no pages", messaggi.Single)
     End Sub
 
     <Fact>
