@@ -96,8 +96,8 @@ namespace GSBLL.Azioni
         }
 
         /// <summary>
-        /// Marks the action as done with its outcome. A missing id is ignored, and any failure is
-        /// swallowed without notice.
+        /// Marks the action as done with its outcome. A missing id is ignored; a failure reaches
+        /// the caller, whose job records it on the action (RegistraErroreAzioni).
         /// </summary>
         public void ValidaAzioni(int idazione, string esito)
         {
@@ -111,7 +111,10 @@ namespace GSBLL.Azioni
                     _service.Update(ordazioni, idazione);
                 }
             }
-            catch { }
+            catch (Exception)
+            {
+                throw;
+            }
         }
 
         /// <summary>
